@@ -1,0 +1,63 @@
+Partial Class frmPieu_Terrain_Penetro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TC1 As TabControl
+    Friend WithEvents Pieu As TabPage
+    Friend WithEvents SondageProcedurePieuModele As TabPage
+    Friend WithEvents CbPieuGeometrie As ComboBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents CbPieuType As ComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents TxtPieuNom As TextBox
+    Friend WithEvents LblNomPieu As Label
+    Friend WithEvents lblPieuDiamUnite As Label
+    Friend WithEvents TxtPieuDiam As TextBox
+    Friend WithEvents lblPieuDiam As Label
+    Friend WithEvents EP1 As ErrorProvider
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents DgvCouches As DataGridView
+    Friend WithEvents CbSondages As ComboBox
+    Friend WithEvents Label10 As Label
+    Friend WithEvents BtnCalcul As Button
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents ChkbOutildeForage As CheckBox
+    Friend WithEvents GbCotes As GroupBox
+    Friend WithEvents RbtnCoteRelative As RadioButton
+    Friend WithEvents RbtnCoteNGF As RadioButton
+    Friend WithEvents txtCoteTete As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents txtCotePointe As TextBox
+    Friend WithEvents TxtCoteTerrainNaturel As TextBox
+    Friend WithEvents LblTerrainNaturel As Label
+    Friend WithEvents lblTN_unite As Label
+    Friend WithEvents lblForageLongueur As Label
+    Friend WithEvents TxtForageLongueur As TextBox
+    Friend WithEvents LblPieuLongueurSection As Label
+    Friend WithEvents BtnHlpCategoriePieu As Button
+    Friend WithEvents BtnHlpDimForage As Button
+
+    Friend WithEvents Label14 As Label
+    Friend WithEvents TxtZhomoLargeur As TextBox
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents TxtZhomoLongueur As TextBox
+    Friend WithEvents BtnSondageSuppression As Button
+    Friend WithEvents LblSondagesNB As Label
+    Friend WithEvents BtnSondageAjout As Button
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Pb1 As PictureBox
+    Friend WithEvents LblDim4Unite As Label
+    Friend WithEvents txtDim4 As TextBox
+    Friend WithEvents LblDim4 As Label
+    Friend WithEvents LblDim3Unite As Label
+    Friend WithEvents txtDim3 As TextBox
+    Friend WithEvents LblDim3 As Label
+    Friend WithEvents SondageProcedureModeleTerrain As TabPage
+    Friend WithEvents DgvLithologieModTerrain As DataGridView
+End Class

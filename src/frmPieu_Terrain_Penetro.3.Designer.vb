@@ -1,0 +1,55 @@
+Partial Class frmPieu_Terrain_Penetro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LblLithologie As Label
+    Friend WithEvents LblPressio As Label
+    Friend WithEvents DgvCoucheModTerrain As DataGridView
+    Friend WithEvents BtnHlpCote As Button
+    Friend WithEvents BtnSauvegarder As Button
+    Friend WithEvents BtnCharger As Button
+    Friend WithEvents BtnReinitialiser As Button
+    Friend WithEvents BtnProfilPenetroModTerrain As Button
+    Friend WithEvents BtnAffichageProfilModelTerrain As Button
+    Friend WithEvents DgvLithologie As DataGridView
+    Friend WithEvents BtnHlpCatEquivMicropieu As Button
+    Friend WithEvents CbPieuCat1718 As ComboBox
+    Friend WithEvents lblCategorieMicropieux As Label
+    Friend WithEvents BtnNotedeCalcul As Button
+    Friend WithEvents BtnAffichageProfilPieuModele As Button
+    Friend WithEvents BtnProfilPenetroPieuModele As Button
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents BtnHlpNiveauEauModTerrain As Button
+    Friend WithEvents TxtZeauModTerrain As TextBox
+    Friend WithEvents lblNappeEauAltimetrie As Label
+    Friend WithEvents lblNappeEau_m As Label
+    Friend WithEvents RbtnNappeEauReconnue As RadioButton
+    Friend WithEvents RbtnNappeEauabsente As RadioButton
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents BtnHlpNiveauEauModPieuModel As Button
+    Friend WithEvents txtZeauModPieuModele As TextBox
+    Friend WithEvents lblNappeEauAltimetriePM As Label
+    Friend WithEvents lblNappeEau_mPM As Label
+    Friend WithEvents RbtnNappeEauReconnuePM As RadioButton
+    Friend WithEvents RbtnNappeEauabsentePM As RadioButton
+    Friend WithEvents GEffetdeGroupe As GroupBox
+    Friend WithEvents TxtEffetGroupedx As TextBox
+    Friend WithEvents LblEffetGroupem As Label
+    Friend WithEvents RbtnEffetGroupeAvec As RadioButton
+    Friend WithEvents RbtnEffetGroupeSansObjet As RadioButton
+    Friend WithEvents ChkbAbatGrandeLongueur As CheckBox
+    Friend WithEvents C1 As DataGridViewTextBoxColumn
+    Friend WithEvents C2 As DataGridViewTextBoxColumn
+    Friend WithEvents C3 As DataGridViewTextBoxColumn
+    Friend WithEvents C4 As DataGridViewTextBoxColumn
+    Friend WithEvents BtnHlpProfilPenetroModPieuModel As Button
+    Friend WithEvents BtnHlpProfilPenetroModTerrain As Button
+    Friend WithEvents ChkbPeneAvecJupePieuModele As CheckBox
+    Friend WithEvents ChkbPeneAvecJupeModTerrain As CheckBox
+    Friend WithEvents Col_Z As DataGridViewTextBoxColumn
+    Friend WithEvents Col_Em As DataGridViewTextBoxColumn
+    Friend WithEvents Col_Pf As DataGridViewTextBoxColumn
+    Friend WithEvents Col_Pl As DataGridViewTextBoxColumn
+    Friend WithEvents BtnHlpConeJupeModPieuModel As Button
+    Friend WithEvents BtnHlpConeJupeModTerrain As Button
+    Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn
+End Class

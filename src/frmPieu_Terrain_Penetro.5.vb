@@ -1,0 +1,684 @@
+Imports System.IO
+Imports System.Xml.Serialization
+
+Partial Public Class frmPieu_Terrain_Penetro
+    Inherits Form
+
+    Private Sub BtnCharger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCharger.Click
+        Dim Ouverture_frm As New OpenFileDialog
+
+        Try
+
+            With Ouverture_frm
+                ' At this point Aff still holds the previously opened project, so the dialog
+                ' starts in its data folder. An empty folder falls back to My Documents.
+                If Aff.msgData <> String.Empty Then
+                    .InitialDirectory = Aff.msgData
+                Else
+                    .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                End If
+                .FileName = ""
+                .CheckFileExists = True
+                .CheckPathExists = True
+                .DefaultExt = "txt"
+                .DereferenceLinks = True
+                .Title = "Ouvrir le projet"
+                .FilterIndex = 1
+                .Filter = "Fichiers textes (*.txt)|*.txt|Tous les fichiers (*.*)|*.*"
+                .Multiselect = False
+                ' RestoreDirectory puts the process working directory back after the dialog
+                ' closes. The default Data and Note_de_calcul folders below are built from
+                ' Directory.GetCurrentDirectory, so browsing to another folder must not move them.
+                .RestoreDirectory = True
+                .ShowHelp = True
+                .ShowReadOnly = False
+                .ReadOnlyChecked = False
+                If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If .FileName <> "" Then
+                        ' Pile, soundings and project are replaced by empty objects before
+                        ' reading, so nothing from the previously open project survives a
+                        ' successful load.
+                        Pieux = New clsPieux
+                        SondagePenetro = New List(Of clsSondagePenetrometrique)
+                        Aff = New clsAffaire
+                        Dim chaineFichierData As String = String.Empty
+                        Dim Projet As String = String.Empty
+                        Dim Etat As Boolean = True
+                        ' Deserialization is attempted only when Etat is still True after this
+                        ' call.
+                        Lecture_chaine_Racine(.FileName, chaineFichierData, Projet, Etat)
+                        If Etat = True Then
+                            'Deserializing process
+                            DeSerializeData(.FileName, chaineFichierData, Etat)
+                            'file data loaded
+                            If Etat = True Then
+                                ' Aff.FileName is set to the path that was actually opened. The
+                                ' file name stored in the data may point elsewhere if the project
+                                ' was moved, and SerializeData rewrites the file named here.
+                                If Aff.FileName <> .FileName Then
+                                    Aff.FileName = .FileName
+                                End If
+                                ' For i_data = 1 the data folder is always recomputed as the
+                                ' working directory plus "\Data". The comparison is
+                                ' case-sensitive, so a stored path that differs only in letter
+                                ' case is still rewritten and the message is shown. For a custom
+                                ' folder (Else branch) that no longer exists, the code falls back
+                                ' to the default folder and sets i_data to 1.
+                                If Aff.i_data = 1 AndAlso Aff.msgData <> Directory.GetCurrentDirectory.ToString & "\Data" Then  'strings are casesensitive
+                                    Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                    MessageBox.Show("L'adresse du répertoire par défaut du fichier de données a été modifiée." & Environment.NewLine & _
+                               "Voir dans le formulaire Configuration, la nouvelle adresse.", Me.Text,
+                               MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                Else
+                                    If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then
+                                        Aff.i_data = 1
+                                        Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                        MessageBox.Show("L'adresse du répertoire du fichier de données n'est pas accessible ou n'existe pas." & Environment.NewLine & _
+                                                        "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData.ToString, Me.Text,
+                                                        MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    End If
+                                End If
+                                ' This follows the same rule as the data folder. i_result = 1
+                                ' forces the working directory plus "\Note_de_calcul". A missing
+                                ' custom folder switches to that default.
+                                If Aff.i_result = 1 AndAlso Aff.msgResult <> Directory.GetCurrentDirectory.ToString & "\Note_de_calcul" Then
+                                    Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                    MessageBox.Show("L'adresse du répertoire par défaut des notes de calcul a été modifiée." & Environment.NewLine & _
+                                           "Voir ci-dessous la nouvelle adresse.", Me.Text,
+                                           MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                Else
+                                    If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then
+                                        Aff.i_result = 1
+                                        Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                        MessageBox.Show("L'adresse du répertoire de la note de calcul n'est pas accessible ou n'existe pas." & Environment.NewLine & _
+                                                        "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult.ToString, Me.Text,
+                                                        MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    End If
+                                End If
+                                ' Affichage_onglet2 runs after this and replaces the title again
+                                ' when ModeleCalcul is 4 or 5. This caption stays only for other
+                                ' models.
+                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ " & Projet.ToString & " ]"
+                                Affichage_onglet1()
+                                Affichage_onglet2()
+                            Else 'Pb sur la Deserialisation
+                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ aucun fichier de données ]"
+                                MessageBox.Show("Pb sur la deserialization du fichier Data", "Ouverture du fichier data: ",
+                                         MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            End If
+                        Else
+                            ' This appends to the current title instead of replacing it.
+                            Me.Text = Me.Text & ": [ aucun fichier de données ]"
+                        End If
+
+                    Else
+                        Me.Text = "Portance de pieu par mesures pénétrométriques : [ aucun fichier de données ]"
+                        MessageBox.Show("Aucun nom de fichier Data n'a été indiqué.", "Ouverture du fichier data: ",
+                                        MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End If
+                End If
+            End With
+
+        Catch ex As Exception
+            Me.Text = Me.Text & ": [ aucun fichier de données ]"
+            MessageBox.Show("Erreur lors de la lecture du fichier: " & Environment.NewLine _
+                            & ex.Message & ex.StackTrace, "Ouverture de fichier data: " & Aff.FileName,
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Reset keeps the project itself (file name, folders, calculation model) and clears only the
+    ''' warnings and the geotechnical zone size. Only tab 2 is redisplayed, so tab 1 still shows the
+    ''' previous pile.
+    ''' </summary>
+    Private Sub BtnReinitialiser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReinitialiser.Click
+        Pieux = New clsPieux
+        SondagePenetro = New List(Of clsSondagePenetrometrique)
+        With Aff
+            .msg_Avertiss.Clear()
+            .SurfInvestGeotechLargeur = 0
+            .SurfInvestGeotechLongueur = 0
+        End With
+        Affichage_onglet2()
+    End Sub
+
+    ''' <summary>
+    ''' All optional controls are hidden first. The category switch then shows only those that
+    ''' apply, so controls from a previously displayed pile type never stay visible.
+    ''' </summary>
+    Private Sub Affichage_onglet1()
+        Const Vrai As Boolean = True
+        lblCategorieMicropieux.Visible = Not Vrai
+        CbPieuCat1718.Visible = Not Vrai
+        BtnHlpCatEquivMicropieu.Visible = Not Vrai
+
+        ChkbAbatGrandeLongueur.Visible = Not Vrai
+        BtnHlpAbbat50.Visible = Not Vrai
+        ChkbVibrofoncage.Visible = Not Vrai
+        BtnHlpVibrofoncage.Visible = Not Vrai
+        ChkbResistancePointe.Visible = Not Vrai
+        BtnHlpResistancePointe.Visible = Not Vrai
+
+        With Pieux
+            TxtPieuNom.Text = .Nom
+            Select Case .CotesNGF
+                Case False
+                    RbtnCoteRelative.Checked = True
+                    TxtCoteTerrainNaturel.Text = "0.00"
+                Case True
+                    RbtnCoteNGF.Checked = True
+                    TxtCoteTerrainNaturel.Text = .CoteTN.ToString("#0.00")
+            End Select
+
+            txtCoteTete.Text = .CoteTete.ToString("#0.00")
+            txtCotePointe.Text = .CotePointe.ToString("#0.00")
+
+            ' Categorie values 1 to 20 map to CbPieuType items 0 to 25, so the combo's item order
+            ' must match these indices. Categories 5, 6, 9, 19 and 20 are split by Abreviation. An
+            ' abbreviation not listed leaves CbPieuType.Text unchanged.
+            Select Case .Categorie
+                Case 1
+                    CbPieuType.Text = CbPieuType.Items(0).ToString 'Pieu Foré Paroi Rigide ou Battu Moulé ou parois rugueuses
+                    ChkbAbatGrandeLongueur.Visible = Vrai
+                    BtnHlpAbbat50.Visible = Vrai
+                    If .AbattementGrandeLongueur = True Then
+                        ChkbAbatGrandeLongueur.Checked = True
+                    Else
+                        ChkbAbatGrandeLongueur.Checked = False
+                    End If
+
+                Case 2
+                    CbPieuType.Text = CbPieuType.Items(1).ToString 'Pieu Battu Moulé Paroi Rugueux
+                    ChkbAbatGrandeLongueur.Visible = Vrai
+                    BtnHlpAbbat50.Visible = Vrai
+                    If .AbattementGrandeLongueur = True Then
+                        ChkbAbatGrandeLongueur.Checked = True
+                    Else
+                        ChkbAbatGrandeLongueur.Checked = False
+                    End If
+                Case 3
+                    CbPieuType.Text = CbPieuType.Items(2).ToString 'Pieu Foré Boue
+                Case 4
+                    CbPieuType.Text = CbPieuType.Items(3).ToString 'Pieu Foré Tube Noyé
+                Case 5
+                    Select Case .Abreviation
+                        Case "FSR" 'Pieu Foré simple rotation
+                            CbPieuType.Text = CbPieuType.Items(4).ToString
+                            ChkbAbatGrandeLongueur.Visible = Vrai
+                            BtnHlpAbbat50.Visible = Vrai
+                            If .AbattementGrandeLongueur = True Then
+                                ChkbAbatGrandeLongueur.Checked = True
+                            Else
+                                ChkbAbatGrandeLongueur.Checked = False
+                            End If
+                        Case "FBR"   'Pieu Foré Boue injecté rotopercussion
+                            CbPieuType.Text = CbPieuType.Items(5).ToString
+                            ChkbAbatGrandeLongueur.Visible = Vrai
+                            BtnHlpAbbat50.Visible = Vrai
+                            If .AbattementGrandeLongueur = True Then
+                                ChkbAbatGrandeLongueur.Checked = True
+                            Else
+                                ChkbAbatGrandeLongueur.Checked = False
+                            End If
+                        Case "PU" 'Palplanche Metallique Battu
+                            CbPieuType.Text = CbPieuType.Items(6).ToString
+                    End Select
+                Case 6
+                    Select Case .Abreviation
+                        Case "FTC" 'Pieu Foré tube battu
+                            CbPieuType.Text = CbPieuType.Items(7).ToString
+                        Case "FTCD" 'pieu Foré tube battu à tube perdu
+                            CbPieuType.Text = CbPieuType.Items(8).ToString
+                    End Select
+                Case 7
+                    CbPieuType.Text = CbPieuType.Items(9).ToString
+                Case 8
+                    CbPieuType.Text = CbPieuType.Items(10).ToString 'Pieux à la tarière continue type Omega
+                Case 9
+                    Select Case .Abreviation
+                        Case "BPF"  'Barrette preforme rigide
+                            CbPieuType.Text = CbPieuType.Items(11).ToString
+                        Case "BPR"  'Barrette preforme rigide
+                            CbPieuType.Text = CbPieuType.Items(12).ToString
+                    End Select
+                Case 10
+                    CbPieuType.Text = CbPieuType.Items(13).ToString 'Pieux et parois moulée
+                Case 11
+                    CbPieuType.Text = CbPieuType.Items(14).ToString 'Pieux à refoulement type Starsol
+                Case 12
+                    CbPieuType.Text = CbPieuType.Items(15).ToString 'Pieux vérins
+                Case 13
+                    CbPieuType.Text = CbPieuType.Items(16).ToString 'Pieux battu en béton moulé avec tube
+                    ChkbVibrofoncage.Visible = Vrai
+                    BtnHlpVibrofoncage.Visible = Vrai
+                    If .Vibrofoncage = True Then
+                        ChkbVibrofoncage.Checked = True
+                    Else
+                        ChkbVibrofoncage.Checked = False
+                    End If
+                Case 14
+                    CbPieuType.Text = CbPieuType.Items(17).ToString 'Pieux battu acier fermé
+                    ChkbVibrofoncage.Visible = Vrai
+                    BtnHlpVibrofoncage.Visible = Vrai
+                    If .Vibrofoncage = True Then
+                        ChkbVibrofoncage.Checked = True
+                    Else
+                        ChkbVibrofoncage.Checked = False
+                    End If
+                Case 15
+                    CbPieuType.Text = CbPieuType.Items(18).ToString 'Pieu en caisson
+                Case 16
+                    CbPieuType.Text = CbPieuType.Items(19).ToString 'Pieu battu métal ouvert
+                    ChkbVibrofoncage.Visible = Vrai
+                    BtnHlpVibrofoncage.Visible = Vrai
+                    If .Vibrofoncage = True Then
+                        ChkbVibrofoncage.Checked = True
+                    Else
+                        ChkbVibrofoncage.Checked = False
+                    End If
+                Case 17
+                    CbPieuType.Text = CbPieuType.Items(20).ToString
+                    lblCategorieMicropieux.Visible = Vrai
+                    CbPieuCat1718.Visible = Vrai
+                    BtnHlpCatEquivMicropieu.Visible = Vrai
+                    ' CbPieuCat1718 has no entries for categories 17 and 18. Values 1 to 16 map to
+                    ' index value - 1. Category 19 maps to index 16 and category 20 to index 17.
+                    ' For example, CategorieAssimil = 19 selects item 16. Any other value of 17 or
+                    ' more falls back to item 0 and is only logged. A value below 1 would give a
+                    ' negative index and throw.
+                    If .CategorieAssimil < 17 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(.CategorieAssimil - 1).ToString
+                    ElseIf .CategorieAssimil = 19 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(16).ToString
+                    ElseIf .CategorieAssimil = 20 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(17).ToString
+                    Else
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(0).ToString
+                        Debug.Print(".CategorieAssimil n'est pas pris en compte pour Categorie==17: " & .CategorieAssimil.ToString)
+                    End If
+                    ChkbResistancePointe.Visible = Vrai
+                    BtnHlpResistancePointe.Visible = Vrai
+                    ' The checkbox is the inverse of the stored flag. Checked means tip resistance
+                    ' is counted, i.e. AucuneResistancedePointe is False.
+                    If .AucuneResistancedePointe = False Then
+                        ChkbResistancePointe.Checked = True
+                    Else
+                        ChkbResistancePointe.Checked = False
+                    End If
+                Case 18
+                    CbPieuType.Text = CbPieuType.Items(21).ToString 'Micropieu IGU et IRS
+                    lblCategorieMicropieux.Visible = true
+                    CbPieuCat1718.Visible = true
+                    BtnHlpCatEquivMicropieu.Visible = Vrai
+                    If .CategorieAssimil < 17 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(.CategorieAssimil - 1).ToString
+                    ElseIf .CategorieAssimil = 19 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(16).ToString
+                    ElseIf .CategorieAssimil = 20 Then
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(17).ToString
+                    Else
+                        CbPieuCat1718.Text = CbPieuCat1718.Items(0).ToString
+                        Debug.Print(".CategorieAssimil n'est pas pris en compte pour Categorie==18: " & .CategorieAssimil.ToString)
+                    End If
+                    ChkbResistancePointe.Visible = Vrai
+                    BtnHlpResistancePointe.Visible = Vrai
+                    If .AucuneResistancedePointe = False Then
+                        ChkbResistancePointe.Checked = Vrai
+                    Else
+                        ChkbResistancePointe.Checked = Not Vrai
+                    End If
+                Case 19
+                    Select Case .Abreviation 'cat 19
+                        Case "PIGU" 'Pieu Injecté Haute Pression IGU
+                            CbPieuType.Text = CbPieuType.Items(22).ToString
+                        Case "MIGU" 'Micropieu Injecté Haute Pression IGU
+                            CbPieuType.Text = CbPieuType.Items(23).ToString
+                    End Select
+                    ChkbResistancePointe.Visible = Vrai
+                    BtnHlpResistancePointe.Visible = Vrai
+                    If .AucuneResistancedePointe = False Then
+                        ChkbResistancePointe.Checked = Vrai
+                    Else
+                        ChkbResistancePointe.Checked = Not Vrai
+                    End If
+                Case 20
+                    Select Case .Abreviation
+                        Case "PIRS" 'Pieu Injecté Haute Pression IRS
+                            CbPieuType.Text = CbPieuType.Items(24).ToString
+                        Case "MIRS" 'Micropieu Injecté Haute Pression IRS
+                            CbPieuType.Text = CbPieuType.Items(25).ToString
+                    End Select
+                    ChkbResistancePointe.Visible = Vrai
+                    BtnHlpResistancePointe.Visible = Vrai
+                    If .AucuneResistancedePointe = False Then
+                        ChkbResistancePointe.Checked = Vrai
+                    Else
+                        ChkbResistancePointe.Checked = Not Vrai
+                    End If
+            End Select
+            'Choix Geometrie
+            Select Case .Categorie
+                'pieux circulaires ou non Travaillant
+                Case 1, 2, 5
+                    ' Dimensions are stored in metres and shown in whole centimetres. For example,
+                    ' Ø = 0.62 shows "62". A Geom value not listed leaves the geometry fields
+                    ' unchanged.
+                    Select Case .Geom
+                        Case 1
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                            TxtPieuDiam.Text = (.Ø * 100).ToString("#0")
+                        Case 2
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(1).ToString
+                            TxtPieuDiam.Text = (.W * 100).ToString("#0")
+                            TxtForageLongueur.Text = (.L * 100).ToString("#0")
+                        Case 3
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(2).ToString
+                            TxtPieuDiam.Text = (.W * 100).ToString("#0")
+                            TxtForageLongueur.Text = (.L * 100).ToString("#0")
+                    End Select
+                Case 3, 4, 6, 11, 17 To 20
+                    CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                    TxtPieuDiam.Text = (.Ø * 100).ToString("#0")
+                Case 7 'pieu à la tarière droit
+                    Select Case .Geom
+                        Case 1
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                        Case 2
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(1).ToString
+                    End Select
+                    TxtPieuDiam.Text = (.Bc * 100).ToString("#0")
+                    TxtForageLongueur.Text = (.Bf * 100).ToString("#0")
+                    txtDim3.Text = (.R * 100).ToString("#0")
+                    txtDim4.Text = (.Df * 100).ToString("#0")
+                Case 8 'Pieu à la tarière continue
+                    CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                    TxtPieuDiam.Text = (.Øoutil * 100).ToString("#0")
+                    TxtForageLongueur.Text = (.Øfut * 100).ToString("#0")
+                Case 9 'Pieu barette
+                    Select Case .Geom
+                        Case 1
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                            TxtPieuDiam.Text = (.Ø * 100).ToString("#0")
+                        Case 2
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(1).ToString
+                            TxtPieuDiam.Text = (.W * 100).ToString("#0")
+                            TxtForageLongueur.Text = (.L * 100).ToString("#0")
+                    End Select
+                Case 10
+                    CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                    TxtPieuDiam.Text = (.Ab * 100).ToString("#0")
+                    TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
+                    txtDim3.Text = (.Bmin * 100).ToString("#0")
+                Case 13, 12
+                    Select Case .Geom
+                        Case 1
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                            TxtPieuDiam.Text = (.Ø * 100).ToString("#0")
+                        Case 4
+                            CbPieuGeometrie.Text = CbPieuGeometrie.Items(1).ToString
+                            ' Ab is an area in m², so ×10000 gives cm². For example, 0.0314 m²
+                            ' shows "314".
+                            TxtPieuDiam.Text = (.Ab * 10000).ToString("#0") 'TxtPieuDiam in cm²
+                            TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
+                            txtDim3.Text = (.Bmin * 100).ToString("#0")
+                    End Select
+                Case 14, 15 'case pieu acier fermé
+                    CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                    TxtPieuDiam.Text = (.b * 100).ToString("#0")
+                    TxtForageLongueur.Text = (.h * 100).ToString("#0")
+                Case 16 'case pieu battu métallique ouvert
+                    CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
+                    TxtPieuDiam.Text = (.Ab * 10000).ToString("#0") 'TxtPieuDiam in cm²
+                    TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
+                    txtDim3.Text = (.Bmin * 100).ToString("#0")
+            End Select
+            'Affichage de l'effet de groupe
+            If .EffetGroupe = False Then 'Pas de calcul par effet de groupe
+                RbtnEffetGroupeSansObjet.Checked = True
+            Else 'Calcul par effet de groupe
+                RbtnEffetGroupeAvec.Checked = True
+                TxtEffetGroupemx.Text = .ef_Gr_mx.ToString("#0")
+                TxtEffetGroupenx.Text = .ef_Gr_nx.ToString("#0")
+                TxtEffetGroupedx.Text = .ef_Gr_dx.ToString("#0.00")
+                ' A my of 0.1 or less is read as a single row of piles. In that case the y fields
+                ' are not rewritten and keep whatever text they held.
+                If .ef_Gr_my > 0.1 Then
+                    ChkbEffetGroupe1ligne.Checked = False
+                    TxtEffetGroupemy.Text = .ef_Gr_my.ToString("#0")
+                    TxtEffetGroupeny.Text = .ef_Gr_ny.ToString("#0")
+                    TxtEffetGroupedy.Text = .ef_Gr_dy.ToString("#0.00")
+                Else
+                    ChkbEffetGroupe1ligne.Checked = True
+                End If
+            End If
+        End With
+    End Sub
+
+    Private Sub Affichage_onglet2()
+        ' Only models 4 and 5 are handled. Any other ModeleCalcul leaves tab 2 and the title as
+        ' they were.
+        Select Case Aff.ModeleCalcul
+            Case 4 'Portance pieu /Modele de terrain
+                ' Only the text after the last backslash is kept. For example, "dossier\pieu.txt"
+                ' shows "pieu.txt". A name with no backslash gives LastIndexOf = -1, so the whole
+                ' name is kept.
+                Me.Text = "Portance pieu - Modèle de terrain : [" & Aff.FileName.Substring(Aff.FileName.LastIndexOf("\") + 1) & " ]"
+
+                ' For ModeleCalcul 4 the list must hold at least one sounding. An empty list
+                ' throws ArgumentOutOfRangeException here.
+                With SondagePenetro(0) 'single sounding for ModeleCalcul=4
+                    ' If either the measurements or the lithology list is empty, both grids are
+                    ' reset to a single blank row.
+                    If (.MesurePenetro.Count = 0 OrElse .Lithologie.Count = 0) Then
+                        DgvCoucheModTerrain.Rows.Clear()
+                        DgvCoucheModTerrain.RowCount = 1
+                        DgvLithologieModTerrain.Rows.Clear()
+                        DgvLithologieModTerrain.RowCount = 1
+                    Else
+                        Affichage_Valeurs_Penetrometriques(DgvCoucheModTerrain, 1)
+                        Affichage_Valeurs_Lithologiques(DgvLithologieModTerrain, 1)
+                    End If
+                    'puits de forage dans modele de terrain
+                    If .NappeEau = True Then
+                        RbtnNappeEauReconnue.Checked = True
+                        TxtZeauModTerrain.Visible = True
+                        TxtZeauModTerrain.Text = .Zeau.ToString("#0.00")
+                        lblNappeEau_m.Visible = True
+                    Else
+                        RbtnNappeEauabsente.Checked = True
+                        TxtZeauModTerrain.Visible = False
+                        lblNappeEau_m.Visible = False
+                    End If
+                    If .Jupe = True Then
+                        ChkbPeneAvecJupeModTerrain.Checked = True
+                    Else
+                        ChkbPeneAvecJupeModTerrain.Checked = False
+                    End If
+                End With
+                If Pieux.Tassement = True Then
+                    ChkbTassementModTerrain.Checked = True
+                Else
+                    ChkbTassementModTerrain.Checked = False
+                End If
+            Case 5 'Portance pieu /Modele Pieu
+                Me.Text = "Portance pieu - Pieu Modèle: [" & Aff.FileName.Substring(Aff.FileName.LastIndexOf("\") + 1) & " ]"
+                'Zone Geotechnique Homogene
+                TxtZhomoLongueur.Text = Aff.SurfInvestGeotechLongueur.ToString("#0.00")
+                TxtZhomoLargeur.Text = Aff.SurfInvestGeotechLargeur.ToString("#0.00")
+                'Calcul avec Tassement
+                If Pieux.Tassement = True Then
+                    ChkbTassementModPieuModele.Checked = True
+                Else
+                    ChkbTassementModPieuModele.Checked = False
+                End If
+
+                ' The loop reuses n, and n is then forced to 1, so after a refresh the display
+                ' always opens on the first sounding whatever was selected before.
+                Dim n As Integer = CbSondages.SelectedIndex + 1 'sondage Numerote
+                With SondagePenetro
+                    If .Count > 0 Then
+                        LblSondagesNB.Text = .Count.ToString
+                        CbSondages.Items.Clear()
+                        ' The combo labels are numbered from 1 while the list is indexed from 0,
+                        ' hence Item(n - 1) below.
+                        For n = 1 To .Count
+                            CbSondages.Items.Add("Sondage n°" & n.ToString("#0"))
+                        Next
+                        n = 1
+                        CbSondages.Text = "Sondage n°" & n.ToString("#0")
+
+                        'remplissage de la base donnees dans le tableau
+                        Affichage_Valeurs_Penetrometriques(DgvCouches, n)
+                        Affichage_Valeurs_Lithologiques(DgvLithologie, n)
+                        'puits de forage dans modele de Pieu
+                        If .Item(n - 1).NappeEau = True Then
+                            RbtnNappeEauReconnuePM.Checked = True
+                            txtZeauModPieuModele.Visible = True
+                            txtZeauModPieuModele.Text = .Item(n - 1).Zeau.ToString("#0.00")
+                            lblNappeEau_mPM.Visible = True
+                        Else
+                            RbtnNappeEauabsentePM.Checked = True
+                            txtZeauModPieuModele.Visible = False
+                            lblNappeEau_mPM.Visible = False
+                        End If
+                        If .Item(n - 1).Jupe = True Then
+                            ChkbPeneAvecJupePieuModele.Checked = True
+                        Else
+                            ChkbPeneAvecJupePieuModele.Checked = False
+                        End If
+                    Else
+                        DgvCouches.Rows.Clear()
+                        DgvCouches.RowCount = 1
+                        DgvLithologie.Rows.Clear()
+                        DgvLithologie.RowCount = 1
+                    End If
+                End With
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Each handler acts only when its own button becomes checked. The unchecked event of the
+    ''' paired button does nothing, so the two handlers together switch the water level fields.
+    ''' </summary>
+    Private Sub RbtnNappeEauabsente_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RbtnNappeEauabsente.CheckedChanged
+        If RbtnNappeEauabsente.Checked = True Then
+            lblNappeEauAltimetrie.Visible = False
+            TxtZeauModTerrain.Visible = False
+            lblNappeEau_m.Visible = False
+        End If
+    End Sub
+
+    Private Sub RbtnNappeEauReconnue_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RbtnNappeEauReconnue.CheckedChanged
+        If RbtnNappeEauReconnue.Checked = True Then
+            lblNappeEauAltimetrie.Visible = True
+            lblNappeEau_m.Visible = True
+            TxtZeauModTerrain.Visible = True
+            ' Focus moves to the water level box so the level can be typed at once.
+            TxtZeauModTerrain.Focus()
+        End If
+    End Sub
+
+    Private Sub RbtnNappeEauabsentePM_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RbtnNappeEauabsentePM.CheckedChanged
+        If RbtnNappeEauabsentePM.Checked = True Then
+            lblNappeEauAltimetriePM.Visible = False
+            txtZeauModPieuModele.Visible = False
+            lblNappeEau_mPM.Visible = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This is the same pairing for the pile-model tab. Its controls are separate from the
+    ''' ground-model tab.
+    ''' </summary>
+    Private Sub RbtnNappeEauReconnuePM_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RbtnNappeEauReconnuePM.CheckedChanged
+        If RbtnNappeEauReconnuePM.Checked = True Then
+            lblNappeEauAltimetriePM.Visible = True
+            lblNappeEau_mPM.Visible = True
+            txtZeauModPieuModele.Visible = True
+            txtZeauModPieuModele.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This writes a text index file: a header line, then the base names of the pile, soundings and
+    ''' project XML files, in that order. Each name carries a timestamp from
+    ''' General.Mise_en_Forme_date. The same variables are used both for the index lines and for the
+    ''' XML file names, so the two always match.
+    ''' </summary>
+    Private Sub SerializeData()
+        Dim NameSerializedPieux As String = String.Empty
+        Dim NameSerializedSondagePenetro As String = String.Empty
+        Dim NameSerializedAffaire As String = String.Empty
+        Dim sw As StreamWriter = Nothing
+
+        Try
+            'if fileName exist, above messgbox has been validated
+            sw = File.CreateText(Aff.FileName)
+            sw.WriteLine("Pieux par la méthode Pressiométrique - Fichiers de sauvegarde de l'affaire")
+            'the name of the different object to serialize into .xml files 
+            'should be the same as the record of recordset object
+            NameSerializedPieux = "Fichier_Pieux_" & General.Mise_en_Forme_date(CStr(Date.Now))
+            sw.WriteLine(NameSerializedPieux)
+            NameSerializedSondagePenetro = "Fichier_SondagePenetro_" & General.Mise_en_Forme_date(CStr(Date.Now))
+            sw.WriteLine(NameSerializedSondagePenetro)
+            NameSerializedAffaire = "Fichier_Affaire_" & General.Mise_en_Forme_date(CStr(Date.Now))
+            sw.WriteLine(NameSerializedAffaire)
+            sw.Flush()
+        Catch ex As Exception
+            MessageBox.Show("Le fichier de sauvegarde ne peut être crée." & Environment.NewLine & _
+                            "SVP, verifiez que le nom du fichier est correct, et que vouz avez la permission de lire ou d'écrire dans le répertoire indiqué." & Environment.NewLine & Environment.NewLine & _
+                            "Erreur: " & ex.Message, "Sauvegarde des données", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Finally
+            If sw IsNot Nothing Then
+                sw.Close()
+            End If
+        End Try
+
+        ' The XML files go to Aff.msgData, not beside the index file. The load path repairs
+        ' msgData for this reason. These three writes run even when the index file above could not
+        ' be written.
+        SerializeSysKeys(Aff.msgData & "\" & NameSerializedPieux & ".xml", Pieux)
+        SerializeSysKeys(Aff.msgData & "\" & NameSerializedSondagePenetro & ".xml", SondagePenetro)
+        SerializeSysKeys(Aff.msgData & "\" & NameSerializedAffaire & ".xml", Aff)
+
+    End Sub
+
+    ''' <summary>
+    ''' Each file is caught separately, so a failure on one of the three XML files does not stop the
+    ''' other two from being written.
+    ''' </summary>
+    Private Sub SerializeSysKeys(ByVal Path As String, ByVal Objet As Object)
+        Try
+            SaveXmlData(Path, Objet)
+
+        Catch ex As Exception
+            MessageBox.Show("Problème de sérialisation!" & Environment.NewLine & _
+                                    "Erreur: " & ex.Message, "Sauvegarde des données", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The serializer is built from the runtime type, so the soundings list is serialized as a list
+    ''' root element, not as a single sounding.
+    ''' </summary>
+    Private Sub SaveXmlData(ByVal Path As String, ByVal Objet As Object)
+        Dim objType As Type = Objet.GetType()
+        Dim serializer As XmlSerializer = New XmlSerializer(objType)
+        Dim fi As System.IO.FileInfo = New FileInfo(Path)
+
+        ' The target folder is created if missing. This covers a data folder that was switched to
+        ' the default path on load.
+        If Not fi.Directory.Exists Then
+            System.IO.Directory.CreateDirectory(fi.DirectoryName)
+        End If
+        ' FileMode.Create truncates an existing XML file of the same name.
+        Using writer As FileStream = New FileStream(Path, FileMode.Create, FileAccess.Write)
+            serializer.Serialize(writer, Objet)
+            writer.Close()
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmPieu_Terrain_Pressio
+    Inherits System.Windows.Forms.Form
+
+End Class
