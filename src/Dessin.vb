@@ -388,9 +388,9 @@ Module Dessin
                 size = g.MeasureString(Libelle, Fonte)
                 ' The label is centred in the water column, just above the level line.
                 g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Pas * .Zeau - size.Height)
-                g.DrawLine(Stylo, Origine_X + Largeur_Prof, Origine_Y + Pas * .Zeau, Origine_X + 2 * Largeur_Prof, Origine_Y + Pas * .Zeau)
-                g.DrawLine(Stylo, Origine_X + Largeur_Prof + Hauteur_Prof, Origine_Y + Pas * .Zeau + Hauteur_Prof, Origine_X + 2 * Largeur_Prof - Hauteur_Prof, Origine_Y + Pas * .Zeau + Hauteur_Prof)
-                g.DrawLine(Stylo, Origine_X + Largeur_Prof + 2 * Hauteur_Prof, Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof, Origine_X + 2 * Largeur_Prof - 2 * Hauteur_Prof, Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof)
+                g.DrawLine(Stylo, Origine_X + Largeur_Prof, CSng(Origine_Y + Pas * .Zeau), Origine_X + 2 * Largeur_Prof, CSng(Origine_Y + Pas * .Zeau))
+                g.DrawLine(Stylo, Origine_X + Largeur_Prof + Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + Hauteur_Prof), Origine_X + 2 * Largeur_Prof - Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + Hauteur_Prof))
+                g.DrawLine(Stylo, Origine_X + Largeur_Prof + 2 * Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof), Origine_X + 2 * Largeur_Prof - 2 * Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof))
 
             End If
 
@@ -459,7 +459,7 @@ Module Dessin
 
                     ' Becomes the top used for the next layer's strip and label.
                     Cumule = .Zbase
-                    g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof, Origine_Y + Pas * .Ztoit, Origine_X + 2 * Largeur_Prof + Largeur_Litho, Origine_Y + Pas * .Ztoit)
+                    g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof, CSng(Origine_Y + Pas * .Ztoit), Origine_X + 2 * Largeur_Prof + Largeur_Litho, CSng(Origine_Y + Pas * .Ztoit))
 
                 End With
             Next
@@ -492,7 +492,7 @@ Module Dessin
         size = g.MeasureString(Libelle, Fonte)
         g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
         ' The value axis runs from depth 0 to the base of the last layer.
-        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase)
+        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
             Case 1
@@ -503,9 +503,9 @@ Module Dessin
                     For i = 0 To .Count - 2
                         ' Points are joined in list order, so the measurements are taken as sorted
                         ' by Z.
-                        g.DrawLine(Stylo, Espace_Val + Pas_Em * .Item(i).Em, Origine_Y + Pas * .Item(i).Z, Espace_Val + Pas_Em * .Item(i + 1).Em, Origine_Y + Pas * .Item(i + 1).Z)
+                        g.DrawLine(Stylo, CSng(Espace_Val + Pas_Em * .Item(i).Em), CSng(Origine_Y + Pas * .Item(i).Z), CSng(Espace_Val + Pas_Em * .Item(i + 1).Em), CSng(Origine_Y + Pas * .Item(i + 1).Z))
                         ' Dessiner ronds
-                        g.DrawEllipse(Stylo, Espace_Val + Pas_Em * .Item(i).Em - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                        g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Em * .Item(i).Em - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                         Libelle = .Item(i).Em.ToString("#,##0.00")
                         size = g.MeasureString(Libelle, Fonte)
@@ -520,7 +520,7 @@ Module Dessin
                         End If
                     Next i
                     ' Dessin du dernier point
-                    g.DrawEllipse(Stylo, Espace_Val + Pas_Em * .Item(i).Em - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                    g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Em * .Item(i).Em - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                     Libelle = .Item(i).Em.ToString("#,##0.00")
                     size = g.MeasureString(Libelle, Fonte)
@@ -551,7 +551,7 @@ Module Dessin
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
         g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
-        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase)
+        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
             Case 1
@@ -559,9 +559,9 @@ Module Dessin
             Case 2
                 With SondageModele.MesurePressio
                     For i = 0 To .Count - 2
-                        g.DrawLine(Stylo, Espace_Val + Pas_Pf * .Item(i).Pf, Origine_Y + Pas * .Item(i).Z, Espace_Val + Pas_Pf * .Item(i + 1).Pf, Origine_Y + Pas * .Item(i + 1).Z)
+                        g.DrawLine(Stylo, CSng(Espace_Val + Pas_Pf * .Item(i).Pf), CSng(Origine_Y + Pas * .Item(i).Z), CSng(Espace_Val + Pas_Pf * .Item(i + 1).Pf), CSng(Origine_Y + Pas * .Item(i + 1).Z))
                         ' Dessiner ronds
-                        g.DrawEllipse(Stylo, Espace_Val + Pas_Pf * .Item(i).Pf - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                        g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Pf * .Item(i).Pf - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                         Libelle = .Item(i).Pf.ToString("#,##0.00")
                         size = g.MeasureString(Libelle, Fonte)
@@ -573,7 +573,7 @@ Module Dessin
                         End If
                     Next i
                     ' Dessin du dernier point
-                    g.DrawEllipse(Stylo, Espace_Val + Pas_Pf * .Item(i).Pf - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                    g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Pf * .Item(i).Pf - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                     Libelle = .Item(i).Pf.ToString("#,##0.00")
                     size = g.MeasureString(Libelle, Fonte)
@@ -604,7 +604,7 @@ Module Dessin
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
         g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
-        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase)
+        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
             Case 1
@@ -613,13 +613,13 @@ Module Dessin
                         ' Model 1 draws a step curve: a vertical stroke at each layer's Pl from
                         ' top to base, joined to the next layer's top. The point and label mark
                         ' the layer top.
-                        g.DrawLine(StyloRouge, Espace_Val + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Ztoit, Espace_Val + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Zbase)
+                        g.DrawLine(StyloRouge, CSng(Espace_Val + Pas_Pl * .Item(i).Pl), CSng(Origine_Y + Pas * .Item(i).Ztoit), CSng(Espace_Val + Pas_Pl * .Item(i).Pl), CSng(Origine_Y + Pas * .Item(i).Zbase))
                         ' The last layer has no next layer to join.
                         If i <> .Count - 1 Then
-                            g.DrawLine(StyloRouge, Espace_Val + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Zbase, Espace_Val + Pas_Pl * .Item(i + 1).Pl, Origine_Y + Pas * .Item(i + 1).Ztoit)
+                            g.DrawLine(StyloRouge, CSng(Espace_Val + Pas_Pl * .Item(i).Pl), CSng(Origine_Y + Pas * .Item(i).Zbase), CSng(Espace_Val + Pas_Pl * .Item(i + 1).Pl), CSng(Origine_Y + Pas * .Item(i + 1).Ztoit))
                         End If
 
-                        g.DrawEllipse(Stylo, Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2, Origine_Y + Pas * .Item(i).Ztoit - Rayon / 2, Rayon, Rayon)
+                        g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Ztoit - Rayon / 2), Rayon, Rayon)
 
                         Libelle = .Item(i).Pl.ToString("#,##0.00")
                         size = g.MeasureString(Libelle, Fonte)
@@ -635,9 +635,9 @@ Module Dessin
             Case 2
                 With SondageModele.MesurePressio
                     For i = 0 To .Count - 2
-                        g.DrawLine(Stylo, Espace_Val + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Z, Espace_Val + Pas_Pl * .Item(i + 1).Pl, Origine_Y + Pas * .Item(i + 1).Z)
+                        g.DrawLine(Stylo, CSng(Espace_Val + Pas_Pl * .Item(i).Pl), CSng(Origine_Y + Pas * .Item(i).Z), CSng(Espace_Val + Pas_Pl * .Item(i + 1).Pl), CSng(Origine_Y + Pas * .Item(i + 1).Z))
                         ' Dessiner ronds
-                        g.DrawEllipse(Stylo, Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                        g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                         Libelle = .Item(i).Pl.ToString("#,##0.00")
                         size = g.MeasureString(Libelle, Fonte)
@@ -650,7 +650,7 @@ Module Dessin
 
                     Next i
                     ' Dessin du dernier point
-                    g.DrawEllipse(Stylo, Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                    g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Pl * .Item(i).Pl - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                     Libelle = .Item(i).Pl.ToString("#,##0.00")
                     size = g.MeasureString(Libelle, Fonte)
@@ -681,7 +681,7 @@ Module Dessin
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
         g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
-        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase)
+        g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
             Case 1
@@ -689,9 +689,9 @@ Module Dessin
             Case 2
                 With SondageModele.MesurePressio
                     For i = 0 To .Count - 2
-                        g.DrawLine(Stylo, Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl), Origine_Y + Pas * .Item(i).Z, Espace_Val + Pas_Rap * (.Item(i + 1).Em / .Item(i + 1).Pl), Origine_Y + Pas * .Item(i + 1).Z)
+                        g.DrawLine(Stylo, CSng(Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl)), CSng(Origine_Y + Pas * .Item(i).Z), CSng(Espace_Val + Pas_Rap * (.Item(i + 1).Em / .Item(i + 1).Pl)), CSng(Origine_Y + Pas * .Item(i + 1).Z))
                         ' Dessiner ronds
-                        g.DrawEllipse(Stylo, Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                        g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                         ' The ratio is computed per point as Em / Pl, the same quantity that
                         ' rapexe_max scales.
@@ -706,7 +706,7 @@ Module Dessin
 
                     Next i
                     ' Dessin du dernier point
-                    g.DrawEllipse(Stylo, Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - Rayon / 2, Origine_Y + Pas * .Item(i).Z - Rayon / 2, Rayon, Rayon)
+                    g.DrawEllipse(Stylo, CSng(Espace_Val + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - Rayon / 2), CSng(Origine_Y + Pas * .Item(i).Z - Rayon / 2), Rayon, Rayon)
 
                     Libelle = (.Item(i).Em / .Item(i).Pl).ToString("#,##0.00")
                     size = g.MeasureString(Libelle, Fonte)
@@ -727,19 +727,19 @@ Module Dessin
 
             ' Cadres des colonnes
             ' Profondeur
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, Largeur_Prof, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, Largeur_Prof, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Eau
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Lithologie
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Em
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Pf
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Pl
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val, CSng(Pas * .Item(.Count - 1).Zbase))
             ' Cadre final
-            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 4 * Largeur_Colonne_val, Pas * .Item(.Count - 1).Zbase)
+            g.DrawRectangle(Stylo, Origine_X, Origine_Y, 2 * Largeur_Prof + Largeur_Litho + 4 * Largeur_Colonne_val, CSng(Pas * .Item(.Count - 1).Zbase))
 
         End With
 

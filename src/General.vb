@@ -431,16 +431,16 @@ Module General
         End If
     End Sub
     ''' <summary>
-    ''' Splits a path at its last backslash. Racine gets the part before it, and NomFichier gets the
-    ''' rest including the backslash: "dir\sub\f.txt" gives Racine "dir\sub" and NomFichier
-    ''' "\f.txt". With no backslash, LastIndexOf returns -1, Substring throws and Verif is set
-    ''' False. Verif is never set True.
+    ''' Splits a path at its last backslash or slash (Mono's file dialogs return "/"). Racine gets
+    ''' the part before it, and NomFichier gets the rest including the separator: "dir\sub\f.txt"
+    ''' gives Racine "dir\sub" and NomFichier "\f.txt". With no separator, LastIndexOfAny returns -1,
+    ''' Substring throws and Verif is set False. Verif is never set True.
     ''' </summary>
     Public Sub Lecture_chaine_Racine(ByRef toto As String, ByRef Racine As String, ByRef NomFichier As String, ByRef Verif As Boolean)
         Try
             toto.Trim(" "c, ","c, ";"c, "_"c, ":"c)
-            Racine = toto.Substring(0, toto.LastIndexOf("\"))
-            NomFichier = toto.Substring(toto.LastIndexOf("\"), toto.Length - toto.LastIndexOf("\"))
+            Racine = toto.Substring(0, toto.LastIndexOfAny("\/".ToCharArray))
+            NomFichier = toto.Substring(toto.LastIndexOfAny("\/".ToCharArray))
         Catch ex As Exception
             MessageBox.Show("Erreur lors de la lecture de la chaine " & toto.ToString() & _
                            Environment.NewLine & ex.Message & ex.StackTrace, "Module Lecture_Chaine", MessageBoxButtons.OK, _

@@ -1,0 +1,17 @@
+''' <summary>
+''' Fenêtre principale. Chaque entrée masque le menu et ouvre sa fenêtre, qui montre le menu à
+''' nouveau en se fermant.
+''' </summary>
+Public Class frmMenu
+
+    Private Sub MnuConfiguration_Click(sender As Object, e As EventArgs) Handles MnuConfiguration.Click
+        Me.Visible = False
+        Dim FrmConfiguration As New frmConfig
+        FrmConfiguration.Show()
+    End Sub
+
+    Private Sub MnuQuitter_Click(sender As Object, e As EventArgs) Handles MnuQuitter.Click
+        Me.Close()
+    End Sub
+
+End Class

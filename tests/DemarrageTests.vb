@@ -1,0 +1,58 @@
+Imports Jalreza
+
+Public Class DemarrageTests
+    Inherits Commun
+
+    <Fact>
+    Public Sub Demarrage_sans_fichier_ini_prend_les_valeurs_par_defaut_et_cree_les_repertoires()
+        Assert.Equal("Bureau_Etudes", Aff.Redacteur)
+        Assert.True(Directory.Exists(Aff.msgData))
+        Assert.True(Directory.Exists(Aff.msgResult))
+        Assert.Equal(1.5, Double.Parse("1.5"))
+    End Sub
+
+    <Fact>
+    Public Sub Demarrage_relit_la_configuration_sauvegardee()
+        Aff.Chantier = "pont"
+        Aff.Editeur = 2
+        Aff.i_data = 2
+        Aff.msgData = Path.Combine(Repertoire, "Perso")
+        Dim Verif As Boolean = True
+        Ecriture_fichier_Cfg_Ini(Directory.GetCurrentDirectory() & "\cfg_CalculetteJalreZa.ini", Verif)
+        Assert.True(Verif)
+
+        Aff = New clsAffaire
+        Demarrage.Initialisation()
+        Assert.Equal("pont", Aff.Chantier)
+        Assert.Equal(2, Aff.Editeur)
+        Assert.Equal(2, Aff.i_data)
+        Assert.True(Directory.Exists(Path.Combine(Repertoire, "Perso")))
+    End Sub
+
+    <Fact>
+    Public Sub Lecture_chaine_Racine_coupe_au_dernier_separateur()
+        For Each Chemin In {"C:\dir\sub\projet.txt", "/home/u/sub/projet.txt"}
+            Dim Racine As String = String.Empty, Nom As String = String.Empty, Verif As Boolean = True
+            Lecture_chaine_Racine(Chemin, Racine, Nom, Verif)
+            Assert.True(Verif)
+            Assert.Equal(Chemin.Substring(0, Chemin.Length - 11), Racine)
+            Assert.Equal(Chemin.Substring(Chemin.Length - 11), Nom)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Le_menu_ouvre_la_configuration_et_la_retrouve_a_sa_fermeture()
+        Dim Verif As Boolean = True
+        Ecriture_fichier_Cfg_Ini(Directory.GetCurrentDirectory() & "\cfg_CalculetteJalreZa.ini", Verif)
+        Dim Menu = Jalreza.My.MyProject.Forms.frmMenu
+        Menu.Show()
+        Menu.MnuConfiguration.PerformClick()
+        Assert.False(Menu.Visible)
+        Dim Config = Application.OpenForms.OfType(Of frmConfig)().Single()
+        Assert.Equal("Bureau_Etudes".ToLower, Config.TxtRedacteur.Text)
+        Config.Close()
+        Assert.True(Menu.Visible)
+        Menu.Close()
+    End Sub
+
+End Class
