@@ -4,6 +4,22 @@
 ''' </summary>
 Public Class frmMenu
 
+    ' Pressiomètre : le modèle de terrain (1, les boutons radio de la fenêtre passent au 2) ou le
+    ' pieu modèle (3).
+    Private Sub MnuPressioModeleTerrain_Click(sender As Object, e As EventArgs) Handles MnuPressioModeleTerrain.Click
+        Aff.ModeleCalcul = 1
+        Me.Visible = False
+        Dim FrmPressio As New frmPieu_Terrain_Pressio
+        FrmPressio.Show()
+    End Sub
+
+    Private Sub MnuPressioPieuModele_Click(sender As Object, e As EventArgs) Handles MnuPressioPieuModele.Click
+        Aff.ModeleCalcul = 3
+        Me.Visible = False
+        Dim FrmPressio As New frmPieu_Terrain_Pressio
+        FrmPressio.Show()
+    End Sub
+
     Private Sub MnuConfiguration_Click(sender As Object, e As EventArgs) Handles MnuConfiguration.Click
         Me.Visible = False
         Dim FrmConfiguration As New frmConfig

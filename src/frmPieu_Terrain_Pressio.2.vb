@@ -39,6 +39,24 @@ Partial Public Class frmPieu_Terrain_Pressio
     Private Sub TxtEffetGroupeny_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtEffetGroupeny.KeyPress
         Call Gestion_Keypress(e, Me.TxtEffetGroupeny, True, True)
     End Sub
+    Private Sub TxtCoteTerrainNaturel_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCoteTerrainNaturel.KeyPress
+        Call Gestion_Keypress(e, Me.TxtCoteTerrainNaturel, True, False)
+    End Sub
+    Private Sub txtCoteTete_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCoteTete.KeyPress
+        Call Gestion_Keypress(e, Me.txtCoteTete, True, False)
+    End Sub
+    Private Sub txtCotePointe_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCotePointe.KeyPress
+        Call Gestion_Keypress(e, Me.txtCotePointe, True, False)
+    End Sub
+    Private Sub TxtPieuDiam_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtPieuDiam.KeyPress
+        Call Gestion_Keypress(e, Me.TxtPieuDiam, True, False)
+    End Sub
+    Private Sub TxtForageLongueur_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtForageLongueur.KeyPress
+        Call Gestion_Keypress(e, Me.TxtForageLongueur, True, False)
+    End Sub
+    Private Sub txtDim3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDim3.KeyPress
+        Call Gestion_Keypress(e, Me.txtDim3, True, False)
+    End Sub
     '!-------------------------------------------------
     '! Routine de gestion de l'aide du document Word
     '!-------------------------------------------------

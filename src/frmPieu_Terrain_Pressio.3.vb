@@ -304,7 +304,7 @@ Suite:
                     End With
                     DgvCouches.Item(0, 0).Selected = True
                 Else
-
+                    Affichage_onglet2()
                 End If
             Case Is < SondagesPressio.Count
 

@@ -230,8 +230,8 @@ Partial Public Class frmPieu_Terrain_Pressio
             ' Type et Caractéristique du pieu
             Select Case .Categorie
                 ' Categorie 1 to 20 maps to fixed CbPieuType item indices, so the combo must hold
-                ' at least 26 items. Categories 3 and 4 both show item 2. Where the case branches
-                ' on Abreviation, an unlisted abbreviation leaves the combo text unchanged.
+                ' at least 26 items. Where the case branches on Abreviation, an unlisted
+                ' abbreviation leaves the combo text unchanged.
                 Case Is = 1 ' Pieu foré tubé. Tubage récupéré
                     CbPieuType.Text = CbPieuType.Items(0).ToString
                     ChkbAbatGrandeLongueur.Visible = True
@@ -245,7 +245,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                 Case Is = 3 ' Pieu battu préfabriqué en béton
                     CbPieuType.Text = CbPieuType.Items(2).ToString
                 Case Is = 4 ' Pieu vissé moulé en béton
-                    CbPieuType.Text = CbPieuType.Items(2).ToString
+                    CbPieuType.Text = CbPieuType.Items(3).ToString
                 Case Is = 5 ' Pieu foré simple tube ou foré tube récupéré
                     Select Case .Abreviation
                         Case Is = "FSR"
@@ -417,7 +417,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                     End Select
                 Case Is = 10 'Pieu métallique tubé ou non
                     CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
-                    TxtPieuDiam.Text = (.Ab * 100).ToString("#0")
+                    TxtPieuDiam.Text = (.Ab * 10000).ToString("#0")
                     TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
                     txtDim3.Text = (.Bmin * 100).ToString("#0")
                 Case Is = 12, 13 'Tarières
@@ -427,8 +427,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                             TxtPieuDiam.Text = (.Ø * 100).ToString("#0")
                         Case Is = 4
                             CbPieuGeometrie.Text = CbPieuGeometrie.Items(1).ToString
-                            ' Here Ab is multiplied by 10000 rather than 100, for example Ab =
-                            ' 0.0314 shows as 314.
+                            ' Ab is shown in cm², for example Ab = 0.0314 shows as 314.
                             TxtPieuDiam.Text = (.Ab * 10000).ToString("#0")
                             TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
                             txtDim3.Text = (.Bmin * 100).ToString("#0")
@@ -590,6 +589,171 @@ Partial Public Class frmPieu_Terrain_Pressio
                 End If
 
         End Select
+    End Sub
+
+    ' Catégorie et abréviation de chaque choix de CbPieuType (ordre de la note de calcul), classe
+    ' de chaque catégorie (NF P94-262, tableau A.1).
+    Private ReadOnly CategoriesPieu() As Integer = {1, 2, 3, 4, 5, 5, 5, 6, 6, 7, 8, 9, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 19, 20, 20}
+    Private ReadOnly AbreviationsPieu() As String = {"FS", "FB", "FTP", "FTR", "FSR", "FBR", "PU", "FTC", "FTCD", "VM", "VT", "BPF", "BPR", "BE", "BM", "BAF", "BAO", "HB", "HBi", "PP", "M1", "M2", "PIGU", "MIGU", "PIRS", "MIRS"}
+    Private ReadOnly ClassesPieu() As Integer = {0, 1, 1, 1, 1, 1, 2, 3, 3, 4, 4, 4, 4, 5, 6, 6, 7, 8, 8, 8, 8}
+
+    ''' <summary>
+    ''' Lecture des deux onglets (l'inverse de Affichage_onglet1 et Affichage_onglet2) dans Pieux,
+    ''' SondageModele ou SondagesPressio et Aff. Une zone vide ou non numérique est signalée par EP1,
+    ''' une valeur refusée par les classes par un message ; Verif passe alors à False.
+    ''' </summary>
+    Private Sub Lecture_Donnees(ByRef Verif As Boolean)
+        Dim Saisie As Boolean = True
+        Dim Valeur = Function(Txt As TextBox) As Double
+                         If gestionderreur(Txt, EP1) Then Return CDbl(Txt.Text)
+                         Saisie = False
+                         Return 0
+                     End Function
+        Try
+            '-- Onglet 1 : le pieu
+            Dim Listes As New List(Of ComboBox) From {CbPieuType, CbPieuGeometrie}
+            If CbPieuType.SelectedIndex = 20 Or CbPieuType.SelectedIndex = 21 Then Listes.Add(CbPieuCat1718)
+            For Each Cb In Listes
+                If Cb.SelectedIndex < 0 Then EP1.SetError(Cb, "le champ n'a pas été renseigné!!") : Saisie = False Else EP1.SetError(Cb, "")
+            Next
+            If Not Saisie Then Verif = False : Exit Sub
+
+            With Pieux
+                .Nom = TxtPieuNom.Text
+                .CotesNGF = RbtnCoteNGF.Checked
+                If .CotesNGF Then .CoteTN = Valeur(TxtCoteTerrainNaturel) Else .CoteTN = 0
+                .CoteTete = Valeur(txtCoteTete)
+                .CotePointe = Valeur(txtCotePointe)
+                .Categorie = CategoriesPieu(CbPieuType.SelectedIndex)
+                .Abreviation = AbreviationsPieu(CbPieuType.SelectedIndex)
+                .Classe = ClassesPieu(.Categorie)
+                ' Dimensions lues comme Affichage_onglet1 les montre : cm à l'écran (Ab en cm²), m dans le modèle
+                .Geom = 1
+                Select Case .Categorie
+                    Case 1, 2, 5, 9
+                        .Geom = CbPieuGeometrie.SelectedIndex + 1
+                        If .Geom = 1 Then .Ø = Valeur(TxtPieuDiam) / 100 Else .W = Valeur(TxtPieuDiam) / 100 : .L = Valeur(TxtForageLongueur) / 100
+                    Case 3, 4, 6, 11, 17 To 20
+                        .Ø = Valeur(TxtPieuDiam) / 100
+                    Case 7
+                        .Geom = CbPieuGeometrie.SelectedIndex + 1
+                        .Bc = Valeur(TxtPieuDiam) / 100
+                        .Bf = Valeur(TxtForageLongueur) / 100
+                        .R = Valeur(txtDim3) / 100
+                        .Df = Valeur(txtDim4) / 100
+                    Case 8
+                        .Øoutil = Valeur(TxtPieuDiam) / 100
+                        .Øfut = Valeur(TxtForageLongueur) / 100
+                    Case 10, 12, 13, 16
+                        If (.Categorie = 12 Or .Categorie = 13) And CbPieuGeometrie.SelectedIndex = 0 Then
+                            .Ø = Valeur(TxtPieuDiam) / 100
+                        Else
+                            If .Categorie = 12 Or .Categorie = 13 Then .Geom = 4
+                            .Ab = Valeur(TxtPieuDiam) / 10000
+                            .Ps = Valeur(TxtForageLongueur) / 100
+                            .Bmin = Valeur(txtDim3) / 100
+                        End If
+                    Case 14, 15
+                        .b = Valeur(TxtPieuDiam) / 100
+                        .h = Valeur(TxtForageLongueur) / 100
+                End Select
+                .AbattementGrandeLongueur = ChkbAbatGrandeLongueur.Checked
+                .Vibrofoncage = ChkbVibrofoncage.Checked
+                .AucuneResistancedePointe = .Categorie >= 17 AndAlso Not ChkbResistancePointe.Checked
+                .CategorieAssimil = If(CbPieuCat1718.SelectedIndex < 16, CbPieuCat1718.SelectedIndex + 1, CbPieuCat1718.SelectedIndex + 3)
+                .EffetGroupe = RbtnEffetGroupeAvec.Checked
+                If .EffetGroupe Then
+                    .ef_Gr_mx = Valeur(TxtEffetGroupemx)
+                    .ef_Gr_nx = Valeur(TxtEffetGroupenx)
+                    .ef_Gr_dx = Valeur(TxtEffetGroupeDx)
+                    ' Une seule ligne de pieux : ef_Gr_my = 0
+                    If ChkbEffetGroupe1ligne.Checked Then
+                        .ef_Gr_my = 0
+                    Else
+                        .ef_Gr_my = Valeur(TxtEffetGroupemy)
+                        .ef_Gr_ny = Valeur(TxtEffetGroupeny)
+                        .ef_Gr_dy = Valeur(TxtEffetGroupedy)
+                    End If
+                End If
+                .Geometrie()
+            End With
+
+            '-- Onglet 2 : le sol suivant le modèle de calcul
+            Select Case Aff.ModeleCalcul
+                Case 1, 2
+                    If Aff.ModeleCalcul = 2 Then
+                        SondageModele.MesurePressio.Clear()
+                        Lecture_ValeurPressiometriqueModTerrain(Verif)
+                    End If
+                    Lecture_LithologieModTerrain(Verif)
+                    SondageModele.Plmoyen = Aff.ModeleCalcul = 1 AndAlso ChkbPlmoyen.Checked
+                    SondageModele.NappeEau = RbtnNappeEauReconnue.Checked
+                    ' Sans nappe, Zeau = 1001 comme dans les fichiers de profil
+                    If SondageModele.NappeEau Then SondageModele.Zeau = Valeur(TxtZeauModTerrain) Else SondageModele.Zeau = 1001
+                    Pieux.Tassement = ChkbTassementModTerrain.Checked
+                Case 3
+                    Dim i2 As Integer = CbSondages.SelectedIndex + 1
+                    Lecture_ValeurPressiometriquePieuModele(i2, Verif)
+                    Lecture_LithologiePieuModele(i2, Verif)
+                    If Not Verif Then Exit Sub
+                    With SondagesPressio(i2 - 1)
+                        .NappeEau = RbtnNappeEauReconnuePM.Checked
+                        If .NappeEau Then .Zeau = Valeur(txtZeauModPieuModele) Else .Zeau = 1001
+                    End With
+                    Aff.SurfInvestGeotechLongueur = Valeur(TxtZhomoLongueur)
+                    Aff.SurfInvestGeotechLargeur = Valeur(TxtZhomoLargeur)
+                    Pieux.Tassement = ChkbTassementModPieuModele.Checked
+            End Select
+            If Not (Verif And Saisie) Then Verif = False : Exit Sub
+
+            ' Epaisseur des couches et hauteur des sondages, lues par le calcul
+            If Aff.ModeleCalcul = 3 Then
+                For Each Sondage In SondagesPressio
+                    Sondage.Caracteristique_Sondage()
+                Next
+            Else
+                SondageModele.Caracteristique_Sondage()
+            End If
+            Aff.msg_Avertiss.Clear()
+        Catch ex As Exception
+            MessageBox.Show("Erreur lors de la lecture des données :" & Environment.NewLine & ex.Message, "Module Lecture_Donnees", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Verif = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Contrôle de cohérence des données lues par Lecture_Donnees. Le premier défaut trouvé est
+    ''' affiché et Verif passe à False. Verif_Encastrement_Pressio donne aussi au pieu la hauteur
+    ''' d'encastrement et la couche d'ancrage que le calcul lit.
+    ''' </summary>
+    Private Sub Coherence_donnees(ByRef Verif As Boolean)
+        Dim msg As String = String.Empty
+        Dim Sondages As New List(Of clsSondagePressio)
+        If Aff.ModeleCalcul = 3 Then Sondages.AddRange(SondagesPressio) Else Sondages.Add(SondageModele)
+
+        With Pieux
+            If Sondages.Count = 0 Then
+                msg = "Aucun sondage n'a été renseigné."
+            ElseIf .LongPieu <= 0 Or .D <= 0 Then
+                msg = "La pointe du pieu doit se trouver sous sa tête et sous le terrain naturel."
+            ElseIf .EffetGroupe AndAlso (.ef_Gr_mx < 1 Or .ef_Gr_nx < 1 Or (Not ChkbEffetGroupe1ligne.Checked And (.ef_Gr_my < 1 Or .ef_Gr_ny < 1))) Then
+                msg = "Effet de groupe : les nombres de lignes et de pieux par ligne doivent être au moins égaux à 1."
+            Else
+                For k As Integer = 1 To Sondages.Count
+                    If Aff.ModeleCalcul > 1 AndAlso Not Sondages(k - 1).MesurePressio.Exists(Function(m) m.Z > Pieux.D) Then
+                        msg = "Sondage n°" & k.ToString & " : aucune mesure pressiométrique sous la pointe du pieu."
+                    ElseIf Not .Verif_Encastrement_Pressio(Sondages(k - 1)) Then
+                        msg = "Sondage n°" & k.ToString & " : l'encastrement du pieu dans la couche porteuse est inférieur à 0.50 m."
+                    End If
+                    If msg <> String.Empty Then Exit For
+                Next
+            End If
+        End With
+
+        If msg <> String.Empty Then
+            MessageBox.Show(msg, "Module Coherence_donnees", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Verif = False
+        End If
     End Sub
 
     ''' <summary>

@@ -510,7 +510,77 @@ Partial Public Class frmPieu_Terrain_Pressio
             End With
         End If
     End Sub
-    Private Sub frmPieu_Terrain_Pressio_FormClosing(sender As Object, e As FormClosingEventArgs)
+#Region "Choix du pieu"
+    ''' <summary>
+    ''' Montre les choix spécifiques que Affichage_onglet1 montre pour la catégorie choisie.
+    ''' </summary>
+    Private Sub CbPieuType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CbPieuType.SelectedIndexChanged
+        Dim i As Integer = CbPieuType.SelectedIndex
+        ChkbAbatGrandeLongueur.Visible = (i = 0 Or i = 1 Or i = 4 Or i = 5)
+        BtnHlpAbbat50.Visible = ChkbAbatGrandeLongueur.Visible
+        ChkbVibrofoncage.Visible = (i = 16 Or i = 17 Or i = 19)
+        BtnHlpVibrofoncage.Visible = ChkbVibrofoncage.Visible
+        lblCategorieMicropieux.Visible = (i = 20 Or i = 21)
+        CbPieuCat1718.Visible = lblCategorieMicropieux.Visible
+        BtnHlpCatEquivMicropieu.Visible = lblCategorieMicropieux.Visible
+        ChkbResistancePointe.Visible = (i >= 20)
+        BtnHlpResistancePointe.Visible = ChkbResistancePointe.Visible
+        CbPieuGeometrie_SelectedIndexChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Montre les zones de dimensions que Lecture_Donnees lit pour la catégorie et la géométrie.
+    ''' </summary>
+    Private Sub CbPieuGeometrie_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CbPieuGeometrie.SelectedIndexChanged
+        Dim bln As Boolean = False
+        If CbPieuType.SelectedIndex >= 0 Then
+            Select Case CategoriesPieu(CbPieuType.SelectedIndex)
+                Case 1, 2, 5, 9, 12, 13 : bln = CbPieuGeometrie.SelectedIndex > 0
+                Case 7, 8, 10, 14, 15, 16 : bln = True
+            End Select
+        End If
+        LblPieuLongueurSection.Visible = bln
+        TxtForageLongueur.Visible = bln
+        lblForageLongueur.Visible = bln
+        bln = CbPieuType.SelectedIndex = 9 ' Vissé moulé
+        LblDim4.Visible = bln
+        txtDim4.Visible = bln
+        LblDim4Unite.Visible = bln
+    End Sub
+
+    ' Catégorie équivalente des micropieux : choix 1 à 16, puis 19 et 20.
+    Private Sub CbPieuCat1718_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CbPieuCat1718.SelectedIndexChanged
+        If CbPieuCat1718.SelectedIndex >= 0 Then Pieux.CategorieAssimil = If(CbPieuCat1718.SelectedIndex < 16, CbPieuCat1718.SelectedIndex + 1, CbPieuCat1718.SelectedIndex + 3)
+    End Sub
+
+    Private Sub RbtnCoteNGF_CheckedChanged(sender As Object, e As EventArgs) Handles RbtnCoteNGF.CheckedChanged
+        If RbtnCoteNGF.Checked Then
+            LblTerrainNaturel.Visible = True
+            TxtCoteTerrainNaturel.Visible = True
+            lblTN_unite.Visible = True
+            TxtCoteTerrainNaturel.Focus()
+        End If
+    End Sub
+    ''' <summary>
+    ''' En côtes relatives, la côte du terrain naturel n'est pas saisie.
+    ''' </summary>
+    Private Sub RbtnCoteRelative_CheckedChanged(sender As Object, e As EventArgs) Handles RbtnCoteRelative.CheckedChanged, RbtnCoteRelative.Enter
+        If RbtnCoteRelative.Checked Then
+            LblTerrainNaturel.Visible = False
+            TxtCoteTerrainNaturel.Visible = False
+            lblTN_unite.Visible = False
+        End If
+    End Sub
+
+    ' L'image agrandie dans la fenêtre d'affichage.
+    Private Sub Pb1_DoubleClick(sender As Object, e As EventArgs) Handles Pb1.DoubleClick
+        Dim frmA As New frmAffichageProfil
+        frmA.Pb1.Image = Pb1.Image
+        frmA.Show()
+    End Sub
+#End Region
+
+    Private Sub frmPieu_Terrain_Pressio_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         My.Forms.frmMenu.Visible = True
     End Sub
     Private Sub BtnConfig_Click(sender As Object, e As EventArgs) Handles BtnConfig.Click

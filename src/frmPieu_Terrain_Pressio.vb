@@ -1,6 +1,19 @@
 Partial Public Class frmPieu_Terrain_Pressio
     Inherits System.Windows.Forms.Form
 
+    ' Codes de l'éditeur de la note de calcul, tels que frmConfig les range dans Aff.Editeur.
+    Enum TEXTEDITOR
+        Jalreza = 1
+        Wordpad = 2
+        Word = 3
+    End Enum
+
+    ' A l'ouverture, les deux onglets montrent les données du modèle de calcul Aff.ModeleCalcul.
+    Private Sub frmPieu_Terrain_Pressio_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Affichage_onglet1()
+        Affichage_onglet2()
+    End Sub
+
     Private Sub Tc1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TC1.SelectedIndexChanged
         Select Case TC1.SelectedIndex
             Case 0
