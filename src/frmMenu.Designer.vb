@@ -23,6 +23,8 @@ Partial Class frmMenu
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.MnuPenetroModeleTerrain = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MnuPenetroPieuModele = New System.Windows.Forms.ToolStripMenuItem()
         Me.MnuConfiguration = New System.Windows.Forms.ToolStripMenuItem()
         Me.MnuQuitter = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
@@ -30,11 +32,23 @@ Partial Class frmMenu
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuConfiguration, Me.MnuQuitter})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuPenetroModeleTerrain, Me.MnuPenetroPieuModele, Me.MnuConfiguration, Me.MnuQuitter})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(584, 24)
         Me.MenuStrip1.TabIndex = 0
+        '
+        'MnuPenetroModeleTerrain
+        '
+        Me.MnuPenetroModeleTerrain.Name = "MnuPenetroModeleTerrain"
+        Me.MnuPenetroModeleTerrain.Size = New System.Drawing.Size(200, 20)
+        Me.MnuPenetroModeleTerrain.Text = "Pénétromètre – Modèle de terrain"
+        '
+        'MnuPenetroPieuModele
+        '
+        Me.MnuPenetroPieuModele.Name = "MnuPenetroPieuModele"
+        Me.MnuPenetroPieuModele.Size = New System.Drawing.Size(170, 20)
+        Me.MnuPenetroPieuModele.Text = "Pénétromètre – Pieu modèle"
         '
         'MnuConfiguration
         '
@@ -65,6 +79,8 @@ Partial Class frmMenu
 
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents MnuPenetroModeleTerrain As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPenetroPieuModele As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuConfiguration As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuQuitter As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -4,6 +4,20 @@
 ''' </summary>
 Public Class frmMenu
 
+    Private Sub MnuPenetroModeleTerrain_Click(sender As Object, e As EventArgs) Handles MnuPenetroModeleTerrain.Click
+        Aff.ModeleCalcul = 4
+        Me.Visible = False
+        Dim FrmPenetro As New frmPieu_Terrain_Penetro
+        FrmPenetro.Show()
+    End Sub
+
+    Private Sub MnuPenetroPieuModele_Click(sender As Object, e As EventArgs) Handles MnuPenetroPieuModele.Click
+        Aff.ModeleCalcul = 5
+        Me.Visible = False
+        Dim FrmPenetro As New frmPieu_Terrain_Penetro
+        FrmPenetro.Show()
+    End Sub
+
     Private Sub MnuConfiguration_Click(sender As Object, e As EventArgs) Handles MnuConfiguration.Click
         Me.Visible = False
         Dim FrmConfiguration As New frmConfig

@@ -250,4 +250,26 @@ Partial Public Class frmPieu_Terrain_Penetro
 
     End Sub
 
+    ''' <summary>
+    ''' Editeur de la note de calcul, codes que frmConfig range dans Aff.Editeur. Déclaré dans la
+    ''' fenêtre, d'où Global.Editeur.frmEdit pour la visionneuse.
+    ''' </summary>
+    Private Enum Editeur
+        Mon_Editeur = 1
+        Wordpad = 2
+        Word = 3
+    End Enum
+
+    ''' <summary>
+    ''' Modèles de calcul, numérotés comme Aff.ModeleCalcul (General.vb) ; le pieu au pénétromètre
+    ''' statique n'a pas de modèle propre dans cette version.
+    ''' </summary>
+    Private Enum ModeleCalcul_PieuTerrain_Penetro
+        PieuPenetrometreStatique = 0
+        PieuPressiometreMenard = 2
+        PieuModele_PressiometreMenard = 3
+        TerrainModele_Penetrometre = 4
+        PieuModele_Penetrometre = 5
+    End Enum
+
 End Class

@@ -62,6 +62,11 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' TextBox NumericTextbox
         Call Gestion_Keypress(e, TxtEffetGroupeny, True, True)
     End Sub
+
+    Private Sub TxtPieu_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCoteTerrainNaturel.KeyPress, TxtForageLongueur.KeyPress, TxtPieuDiam.KeyPress, txtCotePointe.KeyPress, txtCoteTete.KeyPress, txtDim3.KeyPress, txtDim4.KeyPress
+        ' Cotes et dimensions du pieu : valeurs positives, décimales permises
+        Call Gestion_Keypress(e, DirectCast(sender, TextBox), True, False)
+    End Sub
 #End Region
 
 #Region "Gestion des Boutons d'aide"
@@ -113,40 +118,40 @@ Partial Public Class frmPieu_Terrain_Penetro
 #Region "DoubleClick Suppression lignes de données"
     Private Sub DgvCouches_DoubleClick(sender As Object, e As EventArgs) Handles DgvCouches.DoubleClick
         ' Module de suppression d'une ligne de renseignement dans le datagridview
-        ' On supprime la couche pressiométrique
+        ' On supprime la mesure pénétrométrique du sondage sélectionné
         Dim j As Integer
         Try
             ' SelectedRows.Item(0) throws when no row is selected; the Catch then reports line
             ' n°0.
             j = DgvCouches.SelectedRows.Item(0).Index
             Dim i As Integer = CbSondages.SelectedIndex + 1
-            ' A row at or past the list count exists only in the grid (typed but not read yet), so
-            ' only the grid row is removed. The list entry goes first, while the grid index still
-            ' lines up with it.
-            If SondagesPressio(i - 1).MesurePressio.Count >= j + 1 Then
-                SondagesPressio(i - 1).MesurePressio.RemoveAt(j)
+            ' A row at or past the list count, or of a sounding not stored yet, exists only in the
+            ' grid (typed but not read yet), so only the grid row is removed. The list entry goes
+            ' first, while the grid index still lines up with it.
+            If SondagePenetro.Count >= i AndAlso SondagePenetro(i - 1).MesurePenetro.Count >= j + 1 Then
+                SondagePenetro(i - 1).MesurePenetro.RemoveAt(j)
             End If
             ' The grid row is removed by the index read again after the list change; the grid has
             ' not changed yet, so it is the same row as j.
             DgvCouches.Rows.RemoveAt(DgvCouches.SelectedRows.Item(0).Index)
         Catch ex As Exception
-            MessageBox.Show("Pb lors de la suppression des mesures pressiométriques de la ligne n°" & j.ToString("#0") & Environment.NewLine & "Exception: " & ex.Message & Environment.NewLine & ex.StackTrace, "Module DgvCouches_DoubleClick", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Pb lors de la suppression des mesures pénétrométriques de la ligne n°" & j.ToString("#0") & Environment.NewLine & "Exception: " & ex.Message & Environment.NewLine & ex.StackTrace, "Module DgvCouches_DoubleClick", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End Try
     End Sub
 
     Private Sub DgvCoucheModTerrain_DoubleClick(sender As Object, e As EventArgs) Handles DgvCoucheModTerrain.DoubleClick
-        ' Module qui supprime une ligne de données des mesures pressiometriques du terrain modèle
+        ' Module qui supprime une ligne de données des mesures pénétrométriques du sondage unique du terrain modèle
         Dim j As Integer
         Try
             j = DgvCoucheModTerrain.SelectedRows.Item(0).Index
             ' Same order as DgvCouches: list entry first when it exists, then the grid row.
-            If SondageModele.MesurePressio.Count >= j + 1 Then
-                SondageModele.MesurePressio.RemoveAt(j)
+            If SondagePenetro(0).MesurePenetro.Count >= j + 1 Then
+                SondagePenetro(0).MesurePenetro.RemoveAt(j)
             End If
             DgvCoucheModTerrain.Rows.RemoveAt(DgvCoucheModTerrain.SelectedRows.Item(0).Index)
         Catch ex As Exception
-            MessageBox.Show("Pb lors de la suppression des mesures pressiométriques de la ligne n°" & j.ToString("#0") & Environment.NewLine & "Exception: " & ex.Message & Environment.NewLine & ex.StackTrace, "Module DgvCoucheModTerrain_DoubleClick", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Pb lors de la suppression des mesures pénétrométriques de la ligne n°" & j.ToString("#0") & Environment.NewLine & "Exception: " & ex.Message & Environment.NewLine & ex.StackTrace, "Module DgvCoucheModTerrain_DoubleClick", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End Try
     End Sub
@@ -157,8 +162,8 @@ Partial Public Class frmPieu_Terrain_Penetro
         Try
             j = DgvLithologie.SelectedRows.Item(0).Index
             Dim i As Integer = CbSondages.SelectedIndex + 1
-            If SondagesPressio(i - 1).Lithologie.Count >= j + 1 Then
-                SondagesPressio(i - 1).Lithologie.RemoveAt(j)
+            If SondagePenetro.Count >= i AndAlso SondagePenetro(i - 1).Lithologie.Count >= j + 1 Then
+                SondagePenetro(i - 1).Lithologie.RemoveAt(j)
             End If
             DgvLithologie.Rows.RemoveAt(DgvLithologie.SelectedRows.Item(0).Index)
         Catch ex As Exception
@@ -168,14 +173,14 @@ Partial Public Class frmPieu_Terrain_Penetro
     End Sub
 
     Private Sub DgvLithologieModTerrain_DoubleClick(sender As Object, e As EventArgs) Handles DgvLithologieModTerrain.DoubleClick
-        ' Module qui supprime une ligne de données des lithologies du terrain modèle
+        ' Module qui supprime une ligne de données des lithologies du sondage unique du terrain modèle
         Dim j As Integer
         Try
             j = DgvLithologieModTerrain.SelectedRows.Item(0).Index
             ' Same order as the other deletions: list entry first when it exists, then the grid
             ' row.
-            If SondageModele.Lithologie.Count >= j + 1 Then
-                SondageModele.Lithologie.RemoveAt(j)
+            If SondagePenetro(0).Lithologie.Count >= j + 1 Then
+                SondagePenetro(0).Lithologie.RemoveAt(j)
             End If
             DgvLithologieModTerrain.Rows.RemoveAt(DgvLithologieModTerrain.SelectedRows.Item(0).Index)
         Catch ex As Exception
@@ -607,15 +612,12 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Exit Sub
             Case Is = SondagePenetro.Count
                 SondagePenetro.RemoveAt(j - 1)
-                ' The grids are reset only when the list becomes empty.
-                If j = 1 Then
-                    DgvCouches.Rows.Clear()
-                    DgvCouches.RowCount = 1
-                    DgvLithologie.Rows.Clear()
-                    DgvLithologie.RowCount = 1
-                    DgvCouches.Item(0, 0).Selected = True
-                Else
-                End If
+                ' The selected sounding is no longer stored, so its grids are shown empty.
+                DgvCouches.Rows.Clear()
+                DgvCouches.RowCount = 1
+                DgvLithologie.Rows.Clear()
+                DgvLithologie.RowCount = 1
+                DgvCouches.Item(0, 0).Selected = True
             Case Is < SondagePenetro.Count
 
         End Select

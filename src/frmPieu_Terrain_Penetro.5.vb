@@ -131,11 +131,17 @@ Partial Public Class frmPieu_Terrain_Penetro
     ''' <summary>
     ''' Reset keeps the project itself (file name, folders, calculation model) and clears only the
     ''' warnings and the geotechnical zone size. Only tab 2 is redisplayed, so tab 1 still shows the
-    ''' previous pile.
+    ''' previous pile. The ground model keeps one empty sounding, the pile model starts again from
+    ''' sounding n°1.
     ''' </summary>
     Private Sub BtnReinitialiser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReinitialiser.Click
         Pieux = New clsPieux
         SondagePenetro = New List(Of clsSondagePenetrometrique)
+        If Aff.ModeleCalcul = 4 Then SondagePenetro.Add(New clsSondagePenetrometrique)
+        LblSondagesNB.Text = "1"
+        CbSondages.Items.Clear()
+        CbSondages.Items.Add("Sondage n°1")
+        CbSondages.SelectedIndex = 0
         With Aff
             .msg_Avertiss.Clear()
             .SurfInvestGeotechLargeur = 0
@@ -408,7 +414,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                     End Select
                 Case 10
                     CbPieuGeometrie.Text = CbPieuGeometrie.Items(0).ToString
-                    TxtPieuDiam.Text = (.Ab * 100).ToString("#0")
+                    TxtPieuDiam.Text = (.Ab * 10000).ToString("#0") 'TxtPieuDiam in cm²
                     TxtForageLongueur.Text = (.Ps * 100).ToString("#0")
                     txtDim3.Text = (.Bmin * 100).ToString("#0")
                 Case 13, 12
@@ -556,6 +562,247 @@ Partial Public Class frmPieu_Terrain_Penetro
                     End If
                 End With
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Index de CbPieuType, dans l'ordre d'Affichage_onglet1 et des libellés de la note : catégorie
+    ''' et abréviation du pieu. Classe de chaque catégorie 1 à 20 suivant le tableau A.1 de la
+    ''' NF P94-262.
+    ''' </summary>
+    Private ReadOnly CategoriesPieu() As Integer = {1, 2, 3, 4, 5, 5, 5, 6, 6, 7, 8, 9, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 19, 20, 20}
+    Private ReadOnly AbreviationsPieu() As String = {"FS", "FB", "FTP", "FTR", "FSR", "FBR", "PU", "FTC", "FTCD", "VM", "VT", "BPF", "BPR", "BE", "BM", "BAF", "BAO", "HB", "HBi", "PP", "M1", "M2", "PIGU", "MIGU", "PIRS", "MIRS"}
+    Private ReadOnly ClassesPieu() As Integer = {1, 1, 1, 1, 1, 2, 3, 3, 4, 4, 4, 4, 5, 6, 6, 7, 8, 8, 8, 8}
+
+    ''' <summary>
+    ''' Lecture des données de l'écran, inverse d'Affichage_onglet1 et d'Affichage_onglet2 : le pieu
+    ''' dans Pieux, puis les sondages du modèle de calcul dans SondagePenetro. Verif arrive à True et
+    ''' n'est mis qu'à False. Une zone vide ou non numérique est signalée par EP1 ; une valeur que
+    ''' les classes refusent l'est par un message.
+    ''' </summary>
+    Friend Sub Lecture_Donnees(ByRef Verif As Boolean)
+        Try
+            Aff.msg_Avertiss.Clear()
+            If CbPieuType.SelectedIndex < 0 Then
+                EP1.SetError(CbPieuType, "le champ n'a pas été renseigné!!")
+                Verif = False
+                Exit Sub
+            End If
+            EP1.SetError(CbPieuType, "")
+            Dim k As Integer = CbPieuType.SelectedIndex
+            Dim g As Integer = Math.Max(CbPieuGeometrie.SelectedIndex, 0)
+            With Pieux
+                .Nom = TxtPieuNom.Text
+                .CotesNGF = RbtnCoteNGF.Checked
+                .CoteTN = If(.CotesNGF, Lecture_Zone(TxtCoteTerrainNaturel, Verif), 0)
+                .CoteTete = Lecture_Zone(txtCoteTete, Verif)
+                .CotePointe = Lecture_Zone(txtCotePointe, Verif)
+                .Categorie = CategoriesPieu(k)
+                .Abreviation = AbreviationsPieu(k)
+                .Classe = ClassesPieu(.Categorie - 1)
+                .AbattementGrandeLongueur = ChkbAbatGrandeLongueur.Checked
+                .Vibrofoncage = ChkbVibrofoncage.Checked
+                ' Seuls les micropieux (catégories 17 à 20) peuvent être sans résistance de pointe
+                .AucuneResistancedePointe = .Categorie > 16 AndAlso Not ChkbResistancePointe.Checked
+                If .Categorie = 17 OrElse .Categorie = 18 Then CbPieuCat1718_SelectedIndexChanged(CbPieuCat1718, EventArgs.Empty)
+                ' Zone par zone comme Affichage_onglet1 : cm à l'écran, m dans le modèle, aire Ab en cm²
+                Select Case .Categorie
+                    Case 1, 2, 5, 9
+                        .Geom = g + 1
+                        If .Geom = 1 Then
+                            .Ø = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                        Else
+                            .W = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                            .L = Lecture_Zone(TxtForageLongueur, Verif) / 100
+                        End If
+                    Case 3, 4, 6, 11, 17 To 20
+                        .Geom = 1
+                        .Ø = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                    Case 7
+                        .Geom = g + 1
+                        .Bc = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                        .Bf = Lecture_Zone(TxtForageLongueur, Verif) / 100
+                        .R = Lecture_Zone(txtDim3, Verif) / 100
+                        .Df = Lecture_Zone(txtDim4, Verif) / 100
+                    Case 8
+                        .Geom = 1
+                        .Øoutil = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                        .Øfut = Lecture_Zone(TxtForageLongueur, Verif) / 100
+                    Case 14, 15
+                        .Geom = 1
+                        .b = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                        .h = Lecture_Zone(TxtForageLongueur, Verif) / 100
+                    Case 10, 12, 13, 16
+                        ' Catégories 12 et 13 : section circulaire ou section H (Geom 4)
+                        .Geom = If((.Categorie = 12 OrElse .Categorie = 13) AndAlso g > 0, 4, 1)
+                        If (.Categorie = 12 OrElse .Categorie = 13) AndAlso .Geom = 1 Then
+                            .Ø = Lecture_Zone(TxtPieuDiam, Verif) / 100
+                        Else
+                            .Ab = Lecture_Zone(TxtPieuDiam, Verif) / 10000
+                            .Ps = Lecture_Zone(TxtForageLongueur, Verif) / 100
+                            .Bmin = Lecture_Zone(txtDim3, Verif) / 100
+                        End If
+                End Select
+                .EffetGroupe = RbtnEffetGroupeAvec.Checked
+                If .EffetGroupe Then
+                    .ef_Gr_mx = Lecture_Zone(TxtEffetGroupemx, Verif)
+                    .ef_Gr_nx = Lecture_Zone(TxtEffetGroupenx, Verif)
+                    .ef_Gr_dx = Lecture_Zone(TxtEffetGroupedx, Verif)
+                    ' Une seule ligne de pieux : my = 0, comme le calcul le teste
+                    If ChkbEffetGroupe1ligne.Checked Then
+                        .ef_Gr_my = 0
+                    Else
+                        .ef_Gr_my = Lecture_Zone(TxtEffetGroupemy, Verif)
+                        .ef_Gr_ny = Lecture_Zone(TxtEffetGroupeny, Verif)
+                        .ef_Gr_dy = Lecture_Zone(TxtEffetGroupedy, Verif)
+                    End If
+                End If
+                ' Aire, périmètre, Bmin, longueur et fiche D lus par le calcul
+                .Geometrie()
+            End With
+            If Not Verif Then Exit Sub
+
+            Select Case Aff.ModeleCalcul
+                Case 4 'sondage unique du modèle de terrain
+                    Lecture_ValeurPenetrometrique(1, DgvCoucheModTerrain, Verif)
+                    If Verif Then Lecture_Lithologie(1, DgvLithologieModTerrain, Verif)
+                    With SondagePenetro(0)
+                        .NappeEau = RbtnNappeEauReconnue.Checked
+                        ' 1001 : pas de nappe, comme l'écrit la lecture du fichier profil
+                        .Zeau = If(.NappeEau, Lecture_Zone(TxtZeauModTerrain, Verif), 1001)
+                        .Jupe = ChkbPeneAvecJupeModTerrain.Checked
+                        ' La note lit la nappe du modèle de terrain dans SondageModele
+                        SondageModele.NappeEau = .NappeEau
+                        SondageModele.Zeau = .Zeau
+                    End With
+                    Pieux.Tassement = ChkbTassementModTerrain.Checked
+                Case 5 'sondage choisi du pieu modèle
+                    Dim i2 As Integer = CbSondages.SelectedIndex + 1
+                    ' Sans sondage choisi, rien n'est lu ; Coherence_donnees signale l'absence de sondage
+                    If i2 > 0 Then
+                        Lecture_ValeurPenetrometrique(i2, DgvCouches, Verif)
+                        If Verif Then Lecture_Lithologie(i2, DgvLithologie, Verif)
+                        If Verif Then
+                            With SondagePenetro(i2 - 1)
+                                .NappeEau = RbtnNappeEauReconnuePM.Checked
+                                .Zeau = If(.NappeEau, Lecture_Zone(txtZeauModPieuModele, Verif), 1001)
+                                .Jupe = ChkbPeneAvecJupePieuModele.Checked
+                            End With
+                        End If
+                    End If
+                    Aff.SurfInvestGeotechLongueur = Lecture_Zone(TxtZhomoLongueur, Verif)
+                    Aff.SurfInvestGeotechLargeur = Lecture_Zone(TxtZhomoLargeur, Verif)
+                    Pieux.Tassement = ChkbTassementModPieuModele.Checked
+            End Select
+            ' Hauteurs des couches et du sondage ; une couche absente ou inversée lève son message
+            If Verif Then
+                For Each S As clsSondagePenetrometrique In SondagePenetro
+                    S.Caracteristique_Sondage()
+                Next
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Module Lecture_Donnees", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Verif = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Valeur d'une zone de saisie numérique. Une zone vide ou non numérique est signalée par EP1 et
+    ''' met Verif à False.
+    ''' </summary>
+    Private Function Lecture_Zone(ByVal Zone As TextBox, ByRef Verif As Boolean) As Double
+        If gestionderreur(Zone, EP1) Then Return CDbl(Zone.Text)
+        Verif = False
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Vérifie ce que le calcul suppose des données lues : au premier défaut, un message et Verif à
+    ''' False.
+    ''' </summary>
+    Friend Sub Coherence_donnees(ByRef Verif As Boolean)
+        Dim Message As String = Defaut_Donnees()
+        If Message <> String.Empty Then
+            MessageBox.Show(Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Verif = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Premier défaut des données lues que le calcul ne supporte pas, sinon une chaîne vide.
+    ''' Verif_Encastrement_Penetro donne aussi au calcul Hencastr et AncragePenetro.
+    ''' </summary>
+    Friend Function Defaut_Donnees() As String
+        With Pieux
+            If SondagePenetro.Count = 0 OrElse (Aff.ModeleCalcul = 4 AndAlso SondagePenetro.Count > 1) Then
+                Return "Le modèle de terrain demande un sondage, le pieu modèle au moins un."
+            ElseIf .LongPieu <= 0 Then
+                Return "La pointe du pieu doit se trouver sous sa tête."
+            ElseIf .EffetGroupe AndAlso (.ef_Gr_mx < 1 OrElse .ef_Gr_nx < 1 OrElse (Not ChkbEffetGroupe1ligne.Checked AndAlso (.ef_Gr_my < 1 OrElse .ef_Gr_ny < 1))) Then
+                Return "Effet de groupe : les nombres de lignes et de pieux par ligne doivent être au moins égaux à 1."
+            End If
+            For i As Integer = 1 To SondagePenetro.Count
+                ' Le calcul cherche la couche de la pointe parmi celles du sondage
+                If SondagePenetro(i - 1).MesurePenetro.Count = 0 Then
+                    Return "Sondage n°" & i.ToString & " : aucune mesure pénétrométrique n'a été renseignée."
+                ElseIf .D >= SondagePenetro(i - 1).Htotal Then
+                    Return "Sondage n°" & i.ToString & " : la pointe du pieu doit se trouver au-dessus de la fin du sondage."
+                ElseIf Not .Verif_Encastrement_Penetro(SondagePenetro(i - 1)) Then
+                    Return "Sondage n°" & i.ToString & " : l'encastrement du pieu dans la couche porteuse est inférieur à 0,50 m."
+                End If
+            Next
+        End With
+        Return String.Empty
+    End Function
+
+    ''' <summary>
+    ''' Le type et la géométrie du pieu montrent les choix qu'Affichage_onglet1 montre pour cette
+    ''' catégorie et cette géométrie.
+    ''' </summary>
+    Private Sub CbPieuType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CbPieuType.SelectedIndexChanged, CbPieuGeometrie.SelectedIndexChanged
+        If CbPieuType.SelectedIndex < 0 Then Return
+        Dim k As Integer = CbPieuType.SelectedIndex
+        Dim Cat As Integer = CategoriesPieu(k)
+        Dim Abat As Boolean = Cat <= 2 OrElse k = 4 OrElse k = 5 'FS, FB, FSR, FBR
+        Dim Vibro As Boolean = Cat = 13 OrElse Cat = 14 OrElse Cat = 16
+        Dim Micro As Boolean = Cat = 17 OrElse Cat = 18
+        Dim Longueur As Boolean
+        Select Case Cat
+            Case 1, 2, 5, 9, 12, 13
+                Longueur = CbPieuGeometrie.SelectedIndex > 0
+            Case 7, 8, 10, 14 To 16
+                Longueur = True
+        End Select
+        ChkbAbatGrandeLongueur.Visible = Abat : BtnHlpAbbat50.Visible = Abat
+        ChkbVibrofoncage.Visible = Vibro : BtnHlpVibrofoncage.Visible = Vibro
+        lblCategorieMicropieux.Visible = Micro : CbPieuCat1718.Visible = Micro : BtnHlpCatEquivMicropieu.Visible = Micro
+        ChkbResistancePointe.Visible = Cat > 16 : BtnHlpResistancePointe.Visible = Cat > 16
+        TxtForageLongueur.Visible = Longueur : lblForageLongueur.Visible = Longueur : LblPieuLongueurSection.Visible = Longueur
+        txtDim4.Visible = Cat = 7 : LblDim4.Visible = Cat = 7 : LblDim4Unite.Visible = Cat = 7
+    End Sub
+
+    ''' <summary>
+    ''' Catégorie équivalente d'un micropieu de type I ou II : éléments 0 à 15 pour les catégories
+    ''' 1 à 16, 16 et 17 pour les catégories 19 et 20.
+    ''' </summary>
+    Private Sub CbPieuCat1718_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CbPieuCat1718.SelectedIndexChanged
+        Dim k As Integer = CbPieuCat1718.SelectedIndex
+        Pieux.CategorieAssimil = If(k < 16, k + 1, k + 3)
+    End Sub
+
+    ''' <summary>
+    ''' La cote du terrain naturel n'est demandée qu'en cotes NGF.
+    ''' </summary>
+    Private Sub RbtnCoteNGF_CheckedChanged(sender As Object, e As EventArgs) Handles RbtnCoteNGF.CheckedChanged, RbtnCoteRelative.CheckedChanged, RbtnCoteRelative.Enter
+        TxtCoteTerrainNaturel.Visible = RbtnCoteNGF.Checked
+        LblTerrainNaturel.Visible = RbtnCoteNGF.Checked
+        lblTN_unite.Visible = RbtnCoteNGF.Checked
+    End Sub
+
+    Private Sub Pb1_DoubleClick(sender As Object, e As EventArgs) Handles Pb1.DoubleClick
+        ' Agrandissement de l'image dans la fenêtre d'affichage du profil
+        Dim F As New frmAffichageProfil
+        F.Pb1.Image = Pb1.Image
+        F.Show()
     End Sub
 
     ''' <summary>

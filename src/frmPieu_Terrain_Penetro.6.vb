@@ -146,8 +146,20 @@ Partial Public Class frmPieu_Terrain_Penetro
 #End Region
 
 #Region "A propos de"
-    Private Sub frmPieu_Terrain_Penetro_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmPieu_Terrain_Penetro_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         frmMenu.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' A l'ouverture, les deux onglets montrent les données en mémoire. Le modèle de terrain
+    ''' travaille sur un sondage unique, SondagePenetro(0), que Affichage_onglet2 suppose présent.
+    ''' </summary>
+    Private Sub frmPieu_Terrain_Penetro_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If Aff.ModeleCalcul = 4 AndAlso SondagePenetro.Count <> 1 Then
+            SondagePenetro = New List(Of clsSondagePenetrometrique) From {New clsSondagePenetrometrique}
+        End If
+        Affichage_onglet1()
+        Affichage_onglet2()
     End Sub
 
 #End Region

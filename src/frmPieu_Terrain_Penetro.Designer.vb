@@ -554,7 +554,7 @@ Partial Class frmPieu_Terrain_Penetro
         '
         Me.CbPieuCat1718.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CbPieuCat1718.FormattingEnabled = True
-        Me.CbPieuCat1718.Items.AddRange(New Object() {"1", "2", "3"})
+        Me.CbPieuCat1718.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "19", "20"})
         Me.CbPieuCat1718.Location = New System.Drawing.Point(688, 200)
         Me.CbPieuCat1718.Name = "CbPieuCat1718"
         Me.CbPieuCat1718.Size = New System.Drawing.Size(51, 21)
@@ -883,7 +883,7 @@ Partial Class frmPieu_Terrain_Penetro
         '
         Me.CbPieuGeometrie.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CbPieuGeometrie.FormattingEnabled = True
-        Me.CbPieuGeometrie.Items.AddRange(New Object() {"Circulaire"})
+        Me.CbPieuGeometrie.Items.AddRange(New Object() {"Circulaire", "Rectangulaire", "Cruciforme"})
         Me.CbPieuGeometrie.Location = New System.Drawing.Point(170, 317)
         Me.CbPieuGeometrie.Name = "CbPieuGeometrie"
         Me.CbPieuGeometrie.Size = New System.Drawing.Size(219, 21)
@@ -902,7 +902,7 @@ Partial Class frmPieu_Terrain_Penetro
         '
         Me.CbPieuType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CbPieuType.FormattingEnabled = True
-        Me.CbPieuType.Items.AddRange(New Object() {"Foré simple", "Foré boue", "Foré tubé (virole perdue)", "Foré tubé (virole récupérée)", "Foré simple avec rainurage", "Foré boue avec rainurage", "Puit", "Foré tarière creuse simple rotation ", "Foré tarière creuse double rotation", "Micropieu type I", "Micropieu type II", "Micropieu injecté mode IGU (type III)", "Micropieu injecté mode IRS (type IV)"})
+        Me.CbPieuType.Items.AddRange(New Object() {"Foré simple", "Foré boue", "Foré tubé (virole perdue)", "Foré tubé (virole récupérée)", "Foré simple avec rainurage", "Foré boue avec rainurage", "Puit", "Foré tarière creuse simple rotation ", "Foré tarière creuse double rotation", "Vissé moulé", "Vissé tubé", "Battu béton préfabriqué", "Battu béton précontraint", "Métallique battu enrobé (béton - mortier - coulis)", "Métallique battu moulé", "Battu caisson acier fermé", "Battu acier ouvert", "Profilé H battu", "Profilé H battu injecté", "Palplanche battue", "Micropieu type I", "Micropieu type II", "Pieu injecté mode IGU (type III)", "Micropieu injecté mode IGU (type III)", "Pieu injecté mode IRS (type IV)", "Micropieu injecté mode IRS (type IV)"})
         Me.CbPieuType.Location = New System.Drawing.Point(172, 200)
         Me.CbPieuType.Name = "CbPieuType"
         Me.CbPieuType.Size = New System.Drawing.Size(219, 21)
