@@ -75,4 +75,182 @@ Public Class PenetroTests
         Jalreza.My.MyProject.Forms.frmMenu.Close()
     End Sub
 
+    <Fact>
+    Public Sub Pieu_modele_deux_sondages_ajoutes_montres_calcules_puis_un_supprime()
+        Dim F = Ouvrir(5)
+        F.TC1.SelectedIndex = 1
+        Pieu(F, "6")
+        F.TxtZhomoLongueur.Text = "20" : F.TxtZhomoLargeur.Text = "10"
+        Sondage(F.DgvCouches, F.DgvLithologie, 1.2)
+        Dim Verif As Boolean = True
+        F.Lecture_Donnees(Verif)
+        F.BtnSondageAjout.PerformClick()
+        Assert.Equal(2, F.CbSondages.Items.Count)
+        Assert.Equal(1, F.DgvCouches.Rows.Count)
+        Sondage(F.DgvCouches, F.DgvLithologie, 2.5)
+        Assert.Contains("Nombre de sondages : 2.00", Note(F))
+        F.CbSondages.SelectedIndex = 0
+        Assert.Equal(1.2, CDbl(F.DgvCouches.Item(2, 0).Value))
+        F.CbSondages.SelectedIndex = 1
+        Assert.Equal(2.5, CDbl(F.DgvCouches.Item(2, 0).Value))
+        F.BtnSondageSuppression.PerformClick()
+        Assert.Equal(1, SondagePenetro.Count)
+        Assert.Equal(1, F.DgvCouches.Rows.Count)
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Le_profil_exemple_se_charge_et_donne_la_note()
+        Dim F = Ouvrir(4)
+        Dim Verif As Boolean = True
+        Appel(F, "Lecture_DataPenetroLitho", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples", "penetro.txt"), Verif)
+        Assert.True(Verif)
+        Appel(F, "Affichage_onglet2")
+        Assert.Equal(17, F.DgvCoucheModTerrain.Rows.Count)
+        Assert.Equal("sable limoneux ", F.DgvLithologieModTerrain.Item(2, 1).Value)
+        Assert.Equal("2.40", F.TxtZeauModTerrain.Text)
+        Pieu(F, "6")
+        Assert.Contains("profondeur 2.40 m", Note(F))
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Sauvegarder_puis_charger_rend_le_meme_ecran()
+        Dim F = Ouvrir(4)
+        Pieu(F, "6.5")
+        F.CbPieuType.SelectedIndex = 12
+        F.CbPieuGeometrie.SelectedIndex = 1
+        F.TxtForageLongueur.Text = "120"
+        F.RbtnEffetGroupeAvec.Checked = True
+        F.TxtEffetGroupemx.Text = "2" : F.TxtEffetGroupenx.Text = "3" : F.TxtEffetGroupedx.Text = "1.5"
+        F.ChkbEffetGroupe1ligne.Checked = True
+        Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
+        Dim Verif As Boolean = True
+        F.Lecture_Donnees(Verif)
+        F.Coherence_donnees(Verif)
+        Aff.FileName = Aff.msgData & "\affaire.txt"
+        Appel(F, "SerializeData")
+        F.Close()
+
+        F = Ouvrir(5)
+        Pieux = New clsPieux : SondagePenetro = New List(Of clsSondagePenetrometrique) : Aff = New clsAffaire
+        Dim Racine As String = String.Empty, Projet As String = String.Empty
+        Lecture_chaine_Racine(Path.Combine(Repertoire, "Data", "affaire.txt"), Racine, Projet, Verif)
+        F.DeSerializeData(Path.Combine(Repertoire, "Data", "affaire.txt"), Racine, Verif)
+        Assert.True(Verif)
+        Appel(F, "Affichage_onglet1")
+        Appel(F, "Affichage_onglet2")
+        Assert.Equal(4, Aff.ModeleCalcul)
+        Assert.Equal("Battu béton précontraint", F.CbPieuType.Text)
+        Assert.Equal(1, F.CbPieuGeometrie.SelectedIndex)
+        Assert.Equal({"60", "120", "6.50", "3"}, {F.TxtPieuDiam.Text, F.TxtForageLongueur.Text, F.txtCotePointe.Text, F.TxtEffetGroupenx.Text})
+        Assert.True(F.ChkbEffetGroupe1ligne.Checked)
+        Assert.Equal(3, F.DgvCoucheModTerrain.Rows.Count)
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reinitialiser_vide_les_sondages_dans_les_deux_modeles()
+        For Each Modele In {4, 5}
+            Dim F = Ouvrir(Modele)
+            F.TC1.SelectedIndex = 1
+            Pieu(F, "6")
+            F.TxtZhomoLongueur.Text = "20" : F.TxtZhomoLargeur.Text = "10"
+            Dim Mesures = If(Modele = 4, F.DgvCoucheModTerrain, F.DgvCouches)
+            Sondage(Mesures, If(Modele = 4, F.DgvLithologieModTerrain, F.DgvLithologie), 1.2)
+            Dim Verif As Boolean = True
+            F.Lecture_Donnees(Verif)
+            F.BtnSondageAjout.PerformClick()
+            F.BtnReinitialiser.PerformClick()
+            Assert.Equal(If(Modele = 4, 1, 0), SondagePenetro.Count)
+            Assert.Equal(1, Mesures.Rows.Count)
+            Assert.Equal(1, F.CbSondages.Items.Count)
+            F.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Un_double_clic_supprime_la_ligne_et_sa_mesure()
+        Dim F = Ouvrir(4)
+        Pieu(F, "6")
+        Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
+        Dim Verif As Boolean = True
+        F.Lecture_Donnees(Verif)
+        F.DgvCoucheModTerrain.Rows(0).Selected = True
+        Appel(F, "DgvCoucheModTerrain_DoubleClick", F.DgvCoucheModTerrain, EventArgs.Empty)
+        Assert.Equal(2, F.DgvCoucheModTerrain.Rows.Count)
+        Assert.Equal(4.0, SondagePenetro(0).MesurePenetro.Single().Zh)
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Chaque_bouton_d_aide_ouvre_son_sujet()
+        Dim F = Ouvrir(4)
+        Dim Boutons() As Button = {F.BtnHlpCategoriePieu, F.BtnHlpDimForage, F.BtnHlpCote, F.BtnHlpCatEquivMicropieu, F.BtnHlpNiveauEauModPieuModel,
+            F.BtnHlpConeJupeModTerrain, F.BtnHlpProfilPenetroModPieuModel, F.BtnHlpTassementModTerrain, F.BtnHlpAbbat50, F.BtnHlpEffetdeGroupe,
+            F.BtnHlpVibrofoncage, F.BtnHlpResistancePointe}
+        Dim Sujets() As Integer = {1, 2, 3, 4, 5, 7, 8, 9, 10, 11, 12, 13}
+        For i = 0 To 11
+            Appel(Boutons(i), "OnClick", EventArgs.Empty)
+            Assert.Equal(Sujets(i), Aff.FichierAide)
+            Application.OpenForms.OfType(Of frmAide)().Single().Close()
+        Next
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Lecture_Donnees_lit_categorie_classe_dimensions_groupe_et_nappe()
+        Dim F = Ouvrir(4)
+        Pieu(F, "6")
+        Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
+        F.CbPieuType.SelectedIndex = 21
+        F.CbPieuCat1718.SelectedIndex = 16
+        F.ChkbResistancePointe.Checked = False
+        F.RbtnEffetGroupeAvec.Checked = True
+        F.TxtEffetGroupemx.Text = "2" : F.TxtEffetGroupenx.Text = "3" : F.TxtEffetGroupedx.Text = "1.5"
+        F.ChkbEffetGroupe1ligne.Checked = True
+        Dim Verif As Boolean = True
+        F.Lecture_Donnees(Verif)
+        Assert.True(Verif)
+        Assert.Equal({"M2", "18", "8", "19", "1001"}, {Pieux.Abreviation, Pieux.Categorie.ToString, Pieux.Classe.ToString, Pieux.CategorieAssimil.ToString, SondageModele.Zeau.ToString})
+        Assert.True(Pieux.AucuneResistancedePointe)
+        Assert.Equal(0.6, Pieux.Bmin, 6)
+        Assert.Equal(0, Pieux.ef_Gr_my)
+        Assert.Equal(8.0, SondagePenetro(0).Htotal)
+
+        F.CbPieuType.SelectedIndex = 13
+        F.txtDim3.Text = ""
+        Verif = True
+        F.Lecture_Donnees(Verif)
+        Assert.False(Verif)
+        Assert.NotEqual("", F.EP1.GetError(F.txtDim3))
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Defaut_Donnees_refuse_ce_que_le_calcul_ne_supporte_pas()
+        Dim F = Ouvrir(4)
+        Pieu(F, "6")
+        Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
+        Dim Verif As Boolean = True
+        F.Lecture_Donnees(Verif)
+        Assert.Equal("", F.Defaut_Donnees())
+        Assert.Equal(3.0, Pieux.Hencastr, 6)
+        Assert.Equal(3, Pieux.AncragePenetro)
+        For Each Cas In {"8|fin du sondage", "3.2|encastrement", "0|sous sa tête"}
+            Pieux.CotePointe = CDbl(Cas.Split("|"c)(0))
+            Pieux.Geometrie()
+            Assert.Contains(Cas.Split("|"c)(1), F.Defaut_Donnees())
+        Next
+        Pieux.CotePointe = 6 : Pieux.Geometrie()
+        Pieux.EffetGroupe = True
+        Assert.Contains("Effet de groupe", F.Defaut_Donnees())
+        Pieux.EffetGroupe = False
+        SondagePenetro(0).MesurePenetro.Clear()
+        Assert.Contains("aucune mesure", F.Defaut_Donnees())
+        SondagePenetro.Add(New clsSondagePenetrometrique)
+        Assert.Contains("un sondage", F.Defaut_Donnees())
+        F.Close()
+    End Sub
+
 End Class
