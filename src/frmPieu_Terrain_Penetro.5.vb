@@ -775,6 +775,8 @@ Partial Public Class frmPieu_Terrain_Penetro
         ChkbAbatGrandeLongueur.Visible = Abat : BtnHlpAbbat50.Visible = Abat
         ChkbVibrofoncage.Visible = Vibro : BtnHlpVibrofoncage.Visible = Vibro
         lblCategorieMicropieux.Visible = Micro : CbPieuCat1718.Visible = Micro : BtnHlpCatEquivMicropieu.Visible = Micro
+        ' Un micropieu de type I ou II a toujours une catégorie équivalente, qu'Affichage_onglet1 suppose
+        If Micro AndAlso CbPieuCat1718.SelectedIndex < 0 Then CbPieuCat1718.SelectedIndex = 0
         ChkbResistancePointe.Visible = Cat > 16 : BtnHlpResistancePointe.Visible = Cat > 16
         TxtForageLongueur.Visible = Longueur : lblForageLongueur.Visible = Longueur : LblPieuLongueurSection.Visible = Longueur
         txtDim4.Visible = Cat = 7 : LblDim4.Visible = Cat = 7 : LblDim4Unite.Visible = Cat = 7

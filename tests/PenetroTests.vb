@@ -204,6 +204,7 @@ Public Class PenetroTests
         Pieu(F, "6")
         Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
         F.CbPieuType.SelectedIndex = 21
+        Assert.Equal(1, Pieux.CategorieAssimil)
         F.CbPieuCat1718.SelectedIndex = 16
         F.ChkbResistancePointe.Checked = False
         F.RbtnEffetGroupeAvec.Checked = True
