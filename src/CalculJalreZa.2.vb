@@ -654,12 +654,12 @@ Partial Module CalculJalreZa
                     Else
                         iInf = iSup
                     End If
+                    ' The layer holding D is the first whose base lies below it; a tip in layer 0
+                    ' gives iInf = -1 and no full layer.
                     For iBoucle = 1 To .Count
-                        If General.Pieux.D < .Item(iBoucle - 1).Ztoit Then
+                        If General.Pieux.D < .Item(iBoucle - 1).Zbase Then
                             iSup = iBoucle - 1
-                            If iSup > 0.1 Then
-                                iInf = iSup - 1
-                            End If
+                            iInf = iSup - 1
                             Exit For
                         End If
                     Next iBoucle

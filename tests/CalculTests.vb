@@ -1,0 +1,66 @@
+Imports System.Globalization
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports Jalreza
+
+''' <summary>
+''' Pieu foré simple (FS, catégorie 1, classe 1) et sol de référence de l'issue 6, posés dans General
+''' comme les formulaires les posent, puis note de calcul du modèle demandé en texte simple.
+''' </summary>
+Public Class CalculTests
+    Inherits Commun
+
+    Private Declare Function unlink Lib "libc" (Chemin As String) As Integer
+
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16) As String
+        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
+        Aff.ModeleCalcul = Modele
+        Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
+                                   .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe,
+                                   .ef_Gr_mx = 2, .ef_Gr_my = 2, .ef_Gr_nx = 2, .ef_Gr_ny = 2, .ef_Gr_dx = 1.5, .ef_Gr_dy = 1.5}
+        Pieux.Geometrie()
+        Dim Pressio As New clsSondagePressio, Penetro As New clsSondagePenetrometrique
+        For Each c In {({0, 2, 1, 1, 0.5, 4}), ({2, 5, 2, 2, 0.9, 8}), ({5, 9, 4, 3, 1.5, 15}), ({9, Base, 6, 5, 2.5, 30})}
+            Dim Pen = If(Modele > 3, c(3), c(2))
+            Pressio.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .Pl = c(4), .Em = c(5), .NomLithologie = "c"})
+            Penetro.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .NomLithologie = "c"})
+        Next
+        For z = 1 To Base
+            Dim Pl = If(z <= 2, 0.5, If(z <= 5, 0.8 + 0.03 * z, If(z <= 9, 1.3 + 0.05 * z, 2.2 + 0.04 * z)))
+            Pressio.MesurePressio.Add(New clsValPressio With {.Z = z, .Pl = Pl, .Pf = 0.6 * Pl, .Em = If(z <= 2, 4, If(z <= 5, 8, If(z <= 9, 15, 30)))})
+            Dim a = If(z <= 2, 0.5, If(z <= 5, 0.3, If(z <= 9, 1, 0.5)))
+            Penetro.MesurePenetro.Add(New clsValPenetro With {.Zh = z - 1, .Zb = z, .a = a, .b = If(z <= 2, 1, If(z <= 5, 2, If(z <= 9, 3, 10)))})
+        Next
+        Pressio.Caracteristique_Sondage() : Penetro.Caracteristique_Sondage()
+        SondageModele = Pressio : SondagesPressio = New List(Of clsSondagePressio) From {Pressio}
+        SondagePenetro = New List(Of clsSondagePenetrometrique) From {Penetro}
+        If Modele > 3 Then Pieux.Verif_Encastrement_Penetro(Penetro) Else Pieux.Verif_Encastrement_Pressio(Pressio)
+
+        ' L'image du sol est enregistrée par GDI+ sous un nom à « \ » que Mono ne retrouve pas pour l'effacer.
+        File.WriteAllText("test1.bmp", "")
+        Dim writer As New StringWriter, Verif As Boolean = True
+        Dim rtf As New To_Rtf.RtfAnsiTextWriter(writer, New System.Drawing.Font(System.Drawing.FontFamily.GenericSerif, 12))
+        Pieux_Ecriture_Hypothese_Note_de_calcul(rtf)
+        Select Case Modele
+            Case 1, 2 : Calcul_Pieu_Portance_ModeleTerrain_Pressiometrique(rtf, Verif)
+            Case 3 : Calcul_Pieu_Portance_PieuModele_Pressiometrique(rtf, Verif)
+            Case 4 : Calcul_Pieu_Portance_ModeleTerrain_Penetrometrique(rtf, Verif)
+            Case 5 : Calcul_Pieu_Portance_PieuModele_Penetrometrique(rtf, Verif)
+        End Select
+        rtf.Generate()
+        unlink(Repertoire & "\test1.bmp")
+        Dim Texte = Regex.Replace(writer.ToString(), "\{\\pict[^}]*\}", "").Replace("\line ", vbLf).Replace("\cell ", "|")
+        Texte = Regex.Replace(Texte, "\\'([0-9a-f]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
+        Texte = Regex.Replace(Texte, "\\u(-?\d+)\?", Function(m) ChrW(CInt(m.Groups(1).Value) And &HFFFF))
+        Return Regex.Replace(Texte, "\\[a-z]+-?\d* ?|[{}]", "")
+    End Function
+
+    ' Somme des couches à la main, Ps = 1.885 : pointe à 7 m dans les sables (2 x 0.03772 + 3 x 0.04496
+    ' + 2 x 0.06260) x Ps = 0.6324 MN ; pointe à 12 m dans la dernière couche, inchangée.
+    <Fact>
+    Public Sub Modele1_frottement_somme_les_couches_jusqu_a_celle_de_la_pointe()
+        Assert.Contains("sur 3 tronçons, de 0 m à D (= 7.00 m), ʃqs = 0.34 MN/m." & vbLf & "Valeur de la résistance de frottement axial du pieu, Rs = 0.6324 MN", Note(1, 7))
+        Assert.Contains("Rs = 1.7162 MN", Note(1, 12))
+    End Sub
+
+End Class
