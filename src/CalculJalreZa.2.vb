@@ -427,12 +427,11 @@ Partial Module CalculJalreZa
                 Cote_Cumul = 0
                 For iBoucle = 1 To .Count
                     Cote_Cumul = .Item(iBoucle - 1).hcouche + Cote_Cumul
-                    ' Borne_Sup still holds D+3a under model 1, but model 2 reset it to D, so
-                    ' KpMax comes from the layer containing D+3a or D depending on the model.
+                    ' KpMax comes from the layer containing D in both models.
                     ' Depths are cumulated from hcouche, so layers are taken as contiguous from 0.
-                    ' If Borne_Sup is at or below the last layer's base, KpMax_Determination is
+                    ' If D is at or below the last layer's base, KpMax_Determination is
                     ' never called and KpMax keeps its initial 0.
-                    If Borne_Sup < Cote_Cumul Then
+                    If General.Pieux.D < Cote_Cumul Then
                         KpMax_Determination(.Item(iBoucle - 1).Categorie, KpMax)
                         Exit For
                     End If

@@ -63,4 +63,14 @@ Public Class CalculTests
         Assert.Contains("Rs = 1.7162 MN", Note(1, 12))
     End Sub
 
+    ' Kp pris dans la couche de la pointe (Def/B > 5) : à 8 m les sables, 0.2827 x 1.10 x 1.50 = 0.4665 MN ;
+    ' à 15 m la marne, 0.2827 x 1.45 x 2.50 = 1.0249 MN.
+    <Fact>
+    Public Sub Modele1_KpMax_vient_de_la_couche_de_la_pointe()
+        Dim Texte = Note(1, 8)
+        Assert.Contains("KpMax = 1.10", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.4665 MN", Texte)
+        Assert.Contains("Rb (= aire.qb) : 1.0249 MN", Note(1, 15))
+    End Sub
+
 End Class
