@@ -177,8 +177,8 @@ Plf_ok3:
                                 End If
                             Next
 Plf_ok4:
-                            ' The loop runs only when i_ple ≥ 2.
-                            If 0 < i_ple - 1 Then
+                            ' The loop runs when i_ple ≥ 1.
+                            If 0 < i_ple Then
                                 For i_p = 0 To i_ple - 1
                                     En = En + (.Item(i_p + 1).Z - .Item(i_p).Z) *
                                          (.Item(i_p + 1).Pl + .Item(i_p).Pl) / 2

@@ -364,7 +364,7 @@ Partial Module CalculJalreZa
                             Exit For
                         End If
                     Next iBoucle
-                    If iSup < jInf - 1 Then
+                    If iSup < jInf Then
                         For iTroncon = iSup To jInf - 1
                             Integrale_Pl = (.Item(iTroncon + 1).Z - .Item(iTroncon).Z) * (.Item(iTroncon + 1).Pl + .Item(iTroncon).Pl) / 2 + Integrale_Pl
                         Next iTroncon

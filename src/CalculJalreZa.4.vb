@@ -571,7 +571,7 @@ Partial Module CalculJalreZa
                 Next inum
 
                 '----pl_dzk = Valeur de l'intégrale P*l(z)dz entre les bornes D-hD et D en MPa.m----
-                If iz < iz3a - 1 Then
+                If iz < iz3a Then
                     For i = iz To iz3a - 1
                         pl_dzk = pl_dzk + (.Item(i + 1).Z - .Item(i).Z) * (.Item(i + 1).Pl + .Item(i).Pl) / 2
                     Next i

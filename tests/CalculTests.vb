@@ -73,4 +73,15 @@ Public Class CalculTests
         Assert.Contains("Rb (= aire.qb) : 1.0249 MN", Note(1, 15))
     End Sub
 
+    ' Ø 0.15 m, D-hD = 10.5 m : 0.5 x (2.62 + 2.64) / 2 + (2.64 + 2.68) / 2 = 3.98 MPa.m, Def/B > 5 d'où
+    ' Rb = 0.01767 x 1.45 x 2.70 = 0.0692 MN. Bloc du modèle 3 à D = 2.5 m : De = (0.25 + 0.5 + 0.29875) / 0.80.
+    <Fact>
+    Public Sub Modeles2et3_Def_integre_tous_les_troncons_jusqu_a_D()
+        Dim Texte = Note(2, 12, 0.15)
+        Assert.Contains("P*l(z)dz = 3.98 MPa.m.", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.0692 MN", Texte)
+        Assert.Contains("|1.50|3.98|1.47|OK|9.81|1.45|1.45|3.915|0.069|", Note(3, 12, 0.15))
+        Assert.Contains("De min = 1.31 m", Note(3, 2.5, 0.15, True))
+    End Sub
+
 End Class
