@@ -155,9 +155,10 @@ Partial Module CalculJalreZa
                     qcmax = qcbmax
                 End If
 
-                ' Adds the full trapezoid of each measure from indexDbcc to the one before
-                ' indexD3acc. The values at both ends of each measure also feed qcmin and qcmax.
-                For i = indexDbcc To indexD3acc - 1
+                ' Adds the full trapezoid of each measure strictly between indexDbcc and
+                ' indexD3acc, whose parts are counted above. The values at both ends of each
+                ' measure also feed qcmin and qcmax.
+                For i = indexDbcc + 1 To indexD3acc - 1
                     qcbmax = SondagePenetro(i_Sond).MesurePenetro.Item(i).a * SondagePenetro(i_Sond).MesurePenetro.Item(i).Zh + SondagePenetro(i_Sond).MesurePenetro.Item(i).b
                     If qcmin > qcbmax Then
                         qcmin = qcbmax

@@ -84,4 +84,11 @@ Public Class CalculTests
         Assert.Contains("De min = 1.31 m", Note(3, 2.5, 0.15, True))
     End Sub
 
+    ' D = 12 m, qc = 0.5 z + 10 de D-b = 11.5 m à D+3a = 13.5 m : 2 x 16.25 = 32.5 MPa.m, qce = 16.25 MPa,
+    ' Rb = 0.2827 x 0.30 x 16.25 = 1.378 MN ; le modèle 5 passe par le même calcul.
+    <Fact>
+    Public Sub Modeles4et5_qce_ne_compte_pas_deux_fois_le_premier_troncon()
+        Assert.Contains("|11.50|13.50|32.500|16.250|OK|6.00|77.25|4.75|OK|7.92|0.30|0.30|4.875|1.378|", Note(4, 12))
+    End Sub
+
 End Class
