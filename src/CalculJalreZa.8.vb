@@ -112,17 +112,16 @@ Partial Module CalculJalreZa
                             ' earlier interval, or stays 0 if none matched. The integration below
                             ' reads whatever value is left.
                             qs_Dmoins25 = .MesurePenetro(stepMax).a * (General.Pieux.D - 25.0#) + .MesurePenetro(stepMax).b
-                            qs_Dmoins25 = .MesurePenetro(stepMax).a * (qs_Dmoins25) + .MesurePenetro(stepMax).b
                             qs_Dmoins25 = αpieu_sol * (a * qs_Dmoins25 + b) * (1 - (E ^ (-c * qs_Dmoins25)))
                             '-->Prise en compte du qsmax
                             If qsMax = 1000.0# Then
                                 ' Pas de valeur max
                                 qs_Dmoins25 = 0.0#
-                            ElseIf qs_Dmoins25 > qsMax Then
-                                ' This cap sets qs_Dmoins25 equal to qsMax, which is the value
+                            ElseIf qs_Dmoins25 > qsMax / 1000 Then
+                                ' This cap sets qs_Dmoins25 equal to qsMax in MPa, which is the value
                                 ' that is later averaged with Qs_Zinf_MPa/Qs_Zsup_MPa at the D−25
                                 ' split.
-                                qs_Dmoins25 = qsMax
+                                qs_Dmoins25 = qsMax / 1000
                             End If
                             '==> Pour le calcul de Qs (Zinf et zsup), selon L'article 5.611 c'est une moyenne des résistances de cone sur qc 
                             If .Jupe = True Then
@@ -918,14 +917,14 @@ Partial Module CalculJalreZa
         If qsMax = 1000 Then
             Msg = "S.O"
         Else
-            Msg = qsMax.ToString("#0.000")
+            Msg = (qsMax / 1000).ToString("#0.000")
         End If
         rtf.DeclareCell(700, -16777216, RtfAnsiTextWriter.VerticalAlign.Top, 10, 10, 10, 10)
         rtf.BeginCell(True)
         rtf.WriteString(Msg)
         rtf.EndCell()
-        If qs > qsMax Then
-            qs = qsMax
+        If qs > qsMax / 1000 Then
+            qs = qsMax / 1000
         End If
         rtf.DeclareCell(700, -16777216, RtfAnsiTextWriter.VerticalAlign.Top, 10, 10, 10, 10)
         rtf.BeginCell(True)

@@ -91,4 +91,13 @@ Public Class CalculTests
         Assert.Contains("|11.50|13.50|32.500|16.250|OK|6.00|77.25|4.75|OK|7.92|0.30|0.30|4.875|1.378|", Note(4, 12))
     End Sub
 
+    ' Marne et profil prolongés à 39 m, D = 38.5 m : D-25 = 13.5 m, qc = 16.75 MPa, qs = 0.1725 limité à
+    ' qsmax = 0.170 MPa ; somme des trapèzes (moitié au-dessus de D-25) 4.830 MN/m, Rs = 9.105 MN.
+    <Fact>
+    Public Sub Modeles4et5_frottement_a_D_moins_25_et_qsmax_en_MPa()
+        Dim Texte = Note(4, 38.5, Base:=39)
+        Assert.Contains("P1|4.830|9.105|", Texte)
+        Assert.Contains("|17.500|1.40|0.0015|0.1|0.25|0.175|0.170|0.170|", Texte)
+    End Sub
+
 End Class
