@@ -140,7 +140,7 @@ Enfin:
                         Next i_1
 Plf_ok3:
                         En = 0
-                        For i_1 = 0 To i_2 - 1
+                        For i_1 = 0 To i_ple - 1
                             ' Trapezoid rule between consecutive measures. Example: 2 m to 4 m
                             ' with Pl 1.0 and 1.4 adds 2 × 1.2 = 2.4.
                             En = En + (.MesurePressio(i_1 + 1).Z - .MesurePressio(i_1).Z) *
@@ -326,7 +326,7 @@ Enfin5:
 
                 ' Shows the first and last sounding values, not the minimum and maximum.
                 rtf.WriteString("ple variable, de " & ple_qcei(0).ToString("#0.00") & " MPa à " &
-                              ple_qcei(ple_qcei.Length - 1).ToString("#0.00") &
+                              ple_qcei(SondagesPressio.Count - 1).ToString("#0.00") &
                               " MPa - Pression limite nette équivalente")
                 rtf.NewLine()
                 rtf.WriteString("De variable, compris entre De min = " & Def_min.ToString("#0.00") &
@@ -357,7 +357,7 @@ Enfin5:
                 rtf.NewLine()
             Case 5
                 rtf.WriteString("qce variable, de " & ple_qcei(0).ToString("#0.00") & " MPa à " &
-                              ple_qcei(ple_qcei.Length - 1).ToString("#0.00") &
+                              ple_qcei(SondagePenetro.Count - 1).ToString("#0.00") &
                               " MPa - Résistance à la pénétration équivalente")
                 rtf.NewLine()
                 rtf.WriteString("De variable, compris entre De min = " & Def_min.ToString("#0.00") &

@@ -100,4 +100,13 @@ Public Class CalculTests
         Assert.Contains("|17.500|1.40|0.0015|0.1|0.25|0.175|0.170|0.170|", Texte)
     End Sub
 
+    ' Bloc : modèle 2, trapèzes de 1 à 12 m = 16.79 MPa.m / 2.70 = 6.22 m ; modèles 3 et 5 avec un seul
+    ' sondage, la valeur finale est celle de ce sondage.
+    <Fact>
+    Public Sub Effet_de_bloc_s_arrete_a_D_et_cite_le_dernier_sondage()
+        Assert.Contains("De  = 6.22 m", Note(2, 12, Groupe:=True))
+        Assert.Contains("ple variable, de 2.70 MPa à 2.70 MPa", Note(3, 12, Groupe:=True))
+        Assert.Contains("qce variable, de 16.25 MPa à 16.25 MPa", Note(5, 12, Groupe:=True))
+    End Sub
+
 End Class
