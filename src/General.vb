@@ -574,6 +574,8 @@ Module General
                 lol = "Les valeurs pénétrométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
                 rtf.NewLine()
         End Select
+        rtf.WriteString(lol)
+        rtf.NewLine()
         rtf.WriteString("Selon l'annexe nationale à l'EC7-1, l'approche de calcul 2 a été adoptée dans le cadre de cette note de calcul.")
         rtf.NewLine()
         rtf.WriteString("Elle utilise la combinaison des facteurs partiels suivants pour les situations permanentes et transitoires : A1 + M1 + R2")
@@ -957,6 +959,7 @@ Module General
                     rtf.NewLine()
                     With Aff
                         rtf.WriteString("Zone d'investigation géotechnique :  Longueur = " & Aff.SurfInvestGeotechLongueur.ToString("#0.00") & " m x Largeur = " & Aff.SurfInvestGeotechLargeur.ToString("#0.00") & " m")
+                        rtf.NewLine()
                     End With
                     If Pieux.Tassement = True Then
                         rtf.WriteString("Tassement : un calcul de tassement a été demandé. Voir § correspondant en fin de note de calcul.")

@@ -109,4 +109,12 @@ Public Class CalculTests
         Assert.Contains("qce variable, de 16.25 MPa à 16.25 MPa", Note(5, 12, Groupe:=True))
     End Sub
 
+    <Fact>
+    Public Sub Note_ecrit_la_source_des_valeurs_et_la_zone_d_investigation_sur_sa_ligne()
+        Assert.Contains(vbLf & "Le Modèle géologique de terrain pour la détermination des valeurs pressiométriques", Note(1, 12))
+        Dim Texte = Note(3, 12)
+        Assert.Contains(vbLf & "Les valeurs pressiométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien.", Texte)
+        Assert.Contains("Largeur = 0.00 m" & vbLf & "Tassement", Texte)
+    End Sub
+
 End Class
