@@ -883,10 +883,10 @@ Module General
                         Dim grp As Graphics
                         grp = Graphics.FromImage(memory_image)
                         Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         grp.Dispose()
                         rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
@@ -931,10 +931,10 @@ Module General
                         Dim grp As Graphics
                         grp = Graphics.FromImage(memory_image)
                         Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         grp.Dispose()
                         rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _

@@ -1,6 +1,4 @@
-Imports System.Globalization
 Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Jalreza
 
 ''' <summary>
@@ -10,10 +8,7 @@ Imports Jalreza
 Public Class CalculTests
     Inherits Commun
 
-    Private Declare Function unlink Lib "libc" (Chemin As String) As Integer
-
     Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16) As String
-        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Aff.ModeleCalcul = Modele
         Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
                                    .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe,
@@ -36,8 +31,6 @@ Public Class CalculTests
         SondagePenetro = New List(Of clsSondagePenetrometrique) From {Penetro}
         If Modele > 3 Then Pieux.Verif_Encastrement_Penetro(Penetro) Else Pieux.Verif_Encastrement_Pressio(Pressio)
 
-        ' L'image du sol est enregistrée par GDI+ sous un nom à « \ » que Mono ne retrouve pas pour l'effacer.
-        File.WriteAllText("test1.bmp", "")
         Dim writer As New StringWriter, Verif As Boolean = True
         Dim rtf As New To_Rtf.RtfAnsiTextWriter(writer, New System.Drawing.Font(System.Drawing.FontFamily.GenericSerif, 12))
         Pieux_Ecriture_Hypothese_Note_de_calcul(rtf)
@@ -48,7 +41,6 @@ Public Class CalculTests
             Case 5 : Calcul_Pieu_Portance_PieuModele_Penetrometrique(rtf, Verif)
         End Select
         rtf.Generate()
-        unlink(Repertoire & "\test1.bmp")
         Dim Texte = Regex.Replace(writer.ToString(), "\{\\pict[^}]*\}", "").Replace("\line ", vbLf).Replace("\cell ", "|")
         Texte = Regex.Replace(Texte, "\\'([0-9a-f]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
         Texte = Regex.Replace(Texte, "\\u(-?\d+)\?", Function(m) ChrW(CInt(m.Groups(1).Value) And &HFFFF))
