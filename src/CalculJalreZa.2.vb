@@ -364,7 +364,7 @@ Partial Module CalculJalreZa
                             Exit For
                         End If
                     Next iBoucle
-                    If iSup < jInf - 1 Then
+                    If iSup < jInf Then
                         For iTroncon = iSup To jInf - 1
                             Integrale_Pl = (.Item(iTroncon + 1).Z - .Item(iTroncon).Z) * (.Item(iTroncon + 1).Pl + .Item(iTroncon).Pl) / 2 + Integrale_Pl
                         Next iTroncon
@@ -427,12 +427,11 @@ Partial Module CalculJalreZa
                 Cote_Cumul = 0
                 For iBoucle = 1 To .Count
                     Cote_Cumul = .Item(iBoucle - 1).hcouche + Cote_Cumul
-                    ' Borne_Sup still holds D+3a under model 1, but model 2 reset it to D, so
-                    ' KpMax comes from the layer containing D+3a or D depending on the model.
+                    ' KpMax comes from the layer containing D in both models.
                     ' Depths are cumulated from hcouche, so layers are taken as contiguous from 0.
-                    ' If Borne_Sup is at or below the last layer's base, KpMax_Determination is
+                    ' If D is at or below the last layer's base, KpMax_Determination is
                     ' never called and KpMax keeps its initial 0.
-                    If Borne_Sup < Cote_Cumul Then
+                    If General.Pieux.D < Cote_Cumul Then
                         KpMax_Determination(.Item(iBoucle - 1).Categorie, KpMax)
                         Exit For
                     End If
@@ -654,12 +653,12 @@ Partial Module CalculJalreZa
                     Else
                         iInf = iSup
                     End If
+                    ' The layer holding D is the first whose base lies below it; a tip in layer 0
+                    ' gives iInf = -1 and no full layer.
                     For iBoucle = 1 To .Count
-                        If General.Pieux.D < .Item(iBoucle - 1).Ztoit Then
+                        If General.Pieux.D < .Item(iBoucle - 1).Zbase Then
                             iSup = iBoucle - 1
-                            If iSup > 0.1 Then
-                                iInf = iSup - 1
-                            End If
+                            iInf = iSup - 1
                             Exit For
                         End If
                     Next iBoucle

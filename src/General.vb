@@ -574,6 +574,8 @@ Module General
                 lol = "Les valeurs pénétrométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
                 rtf.NewLine()
         End Select
+        rtf.WriteString(lol)
+        rtf.NewLine()
         rtf.WriteString("Selon l'annexe nationale à l'EC7-1, l'approche de calcul 2 a été adoptée dans le cadre de cette note de calcul.")
         rtf.NewLine()
         rtf.WriteString("Elle utilise la combinaison des facteurs partiels suivants pour les situations permanentes et transitoires : A1 + M1 + R2")
@@ -881,10 +883,10 @@ Module General
                         Dim grp As Graphics
                         grp = Graphics.FromImage(memory_image)
                         Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         grp.Dispose()
                         rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
@@ -929,10 +931,10 @@ Module General
                         Dim grp As Graphics
                         grp = Graphics.FromImage(memory_image)
                         Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         grp.Dispose()
                         rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Directory.GetCurrentDirectory.ToString + "\" + "test1.bmp")
+                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
@@ -957,6 +959,7 @@ Module General
                     rtf.NewLine()
                     With Aff
                         rtf.WriteString("Zone d'investigation géotechnique :  Longueur = " & Aff.SurfInvestGeotechLongueur.ToString("#0.00") & " m x Largeur = " & Aff.SurfInvestGeotechLargeur.ToString("#0.00") & " m")
+                        rtf.NewLine()
                     End With
                     If Pieux.Tassement = True Then
                         rtf.WriteString("Tassement : un calcul de tassement a été demandé. Voir § correspondant en fin de note de calcul.")

@@ -25,6 +25,8 @@ Partial Class frmMenu
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.MnuPressioModeleTerrain = New System.Windows.Forms.ToolStripMenuItem()
         Me.MnuPressioPieuModele = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MnuPenetroModeleTerrain = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MnuPenetroPieuModele = New System.Windows.Forms.ToolStripMenuItem()
         Me.MnuConfiguration = New System.Windows.Forms.ToolStripMenuItem()
         Me.MnuQuitter = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
@@ -32,10 +34,10 @@ Partial Class frmMenu
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuPressioModeleTerrain, Me.MnuPressioPieuModele, Me.MnuConfiguration, Me.MnuQuitter})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuPressioModeleTerrain, Me.MnuPressioPieuModele, Me.MnuPenetroModeleTerrain, Me.MnuPenetroPieuModele, Me.MnuConfiguration, Me.MnuQuitter})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
-        Me.MenuStrip1.Size = New System.Drawing.Size(784, 24)
+        Me.MenuStrip1.Size = New System.Drawing.Size(1100, 24)
         Me.MenuStrip1.TabIndex = 0
         '
         'MnuPressioModeleTerrain
@@ -49,6 +51,18 @@ Partial Class frmMenu
         Me.MnuPressioPieuModele.Name = "MnuPressioPieuModele"
         Me.MnuPressioPieuModele.Size = New System.Drawing.Size(170, 20)
         Me.MnuPressioPieuModele.Text = "Pressiomètre – Pieu modèle"
+        '
+        'MnuPenetroModeleTerrain
+        '
+        Me.MnuPenetroModeleTerrain.Name = "MnuPenetroModeleTerrain"
+        Me.MnuPenetroModeleTerrain.Size = New System.Drawing.Size(200, 20)
+        Me.MnuPenetroModeleTerrain.Text = "Pénétromètre – Modèle de terrain"
+        '
+        'MnuPenetroPieuModele
+        '
+        Me.MnuPenetroPieuModele.Name = "MnuPenetroPieuModele"
+        Me.MnuPenetroPieuModele.Size = New System.Drawing.Size(170, 20)
+        Me.MnuPenetroPieuModele.Text = "Pénétromètre – Pieu modèle"
         '
         'MnuConfiguration
         '
@@ -66,7 +80,7 @@ Partial Class frmMenu
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(784, 261)
+        Me.ClientSize = New System.Drawing.Size(1100, 261)
         Me.Controls.Add(Me.MenuStrip1)
         Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "frmMenu"
@@ -81,6 +95,8 @@ Partial Class frmMenu
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents MnuPressioModeleTerrain As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuPressioPieuModele As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPenetroModeleTerrain As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPenetroPieuModele As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuConfiguration As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuQuitter As System.Windows.Forms.ToolStripMenuItem
 End Class

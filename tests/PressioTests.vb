@@ -46,10 +46,6 @@ Public Class PressioTests
         Dim Texte As New StringWriter
         Dim Rtf As New To_Rtf.RtfAnsiTextWriter(Texte, New Font(FontFamily.GenericSerif, 12.0F))
         Dim Verif As Boolean = True
-        ' Les modèles 1 et 2 effacent test1.bmp du répertoire courant après le dessin du profil ;
-        ' sous Mono, Image.Save l'écrit ailleurs (« \ » non converti) et l'effacement échouerait
-        ' sur un message.
-        File.WriteAllText("test1.bmp", "")
         Pieux_Ecriture_Hypothese_Note_de_calcul(Rtf)
         If Aff.ModeleCalcul = 3 Then
             Calcul_Pieu_Portance_PieuModele_Pressiometrique(Rtf, Verif)

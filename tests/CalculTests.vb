@@ -1,0 +1,112 @@
+Imports System.Text.RegularExpressions
+Imports Jalreza
+
+''' <summary>
+''' Pieu foré simple (FS, catégorie 1, classe 1) et sol de référence de l'issue 6, posés dans General
+''' comme les formulaires les posent, puis note de calcul du modèle demandé en texte simple.
+''' </summary>
+Public Class CalculTests
+    Inherits Commun
+
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16) As String
+        Aff.ModeleCalcul = Modele
+        Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
+                                   .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe,
+                                   .ef_Gr_mx = 2, .ef_Gr_my = 2, .ef_Gr_nx = 2, .ef_Gr_ny = 2, .ef_Gr_dx = 1.5, .ef_Gr_dy = 1.5}
+        Pieux.Geometrie()
+        Dim Pressio As New clsSondagePressio, Penetro As New clsSondagePenetrometrique
+        For Each c In {({0, 2, 1, 1, 0.5, 4}), ({2, 5, 2, 2, 0.9, 8}), ({5, 9, 4, 3, 1.5, 15}), ({9, Base, 6, 5, 2.5, 30})}
+            Dim Pen = If(Modele > 3, c(3), c(2))
+            Pressio.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .Pl = c(4), .Em = c(5), .NomLithologie = "c"})
+            Penetro.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .NomLithologie = "c"})
+        Next
+        For z = 1 To Base
+            Dim Pl = If(z <= 2, 0.5, If(z <= 5, 0.8 + 0.03 * z, If(z <= 9, 1.3 + 0.05 * z, 2.2 + 0.04 * z)))
+            Pressio.MesurePressio.Add(New clsValPressio With {.Z = z, .Pl = Pl, .Pf = 0.6 * Pl, .Em = If(z <= 2, 4, If(z <= 5, 8, If(z <= 9, 15, 30)))})
+            Dim a = If(z <= 2, 0.5, If(z <= 5, 0.3, If(z <= 9, 1, 0.5)))
+            Penetro.MesurePenetro.Add(New clsValPenetro With {.Zh = z - 1, .Zb = z, .a = a, .b = If(z <= 2, 1, If(z <= 5, 2, If(z <= 9, 3, 10)))})
+        Next
+        Pressio.Caracteristique_Sondage() : Penetro.Caracteristique_Sondage()
+        SondageModele = Pressio : SondagesPressio = New List(Of clsSondagePressio) From {Pressio}
+        SondagePenetro = New List(Of clsSondagePenetrometrique) From {Penetro}
+        If Modele > 3 Then Pieux.Verif_Encastrement_Penetro(Penetro) Else Pieux.Verif_Encastrement_Pressio(Pressio)
+
+        Dim writer As New StringWriter, Verif As Boolean = True
+        Dim rtf As New To_Rtf.RtfAnsiTextWriter(writer, New System.Drawing.Font(System.Drawing.FontFamily.GenericSerif, 12))
+        Pieux_Ecriture_Hypothese_Note_de_calcul(rtf)
+        Select Case Modele
+            Case 1, 2 : Calcul_Pieu_Portance_ModeleTerrain_Pressiometrique(rtf, Verif)
+            Case 3 : Calcul_Pieu_Portance_PieuModele_Pressiometrique(rtf, Verif)
+            Case 4 : Calcul_Pieu_Portance_ModeleTerrain_Penetrometrique(rtf, Verif)
+            Case 5 : Calcul_Pieu_Portance_PieuModele_Penetrometrique(rtf, Verif)
+        End Select
+        rtf.Generate()
+        Dim Texte = Regex.Replace(writer.ToString(), "\{\\pict[^}]*\}", "").Replace("\line ", vbLf).Replace("\cell ", "|")
+        Texte = Regex.Replace(Texte, "\\'([0-9a-f]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
+        Texte = Regex.Replace(Texte, "\\u(-?\d+)\?", Function(m) ChrW(CInt(m.Groups(1).Value) And &HFFFF))
+        Return Regex.Replace(Texte, "\\[a-z]+-?\d* ?|[{}]", "")
+    End Function
+
+    ' Somme des couches à la main, Ps = 1.885 : pointe à 7 m dans les sables (2 x 0.03772 + 3 x 0.04496
+    ' + 2 x 0.06260) x Ps = 0.6324 MN ; pointe à 12 m dans la dernière couche, inchangée.
+    <Fact>
+    Public Sub Modele1_frottement_somme_les_couches_jusqu_a_celle_de_la_pointe()
+        Assert.Contains("sur 3 tronçons, de 0 m à D (= 7.00 m), ʃqs = 0.34 MN/m." & vbLf & "Valeur de la résistance de frottement axial du pieu, Rs = 0.6324 MN", Note(1, 7))
+        Assert.Contains("Rs = 1.7162 MN", Note(1, 12))
+    End Sub
+
+    ' Kp pris dans la couche de la pointe (Def/B > 5) : à 8 m les sables, 0.2827 x 1.10 x 1.50 = 0.4665 MN ;
+    ' à 15 m la marne, 0.2827 x 1.45 x 2.50 = 1.0249 MN.
+    <Fact>
+    Public Sub Modele1_KpMax_vient_de_la_couche_de_la_pointe()
+        Dim Texte = Note(1, 8)
+        Assert.Contains("KpMax = 1.10", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.4665 MN", Texte)
+        Assert.Contains("Rb (= aire.qb) : 1.0249 MN", Note(1, 15))
+    End Sub
+
+    ' Ø 0.15 m, D-hD = 10.5 m : 0.5 x (2.62 + 2.64) / 2 + (2.64 + 2.68) / 2 = 3.98 MPa.m, Def/B > 5 d'où
+    ' Rb = 0.01767 x 1.45 x 2.70 = 0.0692 MN. Bloc du modèle 3 à D = 2.5 m : De = (0.25 + 0.5 + 0.29875) / 0.80.
+    <Fact>
+    Public Sub Modeles2et3_Def_integre_tous_les_troncons_jusqu_a_D()
+        Dim Texte = Note(2, 12, 0.15)
+        Assert.Contains("P*l(z)dz = 3.98 MPa.m.", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.0692 MN", Texte)
+        Assert.Contains("|1.50|3.98|1.47|OK|9.81|1.45|1.45|3.915|0.069|", Note(3, 12, 0.15))
+        Assert.Contains("De min = 1.31 m", Note(3, 2.5, 0.15, True))
+    End Sub
+
+    ' D = 12 m, qc = 0.5 z + 10 de D-b = 11.5 m à D+3a = 13.5 m : 2 x 16.25 = 32.5 MPa.m, qce = 16.25 MPa,
+    ' Rb = 0.2827 x 0.30 x 16.25 = 1.378 MN ; le modèle 5 passe par le même calcul.
+    <Fact>
+    Public Sub Modeles4et5_qce_ne_compte_pas_deux_fois_le_premier_troncon()
+        Assert.Contains("|11.50|13.50|32.500|16.250|OK|6.00|77.25|4.75|OK|7.92|0.30|0.30|4.875|1.378|", Note(4, 12))
+    End Sub
+
+    ' Marne et profil prolongés à 39 m, D = 38.5 m : D-25 = 13.5 m, qc = 16.75 MPa, qs = 0.1725 limité à
+    ' qsmax = 0.170 MPa ; somme des trapèzes (moitié au-dessus de D-25) 4.830 MN/m, Rs = 9.105 MN.
+    <Fact>
+    Public Sub Modeles4et5_frottement_a_D_moins_25_et_qsmax_en_MPa()
+        Dim Texte = Note(4, 38.5, Base:=39)
+        Assert.Contains("P1|4.830|9.105|", Texte)
+        Assert.Contains("|17.500|1.40|0.0015|0.1|0.25|0.175|0.170|0.170|", Texte)
+    End Sub
+
+    ' Bloc : modèle 2, trapèzes de 1 à 12 m = 16.79 MPa.m / 2.70 = 6.22 m ; modèles 3 et 5 avec un seul
+    ' sondage, la valeur finale est celle de ce sondage.
+    <Fact>
+    Public Sub Effet_de_bloc_s_arrete_a_D_et_cite_le_dernier_sondage()
+        Assert.Contains("De  = 6.22 m", Note(2, 12, Groupe:=True))
+        Assert.Contains("ple variable, de 2.70 MPa à 2.70 MPa", Note(3, 12, Groupe:=True))
+        Assert.Contains("qce variable, de 16.25 MPa à 16.25 MPa", Note(5, 12, Groupe:=True))
+    End Sub
+
+    <Fact>
+    Public Sub Note_ecrit_la_source_des_valeurs_et_la_zone_d_investigation_sur_sa_ligne()
+        Assert.Contains(vbLf & "Le Modèle géologique de terrain pour la détermination des valeurs pressiométriques", Note(1, 12))
+        Dim Texte = Note(3, 12)
+        Assert.Contains(vbLf & "Les valeurs pressiométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien.", Texte)
+        Assert.Contains("Largeur = 0.00 m" & vbLf & "Tassement", Texte)
+    End Sub
+
+End Class
