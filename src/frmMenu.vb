@@ -6,29 +6,16 @@ Public Class frmMenu
 
     ' Pressiomètre : le modèle de terrain (1, les boutons radio de la fenêtre passent au 2) ou le
     ' pieu modèle (3).
-    Private Sub MnuPressioModeleTerrain_Click(sender As Object, e As EventArgs) Handles MnuPressioModeleTerrain.Click
-        Aff.ModeleCalcul = 1
+    Private Sub MnuPressio_Click(sender As Object, e As EventArgs) Handles MnuPressioModeleTerrain.Click, MnuPressioPieuModele.Click
+        Aff.ModeleCalcul = If(sender Is MnuPressioModeleTerrain, 1, 3)
         Me.Visible = False
         Dim FrmPressio As New frmPieu_Terrain_Pressio
         FrmPressio.Show()
     End Sub
 
-    Private Sub MnuPressioPieuModele_Click(sender As Object, e As EventArgs) Handles MnuPressioPieuModele.Click
-        Aff.ModeleCalcul = 3
-        Me.Visible = False
-        Dim FrmPressio As New frmPieu_Terrain_Pressio
-        FrmPressio.Show()
-    End Sub
-
-    Private Sub MnuPenetroModeleTerrain_Click(sender As Object, e As EventArgs) Handles MnuPenetroModeleTerrain.Click
-        Aff.ModeleCalcul = 4
-        Me.Visible = False
-        Dim FrmPenetro As New frmPieu_Terrain_Penetro
-        FrmPenetro.Show()
-    End Sub
-
-    Private Sub MnuPenetroPieuModele_Click(sender As Object, e As EventArgs) Handles MnuPenetroPieuModele.Click
-        Aff.ModeleCalcul = 5
+    ' Pénétromètre : le modèle de terrain (4) ou le pieu modèle (5).
+    Private Sub MnuPenetro_Click(sender As Object, e As EventArgs) Handles MnuPenetroModeleTerrain.Click, MnuPenetroPieuModele.Click
+        Aff.ModeleCalcul = If(sender Is MnuPenetroModeleTerrain, 4, 5)
         Me.Visible = False
         Dim FrmPenetro As New frmPieu_Terrain_Penetro
         FrmPenetro.Show()

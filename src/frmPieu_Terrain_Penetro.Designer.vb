@@ -883,7 +883,7 @@ Partial Class frmPieu_Terrain_Penetro
         '
         Me.CbPieuGeometrie.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CbPieuGeometrie.FormattingEnabled = True
-        Me.CbPieuGeometrie.Items.AddRange(New Object() {"Circulaire", "Rectangulaire", "Cruciforme"})
+        Me.CbPieuGeometrie.Items.AddRange(New Object() {"Circulaire", "Rectangulaire", "Rectangulaire arrondi"})
         Me.CbPieuGeometrie.Location = New System.Drawing.Point(170, 317)
         Me.CbPieuGeometrie.Name = "CbPieuGeometrie"
         Me.CbPieuGeometrie.Size = New System.Drawing.Size(219, 21)
