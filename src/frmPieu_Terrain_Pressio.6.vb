@@ -15,7 +15,9 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         With DgvLithologieModTerrain
             ' Columns are cleared first so that switching between the two layouts does not append
-            ' a second set of columns.
+            ' a second set of columns. The current cell is dropped first: under Mono, clearing
+            ' the columns with a current cell loses the new row for good.
+            .CurrentCell = Nothing
             .Columns.Clear()
             .Location = New Point(8, 116)
             .Width = 814
@@ -45,6 +47,7 @@ Partial Public Class frmPieu_Terrain_Pressio
     End Sub
     Private Sub Affichage_DgvLithologieModTerrain_Sondage()
         With DgvLithologieModTerrain
+            .CurrentCell = Nothing
             .Columns.Clear()
             .Location = New Point(320, 116)
             .Width = 540

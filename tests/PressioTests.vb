@@ -86,6 +86,8 @@ Public Class PressioTests
     <Fact>
     Public Sub Les_profils_se_chargent_et_le_modele_2_donne_la_note()
         Using F = Fenetre(1)
+            ' Une cellule du tableau est sélectionnée, comme après un clic dans l'onglet.
+            F.DgvLithologieModTerrain.CurrentCell = F.DgvLithologieModTerrain.Item(0, 0)
             Appel(F, "Lecture_DataPressioLithoValCar", Profil("Date: 2024-03-15", "Nappe: 3.50", "Ztoit Zbase Pl* Lithologie Classe",
                                                              "0.00 4.00 0.60 argile limoneuse 1", "4.00 15.00 1.80 sables et graves 4"), True)
             Appel(F, "Affichage_onglet2")
