@@ -8,10 +8,10 @@ Imports Jalreza
 Public Class CalculTests
     Inherits Commun
 
-    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16) As String
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False) As String
         Aff.ModeleCalcul = Modele
         Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
-                                   .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe,
+                                   .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe, .Tassement = Tassement,
                                    .ef_Gr_mx = 2, .ef_Gr_my = 2, .ef_Gr_nx = 2, .ef_Gr_ny = 2, .ef_Gr_dx = 1.5, .ef_Gr_dy = 1.5}
         Pieux.Geometrie()
         Dim Pressio As New clsSondagePressio, Penetro As New clsSondagePenetrometrique
@@ -99,6 +99,16 @@ Public Class CalculTests
         Assert.Contains("De  = 6.22 m", Note(2, 12, Groupe:=True))
         Assert.Contains("ple variable, de 2.70 MPa à 2.70 MPa", Note(3, 12, Groupe:=True))
         Assert.Contains("qce variable, de 16.25 MPa à 16.25 MPa", Note(5, 12, Groupe:=True))
+    End Sub
+
+    ' Les options effet de groupe et tassement ajoutent chacune leur section à la note.
+    <Fact>
+    Public Sub Options_groupe_et_tassement_ajoutent_leur_section()
+        Dim Sans = Note(1, 12), Avec = Note(1, 12, Groupe:=True, Tassement:=True)
+        For Each Section In {"Effet de groupe lié au rapprochement des pieux", "Evaluation des tassements"}
+            Assert.DoesNotContain(Section, Sans)
+            Assert.Contains(Section, Avec)
+        Next
     End Sub
 
     <Fact>
