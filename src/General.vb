@@ -12,6 +12,15 @@ Module General
     Public Aff As New clsAffaire
 
     ''' <summary>
+    ''' Index de CbPieuType des deux fenêtres de calcul, dans l'ordre des libellés de la note :
+    ''' catégorie et abréviation du pieu. Classe de chaque catégorie 1 à 20 suivant le tableau A.1
+    ''' de la NF P94-262.
+    ''' </summary>
+    Public ReadOnly CategoriesPieu() As Integer = {1, 2, 3, 4, 5, 5, 5, 6, 6, 7, 8, 9, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 19, 20, 20}
+    Public ReadOnly AbreviationsPieu() As String = {"FS", "FB", "FTP", "FTR", "FSR", "FBR", "PU", "FTC", "FTCD", "VM", "VT", "BPF", "BPR", "BE", "BM", "BAF", "BAO", "HB", "HBi", "PP", "M1", "M2", "PIGU", "MIGU", "PIRS", "MIRS"}
+    Public ReadOnly ClassesPieu() As Integer = {1, 1, 1, 1, 1, 2, 3, 3, 4, 4, 4, 4, 5, 6, 6, 7, 8, 8, 8, 8}
+
+    ''' <summary>
     ''' Replaces slashes, spaces and colons with underscores, so "day/month/year hh:mm:ss" becomes
     ''' "day_month_year_hh_mm_ss". The caller's string is unchanged, since it is passed ByVal.
     ''' </summary>

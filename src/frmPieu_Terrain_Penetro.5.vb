@@ -565,15 +565,6 @@ Partial Public Class frmPieu_Terrain_Penetro
     End Sub
 
     ''' <summary>
-    ''' Index de CbPieuType, dans l'ordre d'Affichage_onglet1 et des libellés de la note : catégorie
-    ''' et abréviation du pieu. Classe de chaque catégorie 1 à 20 suivant le tableau A.1 de la
-    ''' NF P94-262.
-    ''' </summary>
-    Private ReadOnly CategoriesPieu() As Integer = {1, 2, 3, 4, 5, 5, 5, 6, 6, 7, 8, 9, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 19, 20, 20}
-    Private ReadOnly AbreviationsPieu() As String = {"FS", "FB", "FTP", "FTR", "FSR", "FBR", "PU", "FTC", "FTCD", "VM", "VT", "BPF", "BPR", "BE", "BM", "BAF", "BAO", "HB", "HBi", "PP", "M1", "M2", "PIGU", "MIGU", "PIRS", "MIRS"}
-    Private ReadOnly ClassesPieu() As Integer = {1, 1, 1, 1, 1, 2, 3, 3, 4, 4, 4, 4, 5, 6, 6, 7, 8, 8, 8, 8}
-
-    ''' <summary>
     ''' Lecture des données de l'écran, inverse d'Affichage_onglet1 et d'Affichage_onglet2 : le pieu
     ''' dans Pieux, puis les sondages du modèle de calcul dans SondagePenetro. Verif arrive à True et
     ''' n'est mis qu'à False. Une zone vide ou non numérique est signalée par EP1 ; une valeur que

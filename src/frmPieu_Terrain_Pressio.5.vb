@@ -591,12 +591,6 @@ Partial Public Class frmPieu_Terrain_Pressio
         End Select
     End Sub
 
-    ' Catégorie et abréviation de chaque choix de CbPieuType (ordre de la note de calcul), classe
-    ' de chaque catégorie (NF P94-262, tableau A.1).
-    Private ReadOnly CategoriesPieu() As Integer = {1, 2, 3, 4, 5, 5, 5, 6, 6, 7, 8, 9, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 19, 20, 20}
-    Private ReadOnly AbreviationsPieu() As String = {"FS", "FB", "FTP", "FTR", "FSR", "FBR", "PU", "FTC", "FTCD", "VM", "VT", "BPF", "BPR", "BE", "BM", "BAF", "BAO", "HB", "HBi", "PP", "M1", "M2", "PIGU", "MIGU", "PIRS", "MIRS"}
-    Private ReadOnly ClassesPieu() As Integer = {0, 1, 1, 1, 1, 1, 2, 3, 3, 4, 4, 4, 4, 5, 6, 6, 7, 8, 8, 8, 8}
-
     ''' <summary>
     ''' Lecture des deux onglets (l'inverse de Affichage_onglet1 et Affichage_onglet2) dans Pieux,
     ''' SondageModele ou SondagesPressio et Aff. Une zone vide ou non numérique est signalée par EP1,
@@ -626,7 +620,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                 .CotePointe = Valeur(txtCotePointe)
                 .Categorie = CategoriesPieu(CbPieuType.SelectedIndex)
                 .Abreviation = AbreviationsPieu(CbPieuType.SelectedIndex)
-                .Classe = ClassesPieu(.Categorie)
+                .Classe = ClassesPieu(.Categorie - 1)
                 ' Dimensions lues comme Affichage_onglet1 les montre : cm à l'écran (Ab en cm²), m dans le modèle
                 .Geom = 1
                 Select Case .Categorie
