@@ -82,28 +82,22 @@ Partial Module CalculJalreZa
                             End With
                         Next i_1
 
-                        ' Resumes from the next lower index. Whole layers are added while Ztoit ≤
-                        ' Ll. A layer with Ztoit > Ll records i_ple and jumps straight to the
-                        ' layer 0 term.
-                        For i_1 = i_1 - 1 To 1 Step -1
+                        ' Resumes from the next lower index: each layer above the tip's layer is
+                        ' added once, whole, down to layer 1; layer 0 is added below.
+                        For i_1 = i_1 - 1 To 2 Step -1
                             With .Lithologie(i_1 - 1)
-                                If Ll >= .Ztoit Then
-                                    Select Case SondageModele.Plmoyen
-                                        Case False
-                                            En = En + .Pl * (.Zbase - .Ztoit)
-                                        Case True
-                                            En = En + PressionLimiteNette(.Pl, (.Ztoit + .Zbase) / 2) * (.Zbase - .Ztoit)
-                                    End Select
-                                Else
-                                    i_ple = i_1 - 1
-                                    GoTo Enfin
-                                End If
-
+                                Select Case SondageModele.Plmoyen
+                                    Case False
+                                        En = En + .Pl * (.Zbase - .Ztoit)
+                                    Case True
+                                        En = En + PressionLimiteNette(.Pl, (.Ztoit + .Zbase) / 2) * (.Zbase - .Ztoit)
+                                End Select
                             End With
                         Next i_1
 
-' Layer 0 is always added, from the surface to its base.
-Enfin:
+                        ' Layer 0 is added from the surface to its base, unless it holds the tip
+                        ' (i_1 is then 0).
+                        If i_1 = 1 Then
                         Select Case .Plmoyen
                             Case False
                                 En = En + .Lithologie(0).Pl * .Lithologie(0).Zbase
@@ -116,6 +110,7 @@ Enfin:
                                 End If
 
                         End Select
+                        End If
                         ' This is Double division, so a ple_qce of 0 gives infinity or NaN, not an
                         ' exception. Example: En = 12 MPa·m and ple = 2 MPa give De = 6 m.
                         Def_Bloc = En / ple_qce

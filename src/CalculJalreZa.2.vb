@@ -267,10 +267,11 @@ Partial Module CalculJalreZa
                     iInf = 0
                     For iBoucle = .Count To 1 Step -1
                         If General.Pieux.D > .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then     ' recherche du numero de la couche ou se situe la base du pieu
+                            ' La couche de la pointe compte depuis son toit, ou depuis D-hD s'il est dans la couche
                             If General.SondageModele.Plmoyen = False Then                                      ' Méthode historique
-                                Integrale_Pl = .Item(iBoucle - 1).Pl * (General.Pieux.D - .Item(iBoucle - 1).Ztoit)
+                                Integrale_Pl = .Item(iBoucle - 1).Pl * (General.Pieux.D - Max(.Item(iBoucle - 1).Ztoit, Borne_Inf))
                             ElseIf General.SondageModele.Plmoyen = True Then
-                                Integrale_Pl = PressionLimiteNette(.Item(iBoucle - 1).Pl, (.Item(iBoucle - 1).Ztoit + General.Pieux.D) / 2) * (General.Pieux.D - .Item(iBoucle - 1).Ztoit)
+                                Integrale_Pl = PressionLimiteNette(.Item(iBoucle - 1).Pl, (Max(.Item(iBoucle - 1).Ztoit, Borne_Inf) + General.Pieux.D) / 2) * (General.Pieux.D - Max(.Item(iBoucle - 1).Ztoit, Borne_Inf))
                             End If
                             Exit For
                         End If
@@ -280,23 +281,21 @@ Partial Module CalculJalreZa
                     ' leaves iBoucle at 0, it becomes -1, and the upward walk is skipped.
                     iBoucle = iBoucle - 1
                     If iBoucle > 0 Then
-                        ' The test sits at the end of the loop, so the first layer above is always
-                        ' added in full. The Exit Do at 0 keeps the condition from reading
-                        ' .Item(-1).
-                        Do  ' calcul de la valeur d'intégration complète jusqu'à la couche sous jacente
+                        ' Whole layers are added while their top is at or below D-hD; layer 0 is
+                        ' left to the surface branch below.
+                        Do While iBoucle > 1 AndAlso Borne_Inf <= .Item(iBoucle - 1).Ztoit  ' calcul de la valeur d'intégration complète jusqu'à la couche sous jacente
                             If General.SondageModele.Plmoyen = False Then
                                 Integrale_Pl = .Item(iBoucle - 1).Pl * (.Item(iBoucle - 1).Zbase - .Item(iBoucle - 1).Ztoit) + Integrale_Pl
                             ElseIf General.SondageModele.Plmoyen = True Then
                                 Integrale_Pl = PressionLimiteNette(.Item(iBoucle - 1).Pl, (.Item(iBoucle - 1).Ztoit + .Item(iBoucle - 1).Zbase) / 2) * (.Item(iBoucle - 1).Zbase - .Item(iBoucle - 1).Ztoit) + Integrale_Pl
                             End If
                             iBoucle = iBoucle - 1
-                            If iBoucle = 0 Then Exit Do
-                        Loop While Borne_Inf >= .Item(iBoucle - 1).Ztoit
+                        Loop
                     End If
+                    ' Nothing is left to add when D-hD lies in the tip's layer, or the tip in layer 0.
                     ' A D-hD within 0.1 m of the surface is treated as reaching the surface.
-                    If Borne_Inf > 0.1 Then   ' la base du pieu a t-elle dépassé la 1er couche?
-                        ' All layers above have been consumed, so the first layer is used.
-                        If iBoucle = 0 Then iBoucle = 1
+                    If iBoucle < 1 OrElse Borne_Inf >= .Item(iBoucle - 1).Zbase Then
+                    ElseIf Borne_Inf > 0.1 Then   ' la base du pieu a t-elle dépassé la 1er couche?
                         If General.SondageModele.Plmoyen = False Then
                             Integrale_Pl = .Item(iBoucle - 1).Pl * (.Item(iBoucle - 1).Zbase - Borne_Inf) + Integrale_Pl
                         ElseIf General.SondageModele.Plmoyen = True Then
@@ -305,7 +304,7 @@ Partial Module CalculJalreZa
                                 ' This term is added only when PressionLimiteNette for the first
                                 ' layer at its base is positive, whichever layer iBoucle points
                                 ' to.
-                                Integrale_Pl = PressionLimiteNette(.Item(iBoucle - 1).Pl, (.Item(iBoucle - 1).Ztoit + Borne_Inf) / 2) * (.Item(iBoucle - 1).Zbase - Borne_Inf) + Integrale_Pl
+                                Integrale_Pl = PressionLimiteNette(.Item(iBoucle - 1).Pl, (Borne_Inf + .Item(iBoucle - 1).Zbase) / 2) * (.Item(iBoucle - 1).Zbase - Borne_Inf) + Integrale_Pl
                             End If
                         End If
                     Else

@@ -57,6 +57,47 @@ Public Class PressioTests
         Return Texte.ToString()
     End Function
 
+    ' Le profil pressio_valcar4 des exemples, chargé comme le bouton Charger le charge.
+    Private Shared Sub Valcar4(F As frmPieu_Terrain_Pressio)
+        Appel(F, "Lecture_DataPressioLithoValCar", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples", "pressio_valcar4.txt"), True)
+        Appel(F, "Affichage_onglet2")
+    End Sub
+
+    ' Chaque couche compte une fois entre D-hD et D : Ø 60 cm à 12 m, 0.70 x 0.5 + 1.40 x 4.5 + 2.60 x 1 = 9.25,
+    ' Def = 3.56 m ; à 5 m, 0.25 x 2 + 0.70 x 3 = 2.60 ; Ø 20 cm à 14 m, D-hD dans la couche de la pointe, 2.60 x 2.
+    <Fact>
+    Public Sub Modele_1_Def_compte_chaque_couche_une_fois_entre_D_moins_hD_et_D()
+        For Each Cas In {"12|60|P*l(z)dz = 9.25 MPa.m.|P94.262) = 3.56 m.", "5|60|P*l(z)dz = 2.60 MPa.m.|P94.262) = 3.71 m.", "14|20|P*l(z)dz = 5.20 MPa.m.|P94.262) = 2.00 m."}
+            Dim V = Cas.Split("|"c)
+            Using F = Fenetre(1)
+                Valcar4(F)
+                F.txtCotePointe.Text = V(0) : F.TxtPieuDiam.Text = V(1)
+                Dim Texte = Note(F)
+                Assert.Contains(V(2), Texte)
+                Assert.Contains(V(3), Texte)
+            End Using
+        Next
+    End Sub
+
+    ' Bloc de 3 x 2 pieux (B = 2.10 m) : les couches au-dessus de celle de la pointe comptent une fois, entières.
+    ' Ø 60 cm à 12 m : 12.55 / 2.60 = 4.83 m, De/B 2.30, semi-profonde ; Ø 20 cm à 14 m : 17.75 / 2.60 = 6.83 m.
+    <Fact>
+    Public Sub Modele_1_De_du_bloc_integre_de_la_surface_a_D()
+        For Each Cas In {"12|60|De  = 4.83 m|5 > De/B > 1.5 (= 2.30)", "14|20|De  = 6.83 m|5 > De/B > 1.5 (= 4.02)"}
+            Dim V = Cas.Split("|"c)
+            Using F = Fenetre(1)
+                Valcar4(F)
+                F.txtCotePointe.Text = V(0) : F.TxtPieuDiam.Text = V(1)
+                F.RbtnEffetGroupeAvec.Checked = True
+                F.TxtEffetGroupemx.Text = "3" : F.TxtEffetGroupenx.Text = "2" : F.TxtEffetGroupeDx.Text = "1.5"
+                F.TxtEffetGroupemy.Text = "2" : F.TxtEffetGroupeny.Text = "3" : F.TxtEffetGroupedy.Text = "1.8"
+                Dim Texte = Note(F)
+                Assert.Contains(V(2), Texte)
+                Assert.Contains(V(3), Texte)
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub Le_menu_ouvre_le_modele_de_terrain_et_le_retrouve_a_la_fermeture()
         Dim Menu = Jalreza.My.MyProject.Forms.frmMenu
