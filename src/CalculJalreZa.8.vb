@@ -28,9 +28,14 @@ Partial Module CalculJalreZa
             '-->Récupération du nb de mesures et sauvegarde dans une variable step_Max
             '-->Le step max donne le nb de valeur de Pl à déterminer dans chaque couche de sol
             stepMax = .MesurePenetro.Count
+            ' The measures whose top is at or below D carry no friction: the walk starts at the
+            ' measure that holds D.
+            Do While stepMax > 1 AndAlso .MesurePenetro(stepMax - 1).Zh >= General.Pieux.D
+                stepMax -= 1
+            Loop
 
             ' Layers are walked in reverse index order, in step with the measures being consumed
-            ' from the end of MesurePenetro.
+            ' from the measure that holds D upwards.
             For iLitho As Integer = .Lithologie.Count - 1 To 0 Step -1
 
                 ' Category 0 layers are skipped entirely and contribute no rows and no friction.
@@ -68,9 +73,9 @@ Partial Module CalculJalreZa
 
                     'Sauvegarde des valeurs de qs à Zinf et Zsup
                     Do
-                        ' The measures are read from the deepest upwards. stepMax starts at the
-                        ' measure count and is decremented before use, so the first pass reads the
-                        ' last index. It is not reset per layer, so each measure interval is used
+                        ' The measures are read from the deepest upwards. stepMax starts just
+                        ' after the measure that holds D and is decremented before use, so the
+                        ' first pass reads that measure. It is not reset per layer, so each measure interval is used
                         ' once across all layers.
                         stepMax -= 1
                         ' The arrays are 1-based and index 0 stays unused. Because they start

@@ -114,6 +114,24 @@ Public Class PenetroTests
         F.Close()
     End Sub
 
+    ' Profil penetro_cpt7, D = 9 m : le frottement part de la mesure qui contient D, de 1.40 m (sous le remblai) à 9 m,
+    ' ʃqs = 0.366 MN/m, Rs = π x 0.60 x 0.366 = 0.690 MN ; battu préfabriqué 35 x 45 cm à 11.5 m, 0.586 x 1.60 = 0.938 MN.
+    <Fact>
+    Public Sub Le_frottement_commence_a_la_mesure_qui_contient_D()
+        For Each Cas In {"9|0|0|60||0.366|0.690", "11.5|11|1|35|45|0.586|0.938"}
+            Dim V = Cas.Split("|"c)
+            Dim F = Ouvrir(4)
+            Dim Verif As Boolean = True
+            Appel(F, "Lecture_DataPenetroLitho", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples", "penetro_cpt7.txt"), Verif)
+            Appel(F, "Affichage_onglet2")
+            Pieu(F, V(0))
+            F.CbPieuType.SelectedIndex = CInt(V(1)) : F.CbPieuGeometrie.SelectedIndex = CInt(V(2))
+            F.TxtPieuDiam.Text = V(3) : F.TxtForageLongueur.Text = V(4)
+            Assert.Contains("P1\cell \pard\intbl\qc " & V(5) & "\cell \pard\intbl\qc " & V(6) & "\cell", Note(F))
+            F.Close()
+        Next
+    End Sub
+
     <Fact>
     Public Sub Sauvegarder_puis_charger_rend_le_meme_ecran()
         Dim F = Ouvrir(4)
