@@ -15,8 +15,8 @@ Module Demarrage
     ''' <summary>
     ''' Le point est le séparateur décimal : les zones de saisie changent ',' en '.' et les
     ''' lectures suivent la culture courante. La configuration vient du fichier ini du
-    ''' répertoire courant s'il existe, sinon des valeurs par défaut ; les répertoires des
-    ''' données et des notes de calcul sont créés.
+    ''' répertoire courant s'il existe, sinon des valeurs par défaut, qui y sont alors écrites ;
+    ''' les répertoires des données et des notes de calcul sont créés.
     ''' </summary>
     Public Sub Initialisation()
         Dim Culture As Globalization.CultureInfo = CType(Globalization.CultureInfo.GetCultureInfo("fr-FR").Clone(), Globalization.CultureInfo)
@@ -29,6 +29,7 @@ Module Demarrage
             Lecture_fichier_Ini(FileCfg, Verif)
         Else
             Variables_generales()
+            Ecriture_fichier_Cfg_Ini(FileCfg, Verif)
         End If
         Directory.CreateDirectory(Aff.msgData)
         Directory.CreateDirectory(Aff.msgResult)

@@ -105,8 +105,6 @@ Public Class frmConfig
     ''' </summary>
     Private Sub BtnQuit_Click(sender As Object, e As EventArgs) Handles BtnQuit.Click
 
-        Me.Dispose()
-
         Me.Close()
 
     End Sub
@@ -129,8 +127,6 @@ Public Class frmConfig
         End If
 
         'Quitter le formulaire avec verification du bon fonctionnement du logiciel
-        Me.Dispose()
-
         Me.Close()
 
     End Sub

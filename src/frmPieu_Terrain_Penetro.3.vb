@@ -593,8 +593,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' Et qui sont associées à la combobox. LE sondage choisi est alors affiché
         Dim j As Integer = CbSondages.SelectedIndex + 1
         If SondagePenetro.Count >= j Then
-            Call Affichage_Valeurs_Penetrometriques(DgvCouches, j)
-            Call Affichage_Valeurs_Lithologiques(DgvLithologie, j)
+            Call Affichage_Sondage_PieuModele(j)
         Else
             DgvCouches.Rows.Clear()
             DgvCouches.RowCount = 1
@@ -612,12 +611,16 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Exit Sub
             Case Is = SondagePenetro.Count
                 SondagePenetro.RemoveAt(j - 1)
-                ' The selected sounding is no longer stored, so its grids are shown empty.
-                DgvCouches.Rows.Clear()
-                DgvCouches.RowCount = 1
-                DgvLithologie.Rows.Clear()
-                DgvLithologie.RowCount = 1
-                DgvCouches.Item(0, 0).Selected = True
+                If j = 1 Then
+                    ' No sounding is stored any more, so the grids are shown empty.
+                    DgvCouches.Rows.Clear()
+                    DgvCouches.RowCount = 1
+                    DgvLithologie.Rows.Clear()
+                    DgvLithologie.RowCount = 1
+                    DgvCouches.Item(0, 0).Selected = True
+                Else
+                    Affichage_onglet2()
+                End If
             Case Is < SondagePenetro.Count
 
         End Select

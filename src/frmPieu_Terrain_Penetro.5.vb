@@ -527,33 +527,14 @@ Partial Public Class frmPieu_Terrain_Penetro
                     If .Count > 0 Then
                         LblSondagesNB.Text = .Count.ToString
                         CbSondages.Items.Clear()
-                        ' The combo labels are numbered from 1 while the list is indexed from 0,
-                        ' hence Item(n - 1) below.
+                        ' The combo labels are numbered from 1 while the list is indexed from 0.
                         For n = 1 To .Count
                             CbSondages.Items.Add("Sondage n°" & n.ToString("#0"))
                         Next
                         n = 1
                         CbSondages.Text = "Sondage n°" & n.ToString("#0")
 
-                        'remplissage de la base donnees dans le tableau
-                        Affichage_Valeurs_Penetrometriques(DgvCouches, n)
-                        Affichage_Valeurs_Lithologiques(DgvLithologie, n)
-                        'puits de forage dans modele de Pieu
-                        If .Item(n - 1).NappeEau = True Then
-                            RbtnNappeEauReconnuePM.Checked = True
-                            txtZeauModPieuModele.Visible = True
-                            txtZeauModPieuModele.Text = .Item(n - 1).Zeau.ToString("#0.00")
-                            lblNappeEau_mPM.Visible = True
-                        Else
-                            RbtnNappeEauabsentePM.Checked = True
-                            txtZeauModPieuModele.Visible = False
-                            lblNappeEau_mPM.Visible = False
-                        End If
-                        If .Item(n - 1).Jupe = True Then
-                            ChkbPeneAvecJupePieuModele.Checked = True
-                        Else
-                            ChkbPeneAvecJupePieuModele.Checked = False
-                        End If
+                        Affichage_Sondage_PieuModele(n)
                     Else
                         DgvCouches.Rows.Clear()
                         DgvCouches.RowCount = 1
@@ -562,6 +543,34 @@ Partial Public Class frmPieu_Terrain_Penetro
                     End If
                 End With
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Affichage du sondage n (numéroté à partir de 1) du modèle 5 : ses mesures, sa lithologie,
+    ''' sa nappe et sa jupe.
+    ''' </summary>
+    Private Sub Affichage_Sondage_PieuModele(ByVal n As Integer)
+        'remplissage de la base donnees dans le tableau
+        Affichage_Valeurs_Penetrometriques(DgvCouches, n)
+        Affichage_Valeurs_Lithologiques(DgvLithologie, n)
+        With SondagePenetro(n - 1)
+            'puits de forage dans modele de Pieu
+            If .NappeEau = True Then
+                RbtnNappeEauReconnuePM.Checked = True
+                txtZeauModPieuModele.Visible = True
+                txtZeauModPieuModele.Text = .Zeau.ToString("#0.00")
+                lblNappeEau_mPM.Visible = True
+            Else
+                RbtnNappeEauabsentePM.Checked = True
+                txtZeauModPieuModele.Visible = False
+                lblNappeEau_mPM.Visible = False
+            End If
+            If .Jupe = True Then
+                ChkbPeneAvecJupePieuModele.Checked = True
+            Else
+                ChkbPeneAvecJupePieuModele.Checked = False
+            End If
+        End With
     End Sub
 
     ''' <summary>

@@ -267,8 +267,7 @@ Suite:
 
         If SondagesPressio.Count >= n Then
             '-- Affichage de la lithologie (onglet 2)
-            Affichage_Valeurs_Pressiometriques_PieuModele(n)
-            Affichage_Valeurs_Lithologiques_PieuModele(n)
+            Affichage_Sondage_PieuModele(n)
 
         Else
             '-- Affichage de la lithologie par défaut (onglet 2)

@@ -568,18 +568,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                         Next
                         INdxSondage = 1
                         CbSondages.Text = "Sondage n°" & INdxSondage.ToString("#0")
-                        Affichage_Valeurs_Pressiometriques_PieuModele(INdxSondage)
-                        Affichage_Valeurs_Lithologiques_PieuModele(INdxSondage)
-                        If SondagesPressio(INdxSondage - 1).NappeEau Then
-                            RbtnNappeEauReconnuePM.Checked = True
-                            txtZeauModPieuModele.Visible = True
-                            txtZeauModPieuModele.Text = SondagesPressio(INdxSondage - 1).Zeau.ToString("#0.00")
-                            lblNappeEau_mPM.Visible = True
-                        Else
-                            RbtnNappeEauabsentePM.Checked = True
-                            txtZeauModPieuModele.Visible = False
-                            lblNappeEau_mPM.Visible = False
-                        End If
+                        Affichage_Sondage_PieuModele(INdxSondage)
                     End If
                 End With
                 If Pieux.Tassement Then
@@ -589,6 +578,25 @@ Partial Public Class frmPieu_Terrain_Pressio
                 End If
 
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Affichage du sondage n (numéroté à partir de 1) du modèle 3 : ses mesures, sa lithologie et
+    ''' sa nappe.
+    ''' </summary>
+    Private Sub Affichage_Sondage_PieuModele(ByVal n As Integer)
+        Affichage_Valeurs_Pressiometriques_PieuModele(n)
+        Affichage_Valeurs_Lithologiques_PieuModele(n)
+        If SondagesPressio(n - 1).NappeEau Then
+            RbtnNappeEauReconnuePM.Checked = True
+            txtZeauModPieuModele.Visible = True
+            txtZeauModPieuModele.Text = SondagesPressio(n - 1).Zeau.ToString("#0.00")
+            lblNappeEau_mPM.Visible = True
+        Else
+            RbtnNappeEauabsentePM.Checked = True
+            txtZeauModPieuModele.Visible = False
+            lblNappeEau_mPM.Visible = False
+        End If
     End Sub
 
     ''' <summary>

@@ -4,8 +4,9 @@ Public Class DemarrageTests
     Inherits Commun
 
     <Fact>
-    Public Sub Demarrage_sans_fichier_ini_prend_les_valeurs_par_defaut_et_cree_les_repertoires()
+    Public Sub Demarrage_sans_fichier_ini_prend_les_valeurs_par_defaut_les_ecrit_et_cree_les_repertoires()
         Assert.Equal("Bureau_Etudes", Aff.Redacteur)
+        Assert.True(File.Exists(Directory.GetCurrentDirectory() & "\cfg_CalculetteJalreZa.ini"))
         Assert.True(Directory.Exists(Aff.msgData))
         Assert.True(Directory.Exists(Aff.msgResult))
         Assert.Equal(1.5, Double.Parse("1.5"))
@@ -41,17 +42,17 @@ Public Class DemarrageTests
     End Sub
 
     <Fact>
-    Public Sub Le_menu_ouvre_la_configuration_et_la_retrouve_a_sa_fermeture()
-        Dim Verif As Boolean = True
-        Ecriture_fichier_Cfg_Ini(Directory.GetCurrentDirectory() & "\cfg_CalculetteJalreZa.ini", Verif)
+    Public Sub Le_menu_ouvre_la_configuration_et_la_retrouve_apres_OK_Quitter_ou_la_fermeture()
         Dim Menu = Jalreza.My.MyProject.Forms.frmMenu
         Menu.Show()
-        Menu.MnuConfiguration.PerformClick()
-        Assert.False(Menu.Visible)
-        Dim Config = Application.OpenForms.OfType(Of frmConfig)().Single()
-        Assert.Equal("Bureau_Etudes".ToLower, Config.TxtRedacteur.Text)
-        Config.Close()
-        Assert.True(Menu.Visible)
+        For Each Bouton In {"BtnOK", "BtnQuit", ""}
+            Menu.MnuConfiguration.PerformClick()
+            Assert.False(Menu.Visible)
+            Dim Config = Application.OpenForms.OfType(Of frmConfig)().Single()
+            Assert.Equal("Bureau_Etudes".ToLower, Config.TxtRedacteur.Text)
+            If Bouton = "" Then Config.Close() Else CType(Config.Controls.Find(Bouton, True).Single(), Button).PerformClick()
+            Assert.True(Menu.Visible)
+        Next
         Menu.Close()
     End Sub
 

@@ -95,7 +95,31 @@ Public Class PenetroTests
         Assert.Equal(2.5, CDbl(F.DgvCouches.Item(2, 0).Value))
         F.BtnSondageSuppression.PerformClick()
         Assert.Equal(1, SondagePenetro.Count)
-        Assert.Equal(1, F.DgvCouches.Rows.Count)
+        Assert.Equal({"1", "Sondage n°1"}, {F.LblSondagesNB.Text, F.CbSondages.Text})
+        Assert.Contains("Nombre de sondages : 1.00", Note(F))
+        F.Close()
+    End Sub
+
+    ' penetro_cpt7 (nappe 3.10, sans jupe) puis penetro_cpt8 (2.80, avec jupe) : chaque sondage sélectionné montre et
+    ' garde les siens ; pointe à 8.6 m, le sondage 2 donne qce = 8.062 MPa et Rb = 0.684 MN.
+    <Fact>
+    Public Sub Pieu_modele_chaque_sondage_montre_et_garde_sa_nappe_et_sa_jupe()
+        Dim F = Ouvrir(5)
+        F.TC1.SelectedIndex = 1
+        Pieu(F, "8.6")
+        F.TxtZhomoLongueur.Text = "20" : F.TxtZhomoLargeur.Text = "10"
+        For Each Nom In {"penetro_cpt7.txt", "penetro_cpt8.txt"}
+            If Nom = "penetro_cpt8.txt" Then F.BtnSondageAjout.PerformClick()
+            Appel(F, "Lecture_DataPenetroLitho", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples", Nom), True)
+            Appel(F, "Affichage_onglet2")
+        Next
+        F.CbSondages.SelectedIndex = 1
+        Assert.Equal({"2.80", "True"}, {F.txtZeauModPieuModele.Text, F.ChkbPeneAvecJupePieuModele.Checked.ToString})
+        Assert.Contains("\ql 8.062\cell", Note(F))
+        Assert.Contains("\ql 0.684\cell \row", Note(F))
+        Assert.Equal({2.8, 1.0}, {SondagePenetro(1).Zeau, If(SondagePenetro(1).Jupe, 1.0, 0.0)})
+        F.CbSondages.SelectedIndex = 0
+        Assert.Equal({"3.10", "False"}, {F.txtZeauModPieuModele.Text, F.ChkbPeneAvecJupePieuModele.Checked.ToString})
         F.Close()
     End Sub
 

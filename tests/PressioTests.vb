@@ -33,8 +33,8 @@ Public Class PressioTests
         Return Fichier
     End Function
 
-    Private Function Profil_Sondage() As String
-        Return Profil("Date: 2024-03-15", "Sondage: SP1", "Nappe: 3.50", "pressio Z Em Pf* Pl*",
+    Private Function Profil_Sondage(Optional Nappe As String = "3.50") As String
+        Return Profil("Date: 2024-03-15", "Sondage: SP1", "Nappe: " & Nappe, "pressio Z Em Pf* Pl*",
                                      "2.00 5.5 0.35 0.55", "5.00 12.0 0.80 1.30", "8.00 16.0 1.05 1.80", "11.00 35.0 1.90 3.10",
                                      "14.00 42.0 2.30 3.60", "lithologie", "0.00 4.00 argile limoneuse 1", "4.00 15.00 sables et graves 4")
     End Function
@@ -154,15 +154,18 @@ Public Class PressioTests
             F.BtnSondageAjout.PerformClick()
             Assert.Equal("Sondage n°2", F.CbSondages.Text)
             Assert.Equal(1, F.DgvCouches.RowCount)
-            Appel(F, "Lecture_DataPressioLitho", Profil_Sondage(), True)
+            Appel(F, "Lecture_DataPressioLitho", Profil_Sondage("2.00"), True)
             Appel(F, "Affichage_onglet2")
             Assert.Equal(2, SondagesPressio.Count)
             F.CbSondages.SelectedIndex = 1
             Assert.Equal(6, F.DgvCouches.RowCount)
+            ' Chaque sondage montre sa nappe, que la lecture garde.
+            Assert.Equal("2.00", F.txtZeauModPieuModele.Text)
 
             F.TxtZhomoLongueur.Text = "20"
             F.TxtZhomoLargeur.Text = "10"
             Assert.Contains("Pieu Mod\'e8le", Note(F))
+            Assert.Equal(2.0, SondagesPressio(1).Zeau)
 
             F.BtnSondageSuppression.PerformClick()
             Assert.Equal(1, SondagesPressio.Count)
