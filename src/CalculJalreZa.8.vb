@@ -75,8 +75,8 @@ Partial Module CalculJalreZa
                     Do
                         ' The measures are read from the deepest upwards. stepMax starts just
                         ' after the measure that holds D and is decremented before use, so the
-                        ' first pass reads that measure. It is not reset per layer, so each measure interval is used
-                        ' once across all layers.
+                        ' first pass reads that measure. It is not reset per layer, so each
+                        ' measure interval is used once across all layers.
                         stepMax -= 1
                         ' The arrays are 1-based and index 0 stays unused. Because they start
                         ' sized (1), index 1 exists even when no interval is processed, and the
