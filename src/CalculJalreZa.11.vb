@@ -65,12 +65,11 @@ Partial Module CalculJalreZa
                     'Pressiometre Ménard
                     With SondageModele
                         i_ple = 0
-                        ' Layers are scanned from the highest index down. Only a layer that
-                        ' strictly contains D contributes here, from its top down to D. If D lies
-                        ' exactly on a layer boundary, no layer matches.
+                        ' Layers are scanned from the highest index down. The tip's layer, the
+                        ' first whose base lies below D, contributes from its top down to D.
                         For i_1 = .Lithologie.Count To 1 Step -1
                             With .Lithologie(i_1 - 1)
-                                If Pieux.D > .Ztoit And Pieux.D < .Zbase Then
+                                If Pieux.D >= .Ztoit And Pieux.D < .Zbase Then
                                     Select Case SondageModele.Plmoyen
                                         Case False
                                             En = .Pl * (Pieux.D - .Ztoit)

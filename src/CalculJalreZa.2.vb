@@ -80,9 +80,9 @@ Partial Module CalculJalreZa
             Case 1  'methode PMT
                 With General.SondageModele.Lithologie
                     For iBoucle = .Count To 1 Step -1
-                        ' The inequalities are strict. If D lies exactly on a layer boundary, no
-                        ' layer matches and Integrale_Pl, PlMin and PlMax keep their initial 0.
-                        If General.Pieux.D > .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then
+                        ' The tip's layer is the first whose base lies below D: a D on a layer
+                        ' boundary takes the layer below.
+                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then
                             PlMin = .Item(iBoucle - 1).Pl
                             PlMax = PlMin
                             ' Without Plmoyen, the layer Pl is taken as constant over the whole
@@ -266,7 +266,7 @@ Partial Module CalculJalreZa
                 With General.SondageModele.Lithologie
                     iInf = 0
                     For iBoucle = .Count To 1 Step -1
-                        If General.Pieux.D > .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then     ' recherche du numero de la couche ou se situe la base du pieu
+                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then     ' recherche du numero de la couche ou se situe la base du pieu
                             ' La couche de la pointe compte depuis son toit, ou depuis D-hD s'il est dans la couche
                             If General.SondageModele.Plmoyen = False Then                                      ' Méthode historique
                                 Integrale_Pl = .Item(iBoucle - 1).Pl * (General.Pieux.D - Max(.Item(iBoucle - 1).Ztoit, Borne_Inf))

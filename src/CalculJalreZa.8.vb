@@ -43,9 +43,9 @@ Partial Module CalculJalreZa
                     Continue For
                 End If
 
-                ' A layer whose top lies below the pile base D carries no shaft friction and is
-                ' skipped.
-                If (General.Pieux.D < .Lithologie(iLitho).Ztoit) Then
+                ' A layer whose top lies at or below the pile base D carries no shaft friction
+                ' and is skipped.
+                If (General.Pieux.D <= .Lithologie(iLitho).Ztoit) Then
                     Continue For
                 Else
                     ' This is reset per layer so that only the first row printed for each layer

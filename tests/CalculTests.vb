@@ -92,6 +92,19 @@ Public Class CalculTests
         Assert.Contains("|17.500|1.40|0.0015|0.1|0.25|0.175|0.170|0.170|", Texte)
     End Sub
 
+    ' Pointe sur la limite de deux couches (D = 9 m) : la couche de la pointe est celle du dessous, comme pour KpMax et Rs.
+    ' Modèle 1 : Def = (0.9 x 2 + 1.5 x 4) / 2.50 = 3.12 m, Rb = 0.2827 x 1.45 x 2.50 = 1.0249 MN, bloc De = (0.5 x 2
+    ' + 0.9 x 3 + 1.5 x 4) / 2.50 = 3.88 m ; modèle 4 : la mesure de 8 à 9 m garde les coefficients des sables,
+    ' ʃqs = 0.402 MN/m, Rs = 0.757 MN, entre 0.755 à 8.99 m et 0.760 à 9.01 m.
+    <Fact>
+    Public Sub Pointe_sur_une_limite_de_couches_prend_la_couche_du_dessous()
+        Dim Texte = Note(1, 9, Groupe:=True)
+        Assert.Contains("P94.262) = 3.12 m.", Texte)
+        Assert.Contains("Rb (= aire.qb) : 1.0249 MN", Texte)
+        Assert.Contains("De  = 3.88 m", Texte)
+        Assert.Contains("P1|0.402|0.757|", Note(4, 9))
+    End Sub
+
     ' Bloc : modèle 2, trapèzes de 1 à 12 m = 16.79 MPa.m / 2.70 = 6.22 m ; modèles 3 et 5 avec un seul
     ' sondage, la valeur finale est celle de ce sondage.
     <Fact>
