@@ -349,7 +349,7 @@ Module Dessin
 
             ' Zéro
             i = 0
-            Libelle = i.ToString("#")
+            Libelle = i.ToString("0")
             size = g.MeasureString(Libelle, Fonte)
             g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Prof - Hauteur_Prof - size.Width, Origine_Y + size.Height / 2)
 

@@ -59,19 +59,18 @@ Public Class clsLithologie
         Set(value As Integer)
             If IsNumeric(value) = False Then Throw New System.ArgumentException("La valeur de la catégorie de la couche de sol n'est pas numérique.")
             If value < 0 Or value > 7 Then Throw New System.ArgumentException("La valeur de la catégorie de la couche de sol doit être comprise entre 0 et 7.")
-            ' x_Categorie is stored before the label lookup. If the lookup throws (7 under models
-            ' 4 and 5), the new number stays with the previous label.
-            x_Categorie = value
-
             ' The label follows the calculation model in force when the setter runs, which
             ' includes XML loading. Changing the model later does not refresh it, and models
             ' outside 1 to 5 leave the previous label in place.
             Select Case General.Aff.ModeleCalcul
                 Case 1, 2, 3
-                    x_CategorieNom = CategorieSolPressio(x_Categorie)
+                    x_CategorieNom = CategorieSolPressio(value)
                 Case 4, 5 '4:Codes de calcul indépendants à 3 méthodes de Terzaghi modifiée , 5: Codes de calcul indépendants à 3 méthodes de NF P 94-262
-                    x_CategorieNom = CategorieSolPenetro(x_Categorie)
+                    x_CategorieNom = CategorieSolPenetro(value)
             End Select
+            ' x_Categorie is stored after the label lookup, so a lookup that throws (7 under
+            ' models 4 and 5) keeps both the previous number and its label.
+            x_Categorie = value
         End Set
     End Property
 

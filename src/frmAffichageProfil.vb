@@ -35,13 +35,12 @@ Public Class frmAffichageProfil
 
         Try
             If k <> 1 Then Return
-            ' Each click adds another PrintPage subscription to pdoc.
-            AddHandler pdoc.PrintPage, AddressOf pdoc_PrintPage
             ppi = New PrintPreviewDialog()
             ppi.Document = pdoc
             ' Page settings go on the shared pdoc, so they also apply to a later direct print.
             ppi.Document.DefaultPageSettings.Landscape = False
             ppi.ShowDialog()
+            ppi.Dispose()
         Catch ex As Exception
             MessageBox.Show("Erreur lors de la visualisation avant impression:" & Environment.NewLine & ex.Message & Environment.NewLine &
                             ex.StackTrace, "Impression ...",
