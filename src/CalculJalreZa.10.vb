@@ -186,6 +186,7 @@ Partial Module CalculJalreZa
         Dim tab_ξ4_NF_P_94_261() As Double = {1.4, 1.27, 1.23, 1.2, 1.15, 1.12, 1.08}
 
         'Facteur de corrélation K3 selon la surface investiguée pour les pieux par le tableau du §C.2.1.1 de l'Annexe C
+        ' The columns are N = 1 to 5, 7 and 10; a count between two columns takes the lower one.
         Select Case Nombre_Sondage_Ess
 
 
@@ -195,8 +196,8 @@ Partial Module CalculJalreZa
                 K4 = tab_ξ4_NF_P_94_261(Nombre_Sondage_Ess - 1)
 
             Case 6
-                K3 = tab_ξ3_NF_P_94_261(5)
-                K4 = tab_ξ4_NF_P_94_261(5)
+                K3 = tab_ξ3_NF_P_94_261(4)
+                K4 = tab_ξ4_NF_P_94_261(4)
 
 
             Case 7 To 9

@@ -282,27 +282,13 @@ Module General
             ' The first two lines are titles, and the third holds Redacteur.
             strLine = objReader.ReadLine()
 
-            ' With Limite 1, Redacteur and Chantier come back lowercased, with commas turned into
-            ' points, and with spaces, commas, semicolons, underscores and colons trimmed from
-            ' both ends. A value containing a space is accepted only when its first word starts
-            ' with p or l, and only that first word is kept. If the line is empty, toto(1) still
-            ' holds the value from the previous call.
-            LectureGen(strLine, toto, Verif, 1)
-            If Verif = False Then
-                objReader.Close()
-                Exit Sub
-            End If
-            Aff.Redacteur = toto(1)
+            ' Redacteur and Chantier, then the two folder paths, are taken as read, without
+            ' LectureGen, so their case and spaces are kept as Ecriture_fichier_Cfg_Ini wrote them.
+            ' An empty or missing line makes the setter throw, which lands in the Catch.
+            Aff.Redacteur = strLine
             strLine = objReader.ReadLine()
-            LectureGen(strLine, toto, Verif, 1)
-            If Verif = False Then
-                objReader.Close()
-                Exit Sub
-            End If
-            Aff.Chantier = toto(1)
+            Aff.Chantier = strLine
 
-            ' The two folder paths are taken as read, without LectureGen, so their case and spaces
-            ' are kept.
             strLine = objReader.ReadLine()
             Aff.msgResult = strLine
             strLine = objReader.ReadLine()
@@ -888,14 +874,15 @@ Module General
                     ' the sentence is added as well. test1.bmp is written to, and removed from,
                     ' the current working directory.
                     Try
-                        Dim memory_image As System.Drawing.Image = My.Resources.Sol_675x900
-                        Dim grp As Graphics
-                        grp = Graphics.FromImage(memory_image)
-                        Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
-                        grp.Dispose()
-                        rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                        ' Each read of the resource gives a new bitmap; both are released on any path.
+                        Using memory_image As System.Drawing.Image = My.Resources.Sol_675x900,
+                              grp As Graphics = Graphics.FromImage(memory_image)
+                            Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
+                            memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                            grp.Dispose()
+                            rtf.InsertImage(memory_image)
+                            My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                        End Using
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
@@ -936,14 +923,15 @@ Module General
                     rtf.NewLine()
                     ' Same failure handling as the drawing block of case 1.
                     Try
-                        Dim memory_image As System.Drawing.Image = My.Resources.Sol_675x900
-                        Dim grp As Graphics
-                        grp = Graphics.FromImage(memory_image)
-                        Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
-                        memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
-                        grp.Dispose()
-                        rtf.InsertImage(memory_image)
-                        My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                        ' Each read of the resource gives a new bitmap; both are released on any path.
+                        Using memory_image As System.Drawing.Image = My.Resources.Sol_675x900,
+                              grp As Graphics = Graphics.FromImage(memory_image)
+                            Call Dessin.Dessin_Litho_Pressio(grp, 2, 675, 900, True)
+                            memory_image.Save(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                            grp.Dispose()
+                            rtf.InsertImage(memory_image)
+                            My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
+                        End Using
                     Catch ex As Exception
                         lol = String.Empty
                         lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _

@@ -8,7 +8,7 @@ Imports Jalreza
 Public Class CalculTests
     Inherits Commun
 
-    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False) As String
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False, Optional N As Integer = 1) As String
         Aff.ModeleCalcul = Modele
         Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
                                    .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe, .Tassement = Tassement,
@@ -27,8 +27,8 @@ Public Class CalculTests
             Penetro.MesurePenetro.Add(New clsValPenetro With {.Zh = z - 1, .Zb = z, .a = a, .b = If(z <= 2, 1, If(z <= 5, 2, If(z <= 9, 3, 10)))})
         Next
         Pressio.Caracteristique_Sondage() : Penetro.Caracteristique_Sondage()
-        SondageModele = Pressio : SondagesPressio = New List(Of clsSondagePressio) From {Pressio}
-        SondagePenetro = New List(Of clsSondagePenetrometrique) From {Penetro}
+        SondageModele = Pressio : SondagesPressio = Enumerable.Repeat(Pressio, N).ToList()
+        SondagePenetro = Enumerable.Repeat(Penetro, N).ToList()
         If Modele > 3 Then Pieux.Verif_Encastrement_Penetro(Penetro) Else Pieux.Verif_Encastrement_Pressio(Pressio)
 
         Dim writer As New StringWriter, Verif As Boolean = True
@@ -112,6 +112,21 @@ Public Class CalculTests
         Assert.Contains("De  = 6.22 m", Note(2, 12, Groupe:=True))
         Assert.Contains("ple variable, de 2.70 MPa à 2.70 MPa", Note(3, 12, Groupe:=True))
         Assert.Contains("qce variable, de 16.25 MPa à 16.25 MPa", Note(5, 12, Groupe:=True))
+    End Sub
+
+    ' ξ'3 et ξ'4 pour N = 1 à 5, 7 et 10 ; 6 sondages prennent la colonne N = 5 (1.29 et 1.15), 7 à 9 la colonne
+    ' N = 7. S = 100 m² (zone nulle portée à 100 m²) : ξ3 = 1 + 0.29 x (100 / 2500)^0.5 = 1.058, ξ4 = 1.030.
+    <Fact>
+    Public Sub Pieu_modele_six_sondages_prennent_les_facteurs_de_cinq()
+        For Each Modele In {3, 5}
+            Dim Texte = Note(Modele, 12, N:=6)
+            Assert.Contains("N = 6 - Nombre de sondages", Texte)
+            Assert.Contains("ξ'3 (N) = 1.290 ", Texte)
+            Assert.Contains("ξ3 = 1.058 ", Texte)
+            Assert.Contains("ξ'4 (N) = 1.150 ", Texte)
+            Assert.Contains("ξ4 = 1.030 ", Texte)
+            Assert.Contains("ξ'3 (N) = 1.270 ", Note(Modele, 12, N:=7))
+        Next
     End Sub
 
     ' Les options effet de groupe et tassement ajoutent chacune leur section à la note.

@@ -14,7 +14,8 @@ Public Class DemarrageTests
 
     <Fact>
     Public Sub Demarrage_relit_la_configuration_sauvegardee()
-        Aff.Chantier = "pont"
+        Aff.Chantier = "Pont de la Gare"
+        Aff.Redacteur = "Louis Martin"
         Aff.Editeur = 2
         Aff.i_data = 2
         Aff.msgData = Path.Combine(Repertoire, "Perso")
@@ -24,7 +25,8 @@ Public Class DemarrageTests
 
         Aff = New clsAffaire
         Demarrage.Initialisation()
-        Assert.Equal("pont", Aff.Chantier)
+        Assert.Equal("Pont de la Gare", Aff.Chantier)
+        Assert.Equal("Louis Martin", Aff.Redacteur)
         Assert.Equal(2, Aff.Editeur)
         Assert.Equal(2, Aff.i_data)
         Assert.True(Directory.Exists(Path.Combine(Repertoire, "Perso")))
@@ -49,7 +51,7 @@ Public Class DemarrageTests
             Menu.MnuConfiguration.PerformClick()
             Assert.False(Menu.Visible)
             Dim Config = Application.OpenForms.OfType(Of frmConfig)().Single()
-            Assert.Equal("Bureau_Etudes".ToLower, Config.TxtRedacteur.Text)
+            Assert.Equal("Bureau_Etudes", Config.TxtRedacteur.Text)
             If Bouton = "" Then Config.Close() Else CType(Config.Controls.Find(Bouton, True).Single(), Button).PerformClick()
             Assert.True(Menu.Visible)
         Next
