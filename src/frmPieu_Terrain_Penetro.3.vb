@@ -429,6 +429,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                 ' Verif is shared ByRef by the four cells of the row and is only checked after all
                 ' four are read, so the row is rejected if its last cell read left it False.
                 If Not Verif Then
+                    M = "Erreur lors de la lecture des valeurs pénétrométriques de la ligne n°" & (i + 1).ToString & " : " & DgvPenetro.Rows(i).ErrorText
                     MessageBox.Show(M, "Module Lecture_ValeurPressiometriquePieuModele",
                                      MessageBoxButtons.OK,
                                      MessageBoxIcon.Exclamation)
@@ -674,6 +675,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         B1 = My.Resources.Sol_675x900
         G1 = Graphics.FromImage(B1)
         Call Dessin_Litho_Pressio(G1, 2, 675, 900, True)
+        G1.Dispose()
         SolDg.Pb1.Image = B1
         SolDg.Show()
         ' Only the local reference is dropped; the form opened with Show stays open.

@@ -475,7 +475,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                     ' branches matches, the survey just read is not stored.
                     If SondagePenetro.Count < NbreSondages And NbreSondages = NumCbSond Then
                         SondagePenetro.Add(SondPenetro)
-                    ElseIf SondagePenetro.Count < NbreSondages And NbreSondages < NumCbSond And SondagePenetro.Count >= NumCbSond Then
+                    ElseIf SondagePenetro.Count < NbreSondages And NumCbSond < NbreSondages And SondagePenetro.Count >= NumCbSond Then
                         SondagePenetro.RemoveAt(NumCbSond - 1)
                         SondagePenetro.Insert(NumCbSond - 1, SondPenetro)
                     ElseIf NbreSondages >= NumCbSond And SondagePenetro.Count = NbreSondages Then

@@ -521,7 +521,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         ' the end. Example: a list with Z = 1, 2, 3 and a grid with Z = 2, 4 gives 1, 2 (grid
         ' values), 3, 4.
         Dim i, UnReadColonne, UnReadLigne, NbreMesPress As Integer
-        Dim Errmsg As String = String.Empty
+        Dim Errmsg As String = "Une valeur du profil pressiométrique n'est pas numérique ou positive : la ligne est signalée dans le tableau."
         Try
             Dim NumLigne As Integer = 0
             Dim iPl As Integer

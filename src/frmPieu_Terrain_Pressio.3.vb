@@ -37,6 +37,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                     ' Checked once per row, after all four cells have gone through
                     ' Lecture_Cellule.
                     If Not Verif Then
+                        msg = "Erreur lors de la lecture des valeurs pressiométriques de la ligne n°" & (i + 1).ToString & " : " & .Rows(i).ErrorText
                         MessageBox.Show(msg, Fct, MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Exit Sub
                     End If
                     p.MesurePressio.Add(NouvMes)
@@ -255,6 +256,7 @@ Suite:
                 End Try
             Else
                 X = .Item(k, j).Value
+                If Positif And X < 0.0 Then .Rows(j).ErrorText = "La valeur doit être positive" : Verif = False
             End If
         End With
     End Sub
@@ -344,6 +346,7 @@ Suite:
         Dim G As Graphics = Graphics.FromImage(Bmp)
 
         Dessin_Litho_Pressio(G, 2, 675, 900, True)
+        G.Dispose()
 
         '---- Affichage de la courbe,  données issues de la lecture des Datas ----
         frmA.Pb1.Image = Bmp

@@ -11,15 +11,18 @@ Partial Public Class frmPieu_Terrain_Pressio
         Dim idt As String = String.Empty
         Dim iPress As Integer
         Dim Nbcol As Integer = 0
+        Dim Mesures As List(Of clsValPressio) = SondageModele.MesurePressio
+        Dim Couches As List(Of clsLithologie) = SondageModele.Lithologie
 
         Try
             Reader = File.OpenText(FileName)
             iPress = 0
             Nbcol = 2
-            ' The model is emptied before reading, so a failure part way through leaves only the
-            ' layers read so far. The date and water level may also already be replaced.
-            SondageModele.MesurePressio.Clear()
-            SondageModele.Lithologie.Clear()
+            ' The model gets new empty lists before reading; Finally puts the former ones back when
+            ' the read fails, so a failure part way through keeps the previous layers. The date,
+            ' the water level and its controls may already be replaced.
+            SondageModele.MesurePressio = New List(Of clsValPressio)
+            SondageModele.Lithologie = New List(Of clsLithologie)
 
             Do
                 OneLine = Reader.ReadLine
@@ -130,15 +133,19 @@ Partial Public Class frmPieu_Terrain_Pressio
                         Exit Select
                     Case Else
 
-                        If tSplit.Length < 5 Then
-                            Select Case tSplit.Length
+                        ' tSplit always has Nbcol + 1 slots, so the fields are counted.
+                        Dim NbChamps As Integer = tSplit.Count(Function(Champ) Champ IsNot Nothing)
+                        If NbChamps < 5 Then
+                            Select Case NbChamps
                                 Case 0
                                     MessError = "Aucune donnée dans le fichier profil Valeurs Caractéristiques"
                                 Case 1
-                                    MessError = "Il manque 3 données parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
+                                    MessError = "Il manque 4 données parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
                                 Case 2
-                                    MessError = "Il manque 2 données parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
+                                    MessError = "Il manque 3 données parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
                                 Case 3
+                                    MessError = "Il manque 2 données parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
+                                Case 4
                                     MessError = "Il manque 1 donnée parmi Ztoit, Zbase, pl*, lithologie et classe de sol dans le fichier Valeurs Caractéristiques"
                             End Select
 
@@ -233,11 +240,10 @@ Partial Public Class frmPieu_Terrain_Pressio
 
                             .NomLithologie = NomLitho
 
-                            ' Slot 4+iDesc-2 is the last filled field. With only Ztoit, Zbase and
-                            ' Pl* on the line, iDesc is 1, the name loop makes no pass and this
-                            ' slot falls on the Pl* field.
+                            ' Slot 4+iDesc-2 is the last filled field. A line with only Ztoit,
+                            ' Zbase and Pl* is refused above, so this slot is never the Pl* field.
                             If Not Integer.TryParse(tSplit(4 + iDesc - 2), .Categorie) Then
-                                MessError = tSplit(iDesc + 1).ToString & " : La donnée Categorie de la couche de sol figurant dans le fichier des données des valeurs caractéristiques n'est pas valeur entière."
+                                MessError = tSplit(4 + iDesc - 2).ToString & " : La donnée Categorie de la couche de sol figurant dans le fichier des données des valeurs caractéristiques n'est pas valeur entière."
                                 MessageBox.Show(MessError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                                 Verif = False
@@ -262,6 +268,7 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         Finally
             If Reader IsNot Nothing Then Reader.Close()
+            If Not Verif Then SondageModele.MesurePressio = Mesures : SondageModele.Lithologie = Couches
         End Try
 
     End Sub
@@ -539,8 +546,10 @@ Partial Public Class frmPieu_Terrain_Pressio
                                 Case 2  ' Lecture du profil lithologique
 
 
-                                    If tSplit.Length < 4 Then
-                                        Select Case tSplit.Length
+                                    ' As in the characteristic-values reader, the filled fields are counted.
+                                    Dim NbChamps As Integer = tSplit.Count(Function(Champ) Champ IsNot Nothing)
+                                    If NbChamps < 4 Then
+                                        Select Case NbChamps
                                             Case 0
                                                 MessError = "Aucune donnée dans le fichier profil lithologique"
                                             Case 1
@@ -645,6 +654,8 @@ Partial Public Class frmPieu_Terrain_Pressio
 
                 OneLine = Reader.ReadLine
             Loop While Not OneLine Is Nothing
+            ' A failed check left the loop by Exit Do: the partial borehole is not stored.
+            If Not Verif Then Exit Sub
 
             Select Case Aff.ModeleCalcul
                 Case 1
@@ -661,11 +672,12 @@ Partial Public Class frmPieu_Terrain_Pressio
 
                     ' NbScdg is the borehole count shown on the form and NoScdg is the 1-based
                     ' selected borehole. When the list is full, the selected slot is replaced.
-                    ' When it is not yet full, the borehole is appended only if the last borehole
-                    ' is selected. Any other case stores nothing.
+                    ' When it is not yet full, the borehole is appended if the last borehole is
+                    ' selected and replaces the selected one if that one is already stored. Any
+                    ' other case stores nothing.
                     If SondagesPressio.Count < NbScdg And NbScdg = NoScdg Then
                         SondagesPressio.Add(SondageLecturePressio)
-                    ElseIf SondagesPressio.Count < NbScdg And NbScdg < NoScdg And SondagesPressio.Count >= NoScdg Then
+                    ElseIf SondagesPressio.Count < NbScdg And NoScdg < NbScdg And SondagesPressio.Count >= NoScdg Then
                         SondagesPressio.RemoveAt(NoScdg - 1)
                         SondagesPressio.Insert(NoScdg - 1, SondageLecturePressio)
                     ElseIf NbScdg >= NoScdg And SondagesPressio.Count = NbScdg Then

@@ -225,6 +225,36 @@ Public Class PenetroTests
         F.Close()
     End Sub
 
+    ' Une ligne de mesures refusée est nommée dans le message, qui n'est plus vide.
+    <Fact>
+    Public Sub Une_mesure_refusee_donne_un_message_qui_nomme_sa_ligne()
+        Dim F = Ouvrir(4)
+        Pieu(F, "6")
+        Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
+        F.DgvCoucheModTerrain.Item(0, 1).Value = "x"
+        Dim Verif As Boolean = True
+        Dim Textes = PressioTests.Messages(Sub() F.Lecture_Donnees(Verif))
+        Assert.False(Verif)
+        Assert.Contains("ligne n°2 : La valeur n'est pas numérique", Assert.Single(Textes))
+        F.Close()
+    End Sub
+
+    ' Modèle 5 : le sondage 1, déjà lu, se recharge (penetro_cpt8, nappe 2.80) pendant que le sondage 2 attend le sien.
+    <Fact>
+    Public Sub Pieu_modele_un_sondage_deja_lu_se_recharge_avant_que_le_suivant_soit_lu()
+        Dim F = Ouvrir(5)
+        F.TC1.SelectedIndex = 1
+        Dim Exemples = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples")
+        Appel(F, "Lecture_DataPenetroLitho", Path.Combine(Exemples, "penetro_cpt7.txt"), True)
+        F.BtnSondageAjout.PerformClick()
+        F.CbSondages.SelectedIndex = 0
+        Dim Args As Object() = {Path.Combine(Exemples, "penetro_cpt8.txt"), True}
+        F.GetType().GetMethod("Lecture_DataPenetroLitho", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Args)
+        Assert.True(CBool(Args(1)))
+        Assert.Equal(2.8, Assert.Single(SondagePenetro).Zeau)
+        F.Close()
+    End Sub
+
     <Fact>
     Public Sub Chaque_bouton_d_aide_ouvre_son_sujet()
         Dim F = Ouvrir(4)

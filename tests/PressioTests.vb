@@ -57,6 +57,22 @@ Public Class PressioTests
         Return Texte.ToString()
     End Function
 
+    ' Les messages qu'Action affiche, chacun fermé dès qu'il s'ouvre : MessageBox est modal.
+    Friend Shared Function Messages(Action As Action) As List(Of String)
+        Dim Textes As New List(Of String)
+        Using Minuterie As New Timer With {.Interval = 20}
+            AddHandler Minuterie.Tick, Sub()
+                                           For Each Boite In Application.OpenForms.OfType(Of Form)().Where(Function(B) B.GetType().Name = "MessageBoxForm").ToList()
+                                               Textes.Add(CStr(Boite.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Boite)))
+                                               Boite.Close()
+                                           Next
+                                       End Sub
+            Minuterie.Start()
+            Action()
+        End Using
+        Return Textes
+    End Function
+
     ' Le profil pressio_valcar4 des exemples, chargé comme le bouton Charger le charge.
     Private Shared Sub Valcar4(F As frmPieu_Terrain_Pressio)
         Appel(F, "Lecture_DataPressioLithoValCar", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples", "pressio_valcar4.txt"), True)
@@ -170,6 +186,44 @@ Public Class PressioTests
             F.BtnSondageSuppression.PerformClick()
             Assert.Equal(1, SondagesPressio.Count)
             Assert.Equal("1", F.LblSondagesNB.Text)
+        End Using
+    End Sub
+
+    ' Un profil refusé en cours de lecture laisse le modèle tel qu'il était : couche sans nom ni classe (Pl* 2 n'est pas
+    ' la classe), classe non entière à la deuxième couche, Pf* non numérique au troisième essai du modèle 2.
+    <Fact>
+    Public Sub Un_profil_refuse_laisse_le_modele_tel_qu_il_etait()
+        Using F = Fenetre(1)
+            Valcar4(F)
+            Dim Verif As Boolean = True
+            Dim Textes = Messages(Sub() Verif = CBool(Appel(F, "Lecture_DataPressioLithoValCar", Profil("Date: 2024-03-15", "Nappe: 3.50", "Ztoit Zbase Pl* Lithologie Classe", "0.00 4.00 2"), True)(1)))
+            Assert.False(Verif)
+            Assert.Contains("Il manque 2 données", Assert.Single(Textes))
+            Assert.Single(Messages(Sub() Appel(F, "Lecture_DataPressioLithoValCar", Profil("Date: 2024-03-15", "Nappe: 3.50", "Ztoit Zbase Pl* Lithologie Classe",
+                                                                                               "0.00 4.00 0.60 argile 1", "4.00 15.00 1.80 sable x"), True)))
+            Assert.Equal({0.0, 2.0, 6.5, 11.0}, SondageModele.Lithologie.Select(Function(C) C.Ztoit))
+
+            F.RbtnModelTerrain5m.Checked = True
+            Appel(F, "Lecture_DataPressioLitho", Profil_Sondage(), True)
+            Textes = Messages(Sub() Verif = CBool(Appel(F, "Lecture_DataPressioLitho", Profil("Date: 2024-03-15", "Sondage: SP2", "Nappe: 1.00", "pressio Z Em Pf* Pl*",
+                                                                                                  "2.00 5.5 0.35 0.55", "5.00 12.0 0.80 1.30", "8.00 16.0 abc 1.80"), True)(1)))
+            Assert.False(Verif)
+            Assert.Single(Textes)
+            Assert.Equal(5, SondageModele.MesurePressio.Count)
+            Assert.Equal(3.5, SondageModele.Zeau)
+        End Using
+    End Sub
+
+    ' Modèle 3 : le sondage 1, déjà lu, se recharge pendant que le sondage 2 attend le sien.
+    <Fact>
+    Public Sub Modele_3_un_sondage_deja_lu_se_recharge_avant_que_le_suivant_soit_lu()
+        Using F = Fenetre(3)
+            F.TC1.SelectedIndex = 1
+            Appel(F, "Lecture_DataPressioLitho", Profil_Sondage(), True)
+            F.BtnSondageAjout.PerformClick()
+            F.CbSondages.SelectedIndex = 0
+            Assert.True(CBool(Appel(F, "Lecture_DataPressioLitho", Profil_Sondage("2.00"), True)(1)))
+            Assert.Equal(2.0, Assert.Single(SondagesPressio).Zeau)
         End Using
     End Sub
 
