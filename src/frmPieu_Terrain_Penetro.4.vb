@@ -459,6 +459,8 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                 sLine = objReader.ReadLine() ' Lecture ligne suivante  
             Loop Until sLine Is Nothing
+            ' A failed check left the loop by Exit Do: the partial survey is not stored.
+            If Not Verif Then Exit Sub
 
             ' Model 4 keeps a single survey, so the list is replaced by the one just read.
             Select Case Aff.ModeleCalcul
@@ -471,8 +473,9 @@ Partial Public Class frmPieu_Terrain_Penetro
                     Dim NbreSondages As Integer = CType(LblSondagesNB.Text, Integer)
                     Dim NumCbSond As Integer = CbSondages.SelectedIndex + 1
                     ' The survey selected in CbSondages is 1-based here. With 3 announced surveys,
-                    ' 2 already stored and the third one selected, it is appended. If none of the
-                    ' branches matches, the survey just read is not stored.
+                    ' 2 already stored and the third one selected, it is appended; with the first one
+                    ' selected, it replaces the first. If none of the branches matches, the survey
+                    ' just read is not stored.
                     If SondagePenetro.Count < NbreSondages And NbreSondages = NumCbSond Then
                         SondagePenetro.Add(SondPenetro)
                     ElseIf SondagePenetro.Count < NbreSondages And NumCbSond < NbreSondages And SondagePenetro.Count >= NumCbSond Then

@@ -255,6 +255,22 @@ Public Class PenetroTests
         F.Close()
     End Sub
 
+    ' Modèle 4 : un profil refusé (catégorie non entière à la deuxième couche) laisse le sondage lu avant.
+    <Fact>
+    Public Sub Un_profil_refuse_laisse_le_sondage_tel_qu_il_etait()
+        Dim F = Ouvrir(4)
+        Dim Exemples = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples")
+        Appel(F, "Lecture_DataPenetroLitho", Path.Combine(Exemples, "penetro_cpt7.txt"), True)
+        Dim Fichier = Path.Combine(Repertoire, "refuse.txt")
+        File.WriteAllLines(Fichier, {"date 2024-05-21", "sondage CPT9", "zeau 1.00", "jupe n", "penetrometre", "0.00 4.00 0.500 1.000",
+                                     "lithologie", "0.00 2.00 limon 1", "2.00 4.00 sable x"})
+        Dim Args As Object() = {Fichier, True}
+        Assert.Single(PressioTests.Messages(Sub() Appel(F, "Lecture_DataPenetroLitho", Args)))
+        Assert.False(CBool(Args(1)))
+        Assert.Equal(3.1, Assert.Single(SondagePenetro).Zeau)
+        F.Close()
+    End Sub
+
     <Fact>
     Public Sub Chaque_bouton_d_aide_ouvre_son_sujet()
         Dim F = Ouvrir(4)
