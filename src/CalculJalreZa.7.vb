@@ -55,7 +55,7 @@ Partial Module CalculJalreZa
                         validD3acc = True
                     End If
                 ' This branch always sets both flags, so the search stops at i = 2 at the latest.
-                ' It also never reads a measure above the second one.
+                ' It reads the first measure (i = 1) only when the sounding has two measures.
                 Case Is <= 2
                     If Not validD3acc Then
                         If D3a < uClsMesurePenetro.Zh Then
@@ -64,10 +64,10 @@ Partial Module CalculJalreZa
                             indexD3acc = 0
                             indexDbcc = 0
                         Else
-                            indexD3acc = 1
+                            indexD3acc = i - 1
                             validD3acc = True
                             If Db >= uClsMesurePenetro.Zh Then
-                                indexDbcc = 1
+                                indexDbcc = i - 1
                                 validDbcc = True
                             Else
                                 indexDbcc = 0
@@ -79,7 +79,7 @@ Partial Module CalculJalreZa
                             indexDbcc = 0
                             validDbcc = True
                         Else
-                            indexDbcc = 1
+                            indexDbcc = i - 1
                             validDbcc = True
                         End If
                     End If
@@ -116,9 +116,9 @@ Partial Module CalculJalreZa
             qcmin = Qcc
             qcmax = Qcc
 
-            ' D+3a is still within the measure that holds D-b, so a single trapezoid covers the
-            ' whole interval.
-            If D3a <= SondagePenetro(i_Sond).MesurePenetro.Item(indexDbcc).Zb Then
+            ' D+3a is still within the measure that holds D-b, or below the last measure that
+            ' holds both, so a single trapezoid covers the whole interval.
+            If D3a <= SondagePenetro(i_Sond).MesurePenetro.Item(indexDbcc).Zb OrElse indexD3acc = indexDbcc Then
                 Qcb = (SondagePenetro(i_Sond).MesurePenetro.Item(indexD3acc).a * D3a + SondagePenetro(i_Sond).MesurePenetro.Item(indexD3acc).b)
                 qc_dz = (D3a - Db) * (Qcc + Qcb) / 2
                 If qcmin > Qcb Then
@@ -215,7 +215,7 @@ Partial Module CalculJalreZa
                         ' Advances the For variable by hand so the Do can walk the next measures.
                         ' An Exit For inside the Do leaves both loops at once.
                         i = i + 1
-                        Do
+                        Do While i <= SondagePenetro(i_Sond).MesurePenetro.Count
                             If D3acc < .Item(i - 1).Zb Then
                                 Qcck = (.Item(i - 1).a * D3acc + .Item(i - 1).b)
                                 D3ak = (.Item(i - 1).a * .Item(i - 1).Zh + .Item(i - 1).b)
@@ -228,9 +228,9 @@ Partial Module CalculJalreZa
                             End If
                             ' If D lies below the bottom of the last measure, the Do ends with i >
                             ' Count and the For ends too. The integral then stops at that last
-                            ' bottom.
+                            ' bottom, even when D-hD lies in that last measure.
                             i = i + 1
-                        Loop Until i > SondagePenetro(i_Sond).MesurePenetro.Count
+                        Loop
                     End If
                 End If
             Next i

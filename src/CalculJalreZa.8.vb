@@ -38,14 +38,20 @@ Partial Module CalculJalreZa
             ' from the measure that holds D upwards.
             For iLitho As Integer = .Lithologie.Count - 1 To 0 Step -1
 
-                ' Category 0 layers are skipped entirely and contribute no rows and no friction.
+                ' Category 0 layers are skipped entirely and contribute no rows and no friction:
+                ' their measures are passed over, not left to the layer above.
                 If .Lithologie(iLitho).Categorie = 0 Then
+                    Do While stepMax > 0 AndAlso .MesurePenetro(stepMax - 1).Zh >= .Lithologie(iLitho).Ztoit
+                        stepMax -= 1
+                    Loop
+                    If stepMax = 0 Then Exit For
                     Continue For
                 End If
 
                 ' A layer whose top lies at or below the pile base D carries no shaft friction
-                ' and is skipped.
-                If (General.Pieux.D <= .Lithologie(iLitho).Ztoit) Then
+                ' and is skipped, as is a layer whose top lies at or below the bottom of the next
+                ' measure: that measure lies wholly above it and is left to the layers above.
+                If (General.Pieux.D <= .Lithologie(iLitho).Ztoit) OrElse .MesurePenetro(stepMax - 1).Zb <= .Lithologie(iLitho).Ztoit Then
                     Continue For
                 Else
                     ' This is reset per layer so that only the first row printed for each layer
@@ -117,6 +123,10 @@ Partial Module CalculJalreZa
                             ' earlier interval, or stays 0 if none matched. The integration below
                             ' reads whatever value is left.
                             qs_Dmoins25 = .MesurePenetro(stepMax).a * (General.Pieux.D - 25.0#) + .MesurePenetro(stepMax).b
+                            '==> Pour le calcul de Qs (Zinf et zsup), selon L'article 5.611 c'est une moyenne des résistances de cone sur qc
+                            If .Jupe = True Then
+                                qs_Dmoins25 /= 1.3
+                            End If
                             qs_Dmoins25 = αpieu_sol * (a * qs_Dmoins25 + b) * (1 - (E ^ (-c * qs_Dmoins25)))
                             '-->Prise en compte du qsmax
                             If qsMax = 1000.0# Then
@@ -127,10 +137,6 @@ Partial Module CalculJalreZa
                                 ' that is later averaged with Qs_Zinf_MPa/Qs_Zsup_MPa at the D−25
                                 ' split.
                                 qs_Dmoins25 = qsMax / 1000
-                            End If
-                            '==> Pour le calcul de Qs (Zinf et zsup), selon L'article 5.611 c'est une moyenne des résistances de cone sur qc 
-                            If .Jupe = True Then
-                                qs_Dmoins25 /= 1.3
                             End If
                         End If
 
@@ -637,9 +643,8 @@ Partial Module CalculJalreZa
             Exit Sub
         End If
 
-        ' This reads General.Pieux.Categorie without substituting CategorieAssimil. Pile
-        ' categories 17 and 18 therefore get the sentinel 1000.
-        Select Case General.Pieux.Categorie
+        ' Pile categories 17 and 18 are looked up through CategorieAssimil, as for αpieu_sol.
+        Select Case If(General.Pieux.Categorie = 17 Or General.Pieux.Categorie = 18, General.Pieux.CategorieAssimil, General.Pieux.Categorie)
             Case 1, 2
                 Select Case Categorie
                     Case 1
@@ -918,9 +923,11 @@ Partial Module CalculJalreZa
         rtf.BeginCell(True)
         rtf.WriteString(qs.ToString("#0.000"))
         rtf.EndCell()
-        ' The 1000 sentinel is shown as "S.O" instead of a number.
+        ' The 1000 sentinel is shown as "S.O" instead of a number, and the qs retained is 0 as in
+        ' the calculation.
         If qsMax = 1000 Then
             Msg = "S.O"
+            qs = 0.0#
         Else
             Msg = (qsMax / 1000).ToString("#0.000")
         End If

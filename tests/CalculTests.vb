@@ -3,12 +3,13 @@ Imports Jalreza
 
 ''' <summary>
 ''' Pieu foré simple (FS, catégorie 1, classe 1) et sol de référence de l'issue 6, posés dans General
-''' comme les formulaires les posent, puis note de calcul du modèle demandé en texte simple.
+''' comme les formulaires les posent (Sondage peut changer le sondage pénétrométrique et le pieu), puis
+''' note de calcul du modèle demandé en texte simple.
 ''' </summary>
 Public Class CalculTests
     Inherits Commun
 
-    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False) As String
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False, Optional Sondage As Action(Of clsSondagePenetrometrique) = Nothing) As String
         Aff.ModeleCalcul = Modele
         Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
                                    .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe, .Tassement = Tassement,
@@ -26,6 +27,7 @@ Public Class CalculTests
             Dim a = If(z <= 2, 0.5, If(z <= 5, 0.3, If(z <= 9, 1, 0.5)))
             Penetro.MesurePenetro.Add(New clsValPenetro With {.Zh = z - 1, .Zb = z, .a = a, .b = If(z <= 2, 1, If(z <= 5, 2, If(z <= 9, 3, 10)))})
         Next
+        If Sondage IsNot Nothing Then Sondage(Penetro)
         Pressio.Caracteristique_Sondage() : Penetro.Caracteristique_Sondage()
         SondageModele = Pressio : SondagesPressio = New List(Of clsSondagePressio) From {Pressio}
         SondagePenetro = New List(Of clsSondagePenetrometrique) From {Penetro}
@@ -81,6 +83,42 @@ Public Class CalculTests
     <Fact>
     Public Sub Modeles4et5_qce_ne_compte_pas_deux_fois_le_premier_troncon()
         Assert.Contains("|11.50|13.50|32.500|16.250|OK|6.00|77.25|4.75|OK|7.92|0.30|0.30|4.875|1.378|", Note(4, 12))
+    End Sub
+
+    ' Sondage de deux mesures, qc = 0.4 z + 3 de 0 à 12 m puis 2 z - 16.2 de 12 à 16 m, D = 12 m : D-b dans la première,
+    ' (0.5 x (7.6 + 7.8) + 1.5 x (7.8 + 10.8)) / 2 = 17.8 MPa.m, qce = 8.9 MPa, Def = 6 x (5.4 + 7.8) / 2 / 8.9 = 4.45 m,
+    ' Rb = 0.2827 x 0.30 x 8.9 = 0.755 MN. Dernière mesure de 5 à 12 m, qc = 0.5 z + 4, D = 12 m : D-b et D+3a sur sa
+    ' droite, 2 x (9.75 + 10.75) / 2 = 20.5 MPa.m, qce = 10.25 MPa, D-hD à D dans cette mesure : 6 x (7 + 10) / 2 = 51 MPa.m.
+    <Fact>
+    Public Sub Modeles4et5_pointe_sur_la_bonne_mesure_du_sondage()
+        Assert.Contains("|11.50|13.50|17.800|8.900|OK|6.00|39.60|4.45|OK|7.42|0.30|0.30|2.670|0.755|", Note(4, 12, Sondage:=
+            Sub(S) S.MesurePenetro = New List(Of clsValPenetro) From {New clsValPenetro With {.Zh = 0, .Zb = 12, .a = 0.4, .b = 3},
+                                                                      New clsValPenetro With {.Zh = 12, .Zb = 16, .a = 2, .b = -16.2}}))
+        Assert.Contains("|11.50|13.50|20.500|10.250|OK|6.00|51.00|4.98|OK|8.29|0.30|0.30|3.075|0.869|", Note(4, 12, Sondage:=
+            Sub(S)
+                S.MesurePenetro.RemoveRange(5, S.MesurePenetro.Count - 5)
+                S.MesurePenetro.Add(New clsValPenetro With {.Zh = 5, .Zb = 12, .a = 0.5, .b = 4})
+            End Sub))
+    End Sub
+
+    ' D = 7 m, trapèzes sommés à la main, chaque mesure dans la couche de son toit : couche 2 en catégorie 0, ses mesures de 2 à 5 m ne frottent pas, ʃqs = 0.165 MN/m,
+    ' Rs = 0.311 MN ; micropieu de catégorie 17 assimilé à la catégorie 1, D = 12 m : même qsmax que le pieu foré, Rs = 1.708 MN ;
+    ' pieu de catégorie 5 dans les sables (catégorie 3) sans qsmax : qs retenue 0, comme au calcul. Mesures de 1 m jusqu'à
+    ' 4 m puis une de 4 à 16 m (qc = 0.5 z + 10), D = 12 m : la couche 3 (5 à 9 m) n'a pas de mesure, celle de 3 à 4 m reste
+    ' aux sols intermédiaires, la mesure de D à la marne de 4 m à D, ʃqs = 1.428 MN/m, Rs = 2.692 MN.
+    <Fact>
+    Public Sub Modeles4et5_frottement_chaque_mesure_dans_sa_couche_et_micropieu()
+        Assert.Contains("P1|0.165|0.311|", Note(4, 7, Sondage:=Sub(S) S.Lithologie(1).Categorie = 0))
+        Assert.Contains("P1|1.428|2.692|", Note(4, 12, Sondage:=
+            Sub(S)
+                S.MesurePenetro.RemoveRange(4, S.MesurePenetro.Count - 4)
+                S.MesurePenetro.Add(New clsValPenetro With {.Zh = 4, .Zb = 16, .a = 0.5, .b = 10})
+            End Sub))
+        Assert.Contains("P1|0.906|1.708|", Note(4, 12, Sondage:=
+            Sub(S)
+                Pieux.Categorie = 17 : Pieux.CategorieAssimil = 1
+            End Sub))
+        Assert.Contains("|6.00|3|9.000|1.00|0.0012|0.1|0.15|0.082|S.O|0.000|", Note(4, 7, Sondage:=Sub(S) Pieux.Categorie = 5))
     End Sub
 
     ' Marne et profil prolongés à 39 m, D = 38.5 m : D-25 = 13.5 m, qc = 16.75 MPa, qs = 0.1725 limité à
