@@ -57,6 +57,9 @@ Partial Public Class frmPieu_Terrain_Penetro
         End Select
 
     End Sub
+    ' The report's base font, a 12 pt regular serif, made once rather than on each run.
+    Private Shared ReadOnly PoliceNote As New Font(FontFamily.GenericSerif, 12, FontStyle.Regular)
+
     ''' <summary>
     ''' Calcul de la portance du pieu par les essais au pénétromètre statique
     ''' </summary>
@@ -71,13 +74,14 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' (un RtfTextWriter nécessite un TextWriter et non pas directement un StringBuilder, d'où l'intérêt d'avoir un StringWriter
         ' qui implémente TextWriter et qui utilise un StringBuilder en interne)
         Dim Sw As New IO.StringWriter()
-        ' The report's base font is a 12 pt regular serif. All text written by the calculation
-        ' routines goes through MyRtf into Sw.
-        Dim MyRtf As New RtfAnsiTextWriter(Sw, New Font(FontFamily.GenericSerif, 12, FontStyle.Regular))
+        ' The report's base font is PoliceNote. All text written by the calculation routines goes
+        ' through MyRtf into Sw.
+        Dim MyRtf As New RtfAnsiTextWriter(Sw, PoliceNote)
 
-        ' Cleared at the start of every run so the path never names the report of an earlier run
-        ' while this one is under way.
+        ' Cleared at the start of every run, with the reopen button, so neither names the report
+        ' of an earlier run while this one is under way.
         Fichier_NotedeCalcul = String.Empty
+        BtnNotedeCalcul.Visible = False
 
         ' Lecture des données de calcul
         Try
@@ -92,11 +96,12 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Erreur inattendue lors de la lecture des données de calcul " & Environment.NewLine _
                             & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text,
                             MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
         Try
             ' Vérification de la cohérence des données
             Coherence_donnees(Erreur)
-            ' Leaving here writes no file and keeps BtnNotedeCalcul in its current state.
+            ' Leaving here writes no file and leaves BtnNotedeCalcul hidden.
             If Erreur = False Then Exit Sub
 
             ' Ecriture des hypothèses de calcul dans la note
@@ -124,6 +129,7 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Erreur inattendue lors du calcul de la portance par les essais pénétrométriques statiques." & Environment.NewLine _
                             & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text,
                             MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
 
         Try
@@ -156,6 +162,7 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Erreur inattendue lors de l'édition de la note de calcul " & Environment.NewLine _
                             & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text,
                             MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
 
         ' Affichage de la note de calcul

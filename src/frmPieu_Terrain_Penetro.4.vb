@@ -516,8 +516,10 @@ Partial Public Class frmPieu_Terrain_Penetro
                     Dim MessageOut As String = String.Empty
                     MessageOut = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
                     MessageBox.Show("Erreur:" + System.Environment.NewLine + MessageOut, Msg2, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    Demande.Dispose()
                     Exit Sub
                 ElseIf Demande.DialogResult = Windows.Forms.DialogResult.Cancel Then
+                    Demande.Dispose()
                     Exit Sub
                 End If
                 ' Only leading and trailing spaces, commas, semicolons, underscores and colons are

@@ -124,6 +124,8 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Erreur lors de la lecture du fichier: " & Environment.NewLine _
                             & ex.Message & ex.StackTrace, "Ouverture de fichier data: " & Aff.FileName,
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Ouverture_frm.Dispose()
         End Try
 
     End Sub
@@ -879,6 +881,7 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Le fichier de sauvegarde ne peut être crée." & Environment.NewLine & _
                             "SVP, verifiez que le nom du fichier est correct, et que vouz avez la permission de lire ou d'écrire dans le répertoire indiqué." & Environment.NewLine & Environment.NewLine & _
                             "Erreur: " & ex.Message, "Sauvegarde des données", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
         Finally
             If sw IsNot Nothing Then
                 sw.Close()
@@ -886,8 +889,8 @@ Partial Public Class frmPieu_Terrain_Penetro
         End Try
 
         ' The XML files go to Aff.msgData, not beside the index file. The load path repairs
-        ' msgData for this reason. These three writes run even when the index file above could not
-        ' be written.
+        ' msgData for this reason. These three writes run only when the index file above was
+        ' written.
         SerializeSysKeys(Aff.msgData & "\" & NameSerializedPieux & ".xml", Pieux)
         SerializeSysKeys(Aff.msgData & "\" & NameSerializedSondagePenetro & ".xml", SondagePenetro)
         SerializeSysKeys(Aff.msgData & "\" & NameSerializedAffaire & ".xml", Aff)

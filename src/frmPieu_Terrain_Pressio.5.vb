@@ -28,8 +28,10 @@ Partial Public Class frmPieu_Terrain_Pressio
                     Dim msg As String = String.Empty
                     msg = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
                     MessageBox.Show("Erreur:" & Environment.NewLine & msg, Caption, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    InBxFileName.Dispose()
                     Exit Sub
                 ElseIf InBxFileName.DialogResult = Windows.Forms.DialogResult.Cancel Then
+                    InBxFileName.Dispose()
                     Exit Sub
                 End If
 
@@ -170,21 +172,27 @@ Partial Public Class frmPieu_Terrain_Pressio
                     End If
                 End If
             End With
-            dlgOpen = Nothing
 
         Catch ex As Exception
             Text &= ": [ aucun fichier de données ]"
             MessageBox.Show("Erreur lors de la lecture du fichier: " & Environment.NewLine & ex.Message & ex.StackTrace, "Ouverture de fichier data: " & Aff.FileName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            dlgOpen.Dispose()
         End Try
     End Sub
 
     ' Evènement clic pour redéfinir les valeurs par défaut pour la note de calcul
     Private Sub BtnReinitialiser_Click(sender As Object, e As EventArgs) Handles BtnReinitialiser.Click
         ' FileName and ModeleCalcul in Aff are kept, so the next save targets the same file and
-        ' the ground tab is redrawn in the same mode. The pile tab is not redrawn here.
+        ' the ground tab is redrawn in the same mode. The pile tab is not redrawn here. The pile
+        ' model starts again from sounding n°1.
         Pieux = New clsPieux
         SondageModele = New clsSondagePressio
         SondagesPressio = New List(Of clsSondagePressio)
+        LblSondagesNB.Text = "1"
+        CbSondages.Items.Clear()
+        CbSondages.Items.Add("Sondage n°1")
+        CbSondages.SelectedIndex = 0
 
         With Aff
             .msg_Avertiss.Clear()

@@ -218,6 +218,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                             & Environment.NewLine & Environment.NewLine & "Erreur: " & ex.Message,
                             "Sauvegarde des données",
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
         Finally
             If Not Fichier Is Nothing Then Fichier.Close()
         End Try

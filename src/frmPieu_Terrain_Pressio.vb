@@ -59,6 +59,9 @@ Partial Public Class frmPieu_Terrain_Pressio
         End Select
     End Sub
 
+    ' Base font of every report, made once rather than on each run.
+    Private Shared ReadOnly PoliceNote As New Font(FontFamily.GenericSerif, 12.0F, FontStyle.Regular)
+
     Private Sub BtnCalcul_Click(sender As Object, e As EventArgs) Handles BtnCalcul.Click
         ' Erreur starts True and the called routines set it to False to stop the sequence, so True
         ' means the step succeeded.
@@ -67,10 +70,12 @@ Partial Public Class frmPieu_Terrain_Pressio
         Dim writer As New IO.StringWriter
         ' The report is built in memory and only reaches disk after Generate, so a calculation
         ' that exits early writes no file.
-        Dim rtfWriter As New To_Rtf.RtfAnsiTextWriter(writer, New Font(FontFamily.GenericSerif, 12.0F, FontStyle.Regular))
+        Dim rtfWriter As New To_Rtf.RtfAnsiTextWriter(writer, PoliceNote)
 
-        ' Reset on every run. It is set again just before the report file is written.
+        ' The path is reset and the reopen button hidden on every run. The path is set again just
+        ' before the report file is written.
         Fichier_NotedeCalcul = String.Empty
+        BtnNotedeCalcul.Visible = False
         Try
             Call Lecture_Donnees(Erreur)
             If Erreur = False Then
@@ -81,6 +86,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         Catch ex As Exception
             MessageBox.Show("Erreur inattendue lors de la lecture des données de calcul " & Environment.NewLine & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text, MessageBoxButtons.OK,
                            MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
 
         Try
@@ -108,6 +114,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         Catch ex As Exception
             MessageBox.Show("Erreur inattendue lors du calcul de la portance par le modèle de terrain et essais pressiométrique" & Environment.NewLine & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text, MessageBoxButtons.OK,
                            MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
 
         Try
@@ -130,6 +137,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         Catch ex As Exception
             MessageBox.Show("Erreur inattendue lors de l'édition de la note de calcul " & Environment.NewLine & ex.Message & Environment.NewLine & ex.StackTrace, Me.Text, MessageBoxButtons.OK,
                            MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         End Try
 
         Try

@@ -75,6 +75,41 @@ Public Class PenetroTests
         Jalreza.My.MyProject.Forms.frmMenu.Close()
     End Sub
 
+    ' Clic sur Calcul ; chaque message montré est fermé, son titre gardé.
+    Private Shared Function Calcul(F As frmPieu_Terrain_Penetro) As List(Of String)
+        Dim Titres As New List(Of String)
+        Using T As New Timer With {.Interval = 50}
+            AddHandler T.Tick, Sub()
+                                   For Each M In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                       Titres.Add(M.Text) : M.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            F.BtnCalcul.PerformClick()
+        End Using
+        Return Titres
+    End Function
+
+    ' Mesures jusqu'à 4 m, couches jusqu'à 8 m, pointe à 4 m : le calcul lève ici une exception. Un calcul qui échoue
+    ' ne montre que son erreur, sans note ni bouton de la note ; un calcul qui aboutit montre « Calcul terminé ! ».
+    <Fact>
+    Public Sub Un_calcul_qui_leve_une_exception_n_ecrit_pas_de_note()
+        Dim F = Ouvrir(4)
+        Pieu(F, "4")
+        F.DgvCoucheModTerrain.Rows.Add(0, 4, 1.2, 0.8)
+        F.DgvLithologieModTerrain.Rows.Add(0, 3, "limon", "Argiles et limons")
+        F.DgvLithologieModTerrain.Rows.Add(3, 8, "sable", "Sables et graves")
+        Dim Titres = Calcul(F)
+        Dim Termine = Titres.Exists(Function(t) t.StartsWith("Logiciel Jalreza"))
+        Assert.Equal(1, Titres.Count)
+        Assert.Equal(If(Termine, 1, 0), Directory.GetFiles(Aff.msgResult).Length)
+        Assert.Equal(Termine, F.BtnNotedeCalcul.Visible)
+        For Each E In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "frmEdit").ToList()
+            E.Close()
+        Next
+        F.Close()
+    End Sub
+
     <Fact>
     Public Sub Pieu_modele_deux_sondages_ajoutes_montres_calcules_puis_un_supprime()
         Dim F = Ouvrir(5)
