@@ -881,7 +881,8 @@ Partial Public Class frmPieu_Terrain_Penetro
             MessageBox.Show("Le fichier de sauvegarde ne peut être crée." & Environment.NewLine & _
                             "SVP, verifiez que le nom du fichier est correct, et que vouz avez la permission de lire ou d'écrire dans le répertoire indiqué." & Environment.NewLine & Environment.NewLine & _
                             "Erreur: " & ex.Message, "Sauvegarde des données", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
+            ' The save then stops, and the caller reports it as failed.
+            Throw
         Finally
             If sw IsNot Nothing Then
                 sw.Close()

@@ -218,7 +218,8 @@ Partial Public Class frmPieu_Terrain_Pressio
                             & Environment.NewLine & Environment.NewLine & "Erreur: " & ex.Message,
                             "Sauvegarde des données",
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Exit Sub
+            ' The save then stops, and the caller reports it as failed.
+            Throw
         Finally
             If Not Fichier Is Nothing Then Fichier.Close()
         End Try
