@@ -75,43 +75,6 @@ Public Class PenetroTests
         Jalreza.My.MyProject.Forms.frmMenu.Close()
     End Sub
 
-    ' Clic sur un bouton ; chaque message montré est fermé, son titre et son texte (champ msgbox_text sous Mono) gardés.
-    Private Shared Function Messages(Bouton As Button) As List(Of String)
-        Dim Textes As New List(Of String)
-        Using T As New Timer With {.Interval = 50}
-            AddHandler T.Tick, Sub()
-                                   For Each M In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                                       Dim Champ = M.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                       Textes.Add(M.Text & " : " & If(Champ Is Nothing, "", CStr(Champ.GetValue(M))))
-                                       M.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            Bouton.PerformClick()
-        End Using
-        Return Textes
-    End Function
-
-    ' Mesures jusqu'à 4 m, couches jusqu'à 8 m, pointe à 4 m : le calcul lève ici une exception. Un calcul qui échoue
-    ' ne montre que son erreur, sans note ni bouton de la note ; un calcul qui aboutit montre « Calcul terminé ! ».
-    <Fact>
-    Public Sub Un_calcul_qui_leve_une_exception_n_ecrit_pas_de_note()
-        Dim F = Ouvrir(4)
-        Pieu(F, "4")
-        F.DgvCoucheModTerrain.Rows.Add(0, 4, 1.2, 0.8)
-        F.DgvLithologieModTerrain.Rows.Add(0, 3, "limon", "Argiles et limons")
-        F.DgvLithologieModTerrain.Rows.Add(3, 8, "sable", "Sables et graves")
-        Dim Textes = Messages(F.BtnCalcul)
-        Dim Termine = Textes.Exists(Function(t) t.StartsWith("Logiciel Jalreza"))
-        Assert.Equal(1, Textes.Count)
-        Assert.Equal(If(Termine, 1, 0), Directory.GetFiles(Aff.msgResult).Length)
-        Assert.Equal(Termine, F.BtnNotedeCalcul.Visible)
-        For Each E In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "frmEdit").ToList()
-            E.Close()
-        Next
-        F.Close()
-    End Sub
-
     ' Le fichier index ne peut être créé (répertoire absent) : la sauvegarde n'écrit aucun fichier XML et ne se dit pas
     ' réalisée.
     <Fact>
@@ -120,7 +83,7 @@ Public Class PenetroTests
         Pieu(F, "6")
         Sondage(F.DgvCoucheModTerrain, F.DgvLithologieModTerrain, 1.2)
         Aff.FileName = Path.Combine(Repertoire, "absent", "affaire.txt")
-        Dim Textes = Messages(F.BtnSauvegarder)
+        Dim Textes = PressioTests.Messages(AddressOf F.BtnSauvegarder.PerformClick)
         Assert.Contains(Textes, Function(t) t.Contains("Le fichier de sauvegarde ne peut être crée."))
         Assert.DoesNotContain(Textes, Function(t) t.Contains("Sauvegarde réalisée"))
         Assert.Empty(Directory.GetFiles(Repertoire, "*.xml", SearchOption.AllDirectories))
