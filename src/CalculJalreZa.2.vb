@@ -81,8 +81,9 @@ Partial Module CalculJalreZa
                 With General.SondageModele.Lithologie
                     For iBoucle = .Count To 1 Step -1
                         ' The tip's layer is the first whose base lies below D: a D on a layer
-                        ' boundary takes the layer below.
-                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then
+                        ' boundary takes the layer below, and a D at or below the last base the last
+                        ' layer.
+                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso (General.Pieux.D < .Item(iBoucle - 1).Zbase OrElse iBoucle = .Count) Then
                             PlMin = .Item(iBoucle - 1).Pl
                             PlMax = PlMin
                             ' Without Plmoyen, the layer Pl is taken as constant over the whole
@@ -121,7 +122,8 @@ Partial Module CalculJalreZa
                                 Case General.SondageModele.MesurePressio.Count
                                     If Borne_Sup < .Z Then
                                         jSup = iBoucle - 1      ' la base du pieu a depassé la base du sondage 
-                                    ElseIf Borne_Sup = .Z Then
+                                    Else
+                                        ' D+3a on or below the deepest measure: its Pl is kept down to D+3a.
                                         Sup_Trouve = True       ' a la base du sondage
                                         jSup = iBoucle - 1
                                         jInf = jSup
@@ -140,9 +142,9 @@ Partial Module CalculJalreZa
                                         ElseIf Borne_Inf = .Z Then
                                             Inf_Trouve = True
                                             iInf = iBoucle - 1 : iSup = iInf
-                                        ElseIf iBoucle = 1 Then
-                                            iSup = 0 : iInf = 0
-                                            Inf_Trouve = True    ' iSup et iInf restent = 0  a la base du sondage
+                                        Else
+                                            Inf_Trouve = True
+                                            iInf = iBoucle - 1 : iSup = iBoucle
                                         End If
                                     End If
                                 Case Else
@@ -266,7 +268,7 @@ Partial Module CalculJalreZa
                 With General.SondageModele.Lithologie
                     iInf = 0
                     For iBoucle = .Count To 1 Step -1
-                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso General.Pieux.D < .Item(iBoucle - 1).Zbase Then     ' recherche du numero de la couche ou se situe la base du pieu
+                        If General.Pieux.D >= .Item(iBoucle - 1).Ztoit AndAlso (General.Pieux.D < .Item(iBoucle - 1).Zbase OrElse iBoucle = .Count) Then     ' recherche du numero de la couche ou se situe la base du pieu
                             ' La couche de la pointe compte depuis son toit, ou depuis D-hD s'il est dans la couche
                             If General.SondageModele.Plmoyen = False Then                                      ' Méthode historique
                                 Integrale_Pl = .Item(iBoucle - 1).Pl * (General.Pieux.D - Max(.Item(iBoucle - 1).Ztoit, Borne_Inf))
@@ -358,6 +360,11 @@ Partial Module CalculJalreZa
                             jSup = iBoucle - 1
                             If jSup > 0.1 Then
                                 jInf = jSup - 1
+                            Else
+                                ' D above the first measure: Pl grows from zero at the surface, as
+                                ' for D-hD above.
+                                Pl_Sup = .Item(0).Pl * Borne_Sup / .Item(0).Z
+                                Exit For
                             End If
                             Pl_Sup = .Item(jInf).Pl + (.Item(jSup).Pl - .Item(jInf).Pl) / (.Item(jSup).Z - .Item(jInf).Z) * (Borne_Sup - .Item(jInf).Z)             ' interpolation pour D 
                             Exit For
@@ -428,9 +435,8 @@ Partial Module CalculJalreZa
                     Cote_Cumul = .Item(iBoucle - 1).hcouche + Cote_Cumul
                     ' KpMax comes from the layer containing D in both models.
                     ' Depths are cumulated from hcouche, so layers are taken as contiguous from 0.
-                    ' If D is at or below the last layer's base, KpMax_Determination is
-                    ' never called and KpMax keeps its initial 0.
-                    If General.Pieux.D < Cote_Cumul Then
+                    ' If D is at or below the last layer's base, the last layer gives KpMax.
+                    If General.Pieux.D < Cote_Cumul OrElse iBoucle = .Count Then
                         KpMax_Determination(.Item(iBoucle - 1).Categorie, KpMax)
                         Exit For
                     End If
@@ -586,6 +592,7 @@ Partial Module CalculJalreZa
                                     Call Tableaux_qs(Coupure_50qs1, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
                                                      General.SondageModele.Lithologie.Item(iTroncon).hcouche, General.SondageModele.MesurePressio.Item(iBoucle).Pl,
                                                      α_pieu_sol, Val_a, Val_b, Coef_c, Hcr, qsMax, qs_Pressio(iBoucle), rtf)
+                                    iInf = iBoucle + 1
                                 Else      ' tous les qs de la couche déterminés, on passe à la suivante jusqu'à la dernière
                                     ' The next layer restarts at this first measure below the
                                     ' current base.
@@ -644,13 +651,13 @@ Partial Module CalculJalreZa
                 ' Détermination des couches encastrant la base du Pieu
                 '-----------------------------------------------------------------------------------------
                 With General.SondageModele.Lithologie
-                    ' The defaults assume D lies in the last layer: layers 0 to Count-2 are
-                    ' counted in full and the last one from its top down to D.
+                    ' The defaults assume D lies in the last layer: layers 0 to Count-2 (none for
+                    ' a single layer) are counted in full and the last one from its top down to D.
                     iSup = .Count - 1
                     If iSup > 0 Then
                         iInf = iSup - 1
                     Else
-                        iInf = iSup
+                        iInf = -1
                     End If
                     ' The layer holding D is the first whose base lies below it; a tip in layer 0
                     ' gives iInf = -1 and no full layer.
@@ -711,6 +718,11 @@ Partial Module CalculJalreZa
                             iSup = iBoucle - 1
                             If iSup > 0.1 Then
                                 iInf = iSup - 1
+                            Else
+                                ' D above the first measure: qs grows from zero at the surface, and
+                                ' the negative step to D below trims the first triangle back to D.
+                                iInf = 0 : qsp = qs_Pressio(0) * General.Pieux.D / .Item(0).Z
+                                Exit For
                             End If
                             ' qs at D is interpolated between the two measures bracketing D.
                             qsp = qs_Pressio(iInf) + (qs_Pressio(iSup) - qs_Pressio(iInf)) / (.Item(iSup).Z - .Item(iInf).Z) * (General.Pieux.D - .Item(iInf).Z)  ' interpolation de la valeur de la résistance de frottement axial au droit de la base du pieu 

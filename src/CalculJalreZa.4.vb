@@ -372,14 +372,16 @@ Partial Module CalculJalreZa
         ' Walks the readings from the deepest one upward. izP ends as the first reading below z3a
         ' and iz3a as the last reading at or above it. iz ends as the shallowest reading at or
         ' below zb and ipl_dz as the one at or above it. When a bound falls exactly on a reading,
-        ' both indices point to that reading and no interpolation is done there.
+        ' or z3a below the deepest one, both indices point to that reading and no interpolation
+        ' is done there.
         For inum = Sondage.MesurePressio.Count To 1 Step -1
             With Sondage.MesurePressio(inum - 1) 'Ordre décroissant = De la profondeur maximale du sondage jusqu'à 1.
                 Select Case inum
                     Case Sondage.MesurePressio.Count
                         If z3a < .Z Then
                             izP = inum - 1
-                        ElseIf z3a = .Z Then
+                        Else
+                            ' z3a on or below the deepest reading: that reading's pl is kept down to z3a.
                             ple_special = True
                             izP = inum - 1
                             iz3a = izP
@@ -396,8 +398,8 @@ Partial Module CalculJalreZa
                                 iz = inum - 1
                             ElseIf zb = .Z Then
                                 ok = True : ipl_dz = inum - 1 : iz = ipl_dz
-                            ElseIf inum = 1 Then
-                                iz = 0 : ipl_dz = 0 : ok = True
+                            Else
+                                ok = True : ipl_dz = inum - 1 : iz = inum
                             End If
                         End If
                     Case Else
@@ -564,6 +566,11 @@ Partial Module CalculJalreZa
                         izP = inum - 1 'niveau le plus proche inférieur à zD
                         If izP > 0.1 Then
                             iz3a = izP - 1 'niveau le plus proche supérieur à zD
+                        Else
+                            ' D above the first reading: pl grows from zero at the surface, as
+                            ' for zf above.
+                            pl_z3a = .Item(0).Pl * zD / .Item(0).Z
+                            Exit For
                         End If
                         pl_z3a = .Item(iz3a).Pl + (.Item(izP).Pl - .Item(iz3a).Pl) / (.Item(izP).Z - .Item(iz3a).Z) * (zD - .Item(iz3a).Z)
                         Exit For
@@ -642,10 +649,10 @@ Partial Module CalculJalreZa
                 Dim Toit_Couche_Porteuse As Double = 0
                 ' Layer bottoms are found by summing hcouche from the surface, and the first layer
                 ' whose bottom is strictly below D gives kpMax. If D is at or below the last
-                ' layer's bottom, kpMax is not assigned and keeps the caller's value.
+                ' layer's bottom, the last layer gives it.
                 For inum = 1 To .Count
                     Toit_Couche_Porteuse += .Item(inum - 1).hcouche
-                    If zD < Toit_Couche_Porteuse Then
+                    If zD < Toit_Couche_Porteuse OrElse inum = .Count Then
                         KpMax_Determination(.Item(inum - 1).Categorie, kpMax)
                         Exit For
                     End If

@@ -102,6 +102,7 @@ Partial Module CalculJalreZa
                             Coef = Qs_initial(j)
                             Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, Qs_initial(j))
                             Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, Coef, Qsmax, Qs_initial(j), rtf)
+                            zb = j + 1
                         Else
                             zb = j
                             Exit For
@@ -142,6 +143,12 @@ Partial Module CalculJalreZa
                     ' zero.
                     If zi > 0.1 Then
                         zb = zi - 1
+                    Else
+                        ' D above the first measure: qs grows from zero at the surface, and the
+                        ' negative step to D below trims the first triangle back to D.
+                        zb = 0
+                        qs_extra = Qs_initial(0) * Pieux.D / .Item(0).Z
+                        Exit For
                     End If
 
                     ' Linear interpolation of qs at the pile base depth Pieux.D. Example: Z = 10 m

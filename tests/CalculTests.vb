@@ -8,19 +8,20 @@ Imports Jalreza
 Public Class CalculTests
     Inherits Commun
 
-    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False) As String
+    Private Function Note(Modele As Integer, D As Double, Optional Ø As Double = 0.6, Optional Groupe As Boolean = False, Optional Base As Integer = 16, Optional Tassement As Boolean = False,
+                          Optional Couches As Integer = 4, Optional Mesures As Integer = 0) As String
         Aff.ModeleCalcul = Modele
         Pieux = New clsPieux With {.Nom = "P1", .Abreviation = "FS", .Categorie = 1, .Classe = 1, .Geom = 1, .Ø = Ø,
                                    .CotePointe = D, .AucuneResistancedePointe = False, .EffetGroupe = Groupe, .Tassement = Tassement,
                                    .ef_Gr_mx = 2, .ef_Gr_my = 2, .ef_Gr_nx = 2, .ef_Gr_ny = 2, .ef_Gr_dx = 1.5, .ef_Gr_dy = 1.5}
         Pieux.Geometrie()
         Dim Pressio As New clsSondagePressio, Penetro As New clsSondagePenetrometrique
-        For Each c In {({0, 2, 1, 1, 0.5, 4}), ({2, 5, 2, 2, 0.9, 8}), ({5, 9, 4, 3, 1.5, 15}), ({9, Base, 6, 5, 2.5, 30})}
+        For Each c In {({0, 2, 1, 1, 0.5, 4}), ({2, 5, 2, 2, 0.9, 8}), ({5, 9, 4, 3, 1.5, 15}), ({9, Base, 6, 5, 2.5, 30})}.Take(Couches)
             Dim Pen = If(Modele > 3, c(3), c(2))
             Pressio.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .Pl = c(4), .Em = c(5), .NomLithologie = "c"})
             Penetro.Lithologie.Add(New clsLithologie With {.Ztoit = c(0), .Zbase = c(1), .Categorie = Pen, .NomLithologie = "c"})
         Next
-        For z = 1 To Base
+        For z = 1 To If(Mesures > 0, Mesures, Base)
             Dim Pl = If(z <= 2, 0.5, If(z <= 5, 0.8 + 0.03 * z, If(z <= 9, 1.3 + 0.05 * z, 2.2 + 0.04 * z)))
             Pressio.MesurePressio.Add(New clsValPressio With {.Z = z, .Pl = Pl, .Pf = 0.6 * Pl, .Em = If(z <= 2, 4, If(z <= 5, 8, If(z <= 9, 15, 30)))})
             Dim a = If(z <= 2, 0.5, If(z <= 5, 0.3, If(z <= 9, 1, 0.5)))
@@ -103,6 +104,49 @@ Public Class CalculTests
         Assert.Contains("Rb (= aire.qb) : 1.0249 MN", Texte)
         Assert.Contains("De  = 3.88 m", Texte)
         Assert.Contains("P1|0.402|0.757|", Note(4, 9))
+    End Sub
+
+    ' Pointe à la base de la dernière couche décrite, ou dessous : cette couche porte la pointe. Modèle 1,
+    ' une seule couche (0 à 2 m, Pl 0.5 MPa), qs = 1.1 x 0.0415 x (1 - e^-1.75) = 0.03772 MPa, P*le = 0.5 :
+    ' D = 2 m, Rs = 2 x 0.03772 x 1.885 = 0.1422 MN, Def = 2 m, Kp = 1 + 0.15 x 3.33 / 5 = 1.10, Rb = 0.2827 x
+    ' 1.10 x 0.5 = 0.1555 MN ; D = 3 m, Rs = 0.2133 MN, Def = 3 m = 5 B, Kp = 1.15, Rb = 0.1626 MN. Modèle 3,
+    ' couches jusqu'à 12 m, mesures jusqu'à 16 m, D = 12 m : P*le = 2.70 MPa, Def = 12.48 / 2.70 = 4.62 m,
+    ' KpMax de la marne 1.45, Rb = 0.2827 x 1.45 x 2.70 = 1.107 MN.
+    <Fact>
+    Public Sub Pointe_a_la_base_du_sol_decrit_ou_dessous()
+        Dim Texte = Note(1, 2, Couches:=1)
+        Assert.Contains("Rs = 0.1422 MN", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.1555 MN", Texte)
+        Texte = Note(1, 3, Couches:=1)
+        Assert.Contains("Rs = 0.2133 MN", Texte)
+        Assert.Contains("Rb (= aire.qb) : 0.1626 MN", Texte)
+        Assert.Contains("|12.48|4.62|OK|7.70|1.45|1.45|3.915|1.107|", Note(3, 12, Base:=12, Mesures:=16))
+    End Sub
+
+    ' Bornes de P*le : D = 3 m, D-b = 2.5 m entre les 2e et 3e mesures, trapèzes de 2.5 à 4.5 m = 1.765 MPa.m,
+    ' P*le = 0.88 MPa ; sondage arrêté à 12 m sous D = 11.5 m, Pl de la dernière mesure gardé jusqu'à
+    ' D+3a = 13 m : (2.64 + 2.68) / 2 + 2.68 = 5.34 MPa.m, P*le = 2.67 MPa.
+    <Fact>
+    Public Sub Modeles2et3_P_le_encadre_D_moins_b_et_D_plus_3a()
+        Assert.Contains("P*le  = 0.88 MPa", Note(2, 3))
+        Assert.Contains("|2.50|4.50|1.765|", Note(3, 3))
+        Assert.Contains("P*le  = 2.67 MPa", Note(2, 11.5, Base:=12))
+        Assert.Contains("|11.00|13.00|5.340|2.670|", Note(3, 11.5, Base:=12))
+    End Sub
+
+    ' Mesures arrêtées à 8 m dans la 3e couche, D = 6 m : chaque mesure garde le qs de sa couche,
+    ' ʃqs = 0.2433 MN/m, Rs = 0.4586 MN. Pointe à 0.8 m au-dessus de la 1re mesure : qs et Pl croissent
+    ' depuis 0 en surface, ʃqs = 0.8 x 0.8 x 0.03772 / 2 = 0.0121 MN/m, Rs = 0.0228 MN, P*l(z)dz = 0.16 MPa.m.
+    <Fact>
+    Public Sub Modeles2et3_frottement_mesures_courtes_et_pointe_au_dessus_des_mesures()
+        Assert.Contains("Rs = 0.4586 MN", Note(2, 6, Mesures:=8))
+        Assert.Contains("P1|0.243|0.459|", Note(3, 6, Mesures:=8))
+        Dim Texte = Note(2, 0.8)
+        Assert.Contains("Rs = 0.0228 MN", Texte)
+        Assert.Contains("P*l(z)dz = 0.16 MPa.m.", Texte)
+        Texte = Note(3, 0.8)
+        Assert.Contains("P1|0.012|0.023|", Texte)
+        Assert.Contains("|0.80|0.16|", Texte)
     End Sub
 
     ' Bloc : modèle 2, trapèzes de 1 à 12 m = 16.79 MPa.m / 2.70 = 6.22 m ; modèles 3 et 5 avec un seul
