@@ -129,10 +129,14 @@ Partial Module CalculJalreZa
                                         jInf = jSup
                                     End If
                                 Case Is <= 2
-                                    ' If D+3a is still not bracketed when the two shallowest
+                                    ' If D+3a is still above measure 1 when the two shallowest
                                     ' measures are reached, measure 1 is used for the top bound
                                     ' and measure 0 for the bottom bound.
-                                    If Sup_Trouve = False Then
+                                    If Sup_Trouve = False AndAlso iBoucle = 2 AndAlso Borne_Sup >= .Z Then
+                                        ' D+3a between measures 1 and 2 is bracketed here; D-b is placed at measure 0.
+                                        Sup_Trouve = True : jInf = iBoucle - 1
+                                        If Borne_Sup = .Z Then jSup = jInf
+                                    ElseIf Sup_Trouve = False Then
                                         Sup_Trouve = True : Inf_Trouve = True
                                         jSup = 1 : jInf = jSup
                                         iInf = 0 : iSup = iInf

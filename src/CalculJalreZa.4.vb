@@ -387,9 +387,13 @@ Partial Module CalculJalreZa
                             iz3a = izP
                         End If
                     Case Is <= 2
-                        If ple_special = False Then
-                            ' Reached when the scan has not yet placed z3a by the time it gets to
-                            ' the two shallowest readings. The bottom bound is then pinned to
+                        If ple_special = False AndAlso inum = 2 AndAlso z3a >= .Z Then
+                            ' z3a between readings 1 and 2 is bracketed here; zb is placed at reading 0.
+                            ple_special = True : iz3a = inum - 1
+                            If z3a = .Z Then izP = iz3a
+                        ElseIf ple_special = False Then
+                            ' Reached when z3a still lies above reading 1 by the time the scan gets
+                            ' to the two shallowest readings. The bottom bound is then pinned to
                             ' reading 1 and the top bound to reading 0, and the loop stops at
                             ' once.
                             ple_special = True : ok = True : izP = 1 : iz3a = izP : ipl_dz = 0 : iz = ipl_dz

@@ -125,11 +125,14 @@ Public Class CalculTests
 
     ' Bornes de P*le : D = 3 m, D-b = 2.5 m entre les 2e et 3e mesures, trapèzes de 2.5 à 4.5 m = 1.765 MPa.m,
     ' P*le = 0.88 MPa ; sondage arrêté à 12 m sous D = 11.5 m, Pl de la dernière mesure gardé jusqu'à
-    ' D+3a = 13 m : (2.64 + 2.68) / 2 + 2.68 = 5.34 MPa.m, P*le = 2.67 MPa.
+    ' D+3a = 13 m : (2.64 + 2.68) / 2 + 2.68 = 5.34 MPa.m, P*le = 2.67 MPa ; D = 1.2 m, D+3a = 2.7 m entre les 2e
+    ' et 3e mesures : 0.3 x 0.5 + 0.5 + 0.7 x (0.5 + 0.773) / 2 = 1.096 MPa.m, P*le = 0.548 MPa.
     <Fact>
     Public Sub Modeles2et3_P_le_encadre_D_moins_b_et_D_plus_3a()
         Assert.Contains("P*le  = 0.88 MPa", Note(2, 3))
         Assert.Contains("|2.50|4.50|1.765|", Note(3, 3))
+        Assert.Contains("P*le  = 0.55 MPa", Note(2, 1.2))
+        Assert.Contains("|0.70|2.70|1.096|0.548|", Note(3, 1.2))
         Assert.Contains("P*le  = 2.67 MPa", Note(2, 11.5, Base:=12))
         Assert.Contains("|11.00|13.00|5.340|2.670|", Note(3, 11.5, Base:=12))
     End Sub
