@@ -372,22 +372,28 @@ Partial Module CalculJalreZa
         ' Walks the readings from the deepest one upward. izP ends as the first reading below z3a
         ' and iz3a as the last reading at or above it. iz ends as the shallowest reading at or
         ' below zb and ipl_dz as the one at or above it. When a bound falls exactly on a reading,
-        ' both indices point to that reading and no interpolation is done there.
+        ' or z3a below the deepest one, both indices point to that reading and no interpolation
+        ' is done there.
         For inum = Sondage.MesurePressio.Count To 1 Step -1
             With Sondage.MesurePressio(inum - 1) 'Ordre décroissant = De la profondeur maximale du sondage jusqu'à 1.
                 Select Case inum
                     Case Sondage.MesurePressio.Count
                         If z3a < .Z Then
                             izP = inum - 1
-                        ElseIf z3a = .Z Then
+                        Else
+                            ' z3a on or below the deepest reading: that reading's pl is kept down to z3a.
                             ple_special = True
                             izP = inum - 1
                             iz3a = izP
                         End If
                     Case Is <= 2
-                        If ple_special = False Then
-                            ' Reached when the scan has not yet placed z3a by the time it gets to
-                            ' the two shallowest readings. The bottom bound is then pinned to
+                        If ple_special = False AndAlso inum = 2 AndAlso z3a >= .Z Then
+                            ' z3a between readings 1 and 2 is bracketed here; zb is placed at reading 0.
+                            ple_special = True : iz3a = inum - 1
+                            If z3a = .Z Then izP = iz3a
+                        ElseIf ple_special = False Then
+                            ' Reached when z3a still lies above reading 1 by the time the scan gets
+                            ' to the two shallowest readings. The bottom bound is then pinned to
                             ' reading 1 and the top bound to reading 0, and the loop stops at
                             ' once.
                             ple_special = True : ok = True : izP = 1 : iz3a = izP : ipl_dz = 0 : iz = ipl_dz
@@ -396,8 +402,8 @@ Partial Module CalculJalreZa
                                 iz = inum - 1
                             ElseIf zb = .Z Then
                                 ok = True : ipl_dz = inum - 1 : iz = ipl_dz
-                            ElseIf inum = 1 Then
-                                iz = 0 : ipl_dz = 0 : ok = True
+                            Else
+                                ok = True : ipl_dz = inum - 1 : iz = inum
                             End If
                         End If
                     Case Else
@@ -564,6 +570,11 @@ Partial Module CalculJalreZa
                         izP = inum - 1 'niveau le plus proche inférieur à zD
                         If izP > 0.1 Then
                             iz3a = izP - 1 'niveau le plus proche supérieur à zD
+                        Else
+                            ' D above the first reading: pl grows from zero at the surface, as
+                            ' for zf above.
+                            pl_z3a = .Item(0).Pl * zD / .Item(0).Z
+                            Exit For
                         End If
                         pl_z3a = .Item(iz3a).Pl + (.Item(izP).Pl - .Item(iz3a).Pl) / (.Item(izP).Z - .Item(iz3a).Z) * (zD - .Item(iz3a).Z)
                         Exit For
@@ -642,10 +653,10 @@ Partial Module CalculJalreZa
                 Dim Toit_Couche_Porteuse As Double = 0
                 ' Layer bottoms are found by summing hcouche from the surface, and the first layer
                 ' whose bottom is strictly below D gives kpMax. If D is at or below the last
-                ' layer's bottom, kpMax is not assigned and keeps the caller's value.
+                ' layer's bottom, the last layer gives it.
                 For inum = 1 To .Count
                     Toit_Couche_Porteuse += .Item(inum - 1).hcouche
-                    If zD < Toit_Couche_Porteuse Then
+                    If zD < Toit_Couche_Porteuse OrElse inum = .Count Then
                         KpMax_Determination(.Item(inum - 1).Categorie, kpMax)
                         Exit For
                     End If
