@@ -66,10 +66,11 @@ Partial Module CalculJalreZa
                     With SondageModele
                         i_ple = 0
                         ' Layers are scanned from the highest index down. The tip's layer, the
-                        ' first whose base lies below D, contributes from its top down to D.
+                        ' first whose base lies below D (the last layer for a D at or below its
+                        ' base), contributes from its top down to D.
                         For i_1 = .Lithologie.Count To 1 Step -1
                             With .Lithologie(i_1 - 1)
-                                If Pieux.D >= .Ztoit And Pieux.D < .Zbase Then
+                                If Pieux.D >= .Ztoit And (Pieux.D < .Zbase OrElse i_1 = SondageModele.Lithologie.Count) Then
                                     Select Case SondageModele.Plmoyen
                                         Case False
                                             En = .Pl * (Pieux.D - .Ztoit)

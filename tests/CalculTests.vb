@@ -149,7 +149,8 @@ Public Class CalculTests
     ' D = 2 m, Rs = 2 x 0.03772 x 1.885 = 0.1422 MN, Def = 2 m, Kp = 1 + 0.15 x 3.33 / 5 = 1.10, Rb = 0.2827 x
     ' 1.10 x 0.5 = 0.1555 MN ; D = 3 m, Rs = 0.2133 MN, Def = 3 m = 5 B, Kp = 1.15, Rb = 0.1626 MN. Modèle 3,
     ' couches jusqu'à 12 m, mesures jusqu'à 16 m, D = 12 m : P*le = 2.70 MPa, Def = 12.48 / 2.70 = 4.62 m,
-    ' KpMax de la marne 1.45, Rb = 0.2827 x 1.45 x 2.70 = 1.107 MN.
+    ' KpMax de la marne 1.45, Rb = 0.2827 x 1.45 x 2.70 = 1.107 MN. Bloc du modèle 1, D = 16 m à la base du sol :
+    ' De = (0.5 x 2 + 0.9 x 3 + 1.5 x 4 + 2.5 x 7) / 2.5 = 10.88 m.
     <Fact>
     Public Sub Pointe_a_la_base_du_sol_decrit_ou_dessous()
         Dim Texte = Note(1, 2, Couches:=1)
@@ -159,6 +160,7 @@ Public Class CalculTests
         Assert.Contains("Rs = 0.2133 MN", Texte)
         Assert.Contains("Rb (= aire.qb) : 0.1626 MN", Texte)
         Assert.Contains("|12.48|4.62|OK|7.70|1.45|1.45|3.915|1.107|", Note(3, 12, Base:=12, Mesures:=16))
+        Assert.Contains("De  = 10.88 m", Note(1, 16, Groupe:=True))
     End Sub
 
     ' Bornes de P*le : D = 3 m, D-b = 2.5 m entre les 2e et 3e mesures, trapèzes de 2.5 à 4.5 m = 1.765 MPa.m,
