@@ -264,7 +264,7 @@ Public Class PenetroTests
         F.BtnSondageAjout.PerformClick()
         F.CbSondages.SelectedIndex = 0
         Dim Args As Object() = {Path.Combine(Exemples, "penetro_cpt8.txt"), True}
-        F.GetType().GetMethod("Lecture_DataPenetroLitho", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Args)
+        Appel(F, "Lecture_DataPenetroLitho", Args)
         Assert.True(CBool(Args(1)))
         Assert.Equal(2.8, Assert.Single(SondagePenetro).Zeau)
         F.Close()
