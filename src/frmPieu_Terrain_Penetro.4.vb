@@ -82,6 +82,11 @@ Partial Public Class frmPieu_Terrain_Penetro
         Dim NomEtendu As String
         Dim SondPenetro As New clsSondagePenetrometrique
         Dim SsChamp As Integer
+        ' The water level and skirt controls as they stand: Finally puts them back when the file
+        ' is refused.
+        Dim NappeAffichee As Boolean = RbtnNappeEauReconnue.Checked, ZeauAffichee As String = TxtZeauModTerrain.Text
+        Dim NappeAfficheePM As Boolean = RbtnNappeEauReconnuePM.Checked, ZeauAfficheePM As String = txtZeauModPieuModele.Text
+        Dim JupeAffichee As Boolean = ChkbPeneAvecJupeModTerrain.Checked, JupeAfficheePM As Boolean = ChkbPeneAvecJupePieuModele.Checked
 
         Dim objReader As StreamReader = Nothing
         Try
@@ -493,6 +498,12 @@ Partial Public Class frmPieu_Terrain_Penetro
             ' Closes the file on every path, including the early Exit Sub and any exception.
             If Not objReader Is Nothing Then
                 objReader.Close()
+            End If
+            If Not Verif Then
+                If NappeAffichee Then RbtnNappeEauReconnue.Checked = True Else RbtnNappeEauabsente.Checked = True
+                If NappeAfficheePM Then RbtnNappeEauReconnuePM.Checked = True Else RbtnNappeEauabsentePM.Checked = True
+                TxtZeauModTerrain.Text = ZeauAffichee : txtZeauModPieuModele.Text = ZeauAfficheePM
+                ChkbPeneAvecJupeModTerrain.Checked = JupeAffichee : ChkbPeneAvecJupePieuModele.Checked = JupeAfficheePM
             End If
         End Try
     End Sub

@@ -13,14 +13,16 @@ Partial Public Class frmPieu_Terrain_Pressio
         Dim Nbcol As Integer = 0
         Dim Mesures As List(Of clsValPressio) = SondageModele.MesurePressio
         Dim Couches As List(Of clsLithologie) = SondageModele.Lithologie
+        Dim DateAvant As Date = SondageModele.DateSondage, ZeauAvant As Double = SondageModele.Zeau, NappeAvant As Boolean = SondageModele.NappeEau
+        Dim NappeAffichee As Boolean = RbtnNappeEauReconnue.Checked, ZeauAffichee As String = TxtZeauModTerrain.Text
 
         Try
             Reader = File.OpenText(FileName)
             iPress = 0
             Nbcol = 2
-            ' The model gets new empty lists before reading; Finally puts the former ones back when
-            ' the read fails, so a failure part way through keeps the previous layers. The date,
-            ' the water level and its controls may already be replaced.
+            ' The model gets new empty lists before reading; Finally puts the former lists, date,
+            ' water level and water level controls back when the read fails, so a failure part way
+            ' through keeps the previous model.
             SondageModele.MesurePressio = New List(Of clsValPressio)
             SondageModele.Lithologie = New List(Of clsLithologie)
 
@@ -93,7 +95,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                         SondageModele.Zeau = CDbl(tSplit(2))
                         ' 1001 in the file means no groundwater. The comparison is exact, so
                         ' 1001.00 matches but 1000.99 does not. The controls are set as soon as
-                        ' this line is read, before the rest of the file is checked.
+                        ' this line is read, and put back by Finally if the file is refused.
                         If SondageModele.Zeau = 1001 Then
 
                             'Mise à jour de l'item RadioButton
@@ -268,7 +270,12 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         Finally
             If Reader IsNot Nothing Then Reader.Close()
-            If Not Verif Then SondageModele.MesurePressio = Mesures : SondageModele.Lithologie = Couches
+            If Not Verif Then
+                SondageModele.MesurePressio = Mesures : SondageModele.Lithologie = Couches
+                SondageModele.DateSondage = DateAvant : SondageModele.Zeau = ZeauAvant : SondageModele.NappeEau = NappeAvant
+                If NappeAffichee Then RbtnNappeEauReconnue.Checked = True Else RbtnNappeEauabsente.Checked = True
+                TxtZeauModTerrain.Text = ZeauAffichee
+            End If
         End Try
 
     End Sub
@@ -292,6 +299,9 @@ Partial Public Class frmPieu_Terrain_Pressio
         ' Everything is read into this new borehole and is only handed to the model or the list
         ' after the loop.
         Dim SondageLecturePressio As New clsSondagePressio
+        ' The water level controls as they stand: Finally puts them back when the file is refused.
+        Dim NappeAffichee As Boolean = RbtnNappeEauReconnue.Checked, ZeauAffichee As String = TxtZeauModTerrain.Text
+        Dim NappeAfficheePM As Boolean = RbtnNappeEauReconnuePM.Checked, ZeauAfficheePM As String = txtZeauModPieuModele.Text
 
         Try
             Reader = File.OpenText(FileName)
@@ -696,6 +706,11 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         Finally
             If Reader IsNot Nothing Then Reader.Close()
+            If Not Verif Then
+                If NappeAffichee Then RbtnNappeEauReconnue.Checked = True Else RbtnNappeEauabsente.Checked = True
+                If NappeAfficheePM Then RbtnNappeEauReconnuePM.Checked = True Else RbtnNappeEauabsentePM.Checked = True
+                TxtZeauModTerrain.Text = ZeauAffichee : txtZeauModPieuModele.Text = ZeauAfficheePM
+            End If
         End Try
 
     End Sub

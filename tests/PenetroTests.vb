@@ -277,12 +277,14 @@ Public Class PenetroTests
         Dim Exemples = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "shared", "examples")
         Appel(F, "Lecture_DataPenetroLitho", Path.Combine(Exemples, "penetro_cpt7.txt"), True)
         Dim Fichier = Path.Combine(Repertoire, "refuse.txt")
-        File.WriteAllLines(Fichier, {"date 2024-05-21", "sondage CPT9", "zeau 1.00", "jupe n", "penetrometre", "0.00 4.00 0.500 1.000",
+        File.WriteAllLines(Fichier, {"date 2024-05-21", "sondage CPT9", "zeau 1.00", "jupe o", "penetrometre", "0.00 4.00 0.500 1.000",
                                      "lithologie", "0.00 2.00 limon 1", "2.00 4.00 sable x"})
         Dim Args As Object() = {Fichier, True}
         Assert.Single(PressioTests.Messages(Sub() Appel(F, "Lecture_DataPenetroLitho", Args)))
         Assert.False(CBool(Args(1)))
         Assert.Equal(3.1, Assert.Single(SondagePenetro).Zeau)
+        Assert.Equal("3.10", F.TxtZeauModTerrain.Text)
+        Assert.False(F.ChkbPeneAvecJupeModTerrain.Checked)
         F.Close()
     End Sub
 

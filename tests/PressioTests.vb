@@ -202,6 +202,9 @@ Public Class PressioTests
             Assert.Single(Messages(Sub() Appel(F, "Lecture_DataPressioLithoValCar", Profil("Date: 2024-03-15", "Nappe: 3.50", "Ztoit Zbase Pl* Lithologie Classe",
                                                                                                "0.00 4.00 0.60 argile 1", "4.00 15.00 1.80 sable x"), True)))
             Assert.Equal({0.0, 2.0, 6.5, 11.0}, SondageModele.Lithologie.Select(Function(C) C.Ztoit))
+            Assert.Equal(New Date(2025, 6, 2), SondageModele.DateSondage)
+            Assert.Equal(2.0, SondageModele.Zeau)
+            Assert.Equal("2.00", F.TxtZeauModTerrain.Text)
 
             F.RbtnModelTerrain5m.Checked = True
             Appel(F, "Lecture_DataPressioLitho", Profil_Sondage(), True)
@@ -211,6 +214,7 @@ Public Class PressioTests
             Assert.Single(Textes)
             Assert.Equal(5, SondageModele.MesurePressio.Count)
             Assert.Equal(3.5, SondageModele.Zeau)
+            Assert.Equal("3.50", F.TxtZeauModTerrain.Text)
         End Using
     End Sub
 
