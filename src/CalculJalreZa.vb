@@ -5,28 +5,28 @@ Imports To_Rtf
 Partial Module CalculJalreZa
 
     Public Sub Calcul_Pieu_Portance_ModeleTerrain_Pressiometrique(ByRef rtf As RtfAnsiTextWriter, ByRef Verif As Boolean)
-        Dim Section As Double, Incl As Double, Perimetre As Double, Angle As Double, i As Integer
+        Dim Rb As Double, ple As Double, Rs As Double, Def As Double, i As Integer
 
         ' ************************************
         ' *        DETERMINATION PORTANCE    *
         ' ************************************
         i = 2
-        Call Pieu_Portance_EssaisPressiometriques(Section, Perimetre, Incl, Angle, i, rtf, Verif)
+        Call Pieu_Portance_EssaisPressiometriques(Rb, Rs, ple, Def, i, rtf, Verif)
 
         ' ***************************************
         ' *      PORTANCE DU MODELE DE TERRAIN  *
         ' ***************************************
-        Dim Dc_MT As Double, Dt_MT As Double
-        Call Portance_Modele_de_Terrain(i, 1, Section, Perimetre, Dc_MT, Dt_MT, rtf)
+        Dim Rbk As Double, Rsk As Double
+        Call Portance_Modele_de_Terrain(i, 1, Rb, Rs, Rbk, Rsk, rtf)
 
         ' *******************************
         ' *       EFFET DE GROUPE       *
         ' *******************************
         If General.Pieux.EffetGroupe = True Then
-            Call Effet_de_Groupe(i, Dc_MT, Dt_MT, rtf)
+            Call Effet_de_Groupe(i, Rbk, Rsk, rtf)
 
             '*** BLOC ***
-            Call Effet_de_Groupe_Bloc(i, rtf, Angle, Incl, Nothing, Nothing)
+            Call Effet_de_Groupe_Bloc(i, rtf, Def, ple, Nothing, Nothing)
         End If
 
         ' ************************
