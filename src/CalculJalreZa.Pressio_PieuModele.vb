@@ -10,10 +10,10 @@ Partial Module CalculJalreZa
         ' indices 0 to Count - 1, and the last element stays 0.
         Dim PLN_Equi(SondagesPressio.Count) As Double 'pression limite nette équivalente
         Dim Rb(SondagesPressio.Count) As Double 'Résistance limite de pointe
-        Dim kp(SondagesPressio.Count) As Double 'Facteur de portance du sol
+        Dim Def(SondagesPressio.Count) As Double 'Hauteur d'encastrement effective
         Dim Rs(SondagesPressio.Count) As Double 'friction limite
-        Dim Rs_SommeG As Double, Rs_SommeP As Double
-        Dim Qs(SondagesPressio.Count) As Double 'Frottement unitaire limite
+        Dim Rbk As Double, Rsk As Double
+        Dim ʃqs(SondagesPressio.Count) As Double 'Intégrale de qs(z) sur D
         Dim i As Integer
         Dim Msg As String = String.Empty 'Message d'avertissement
         Dim Semelle_Pieu_ As Boolean = False 'Indicateur de semelle (ancrage) (=True) ou de fondation de pieu) 
@@ -57,30 +57,30 @@ Partial Module CalculJalreZa
 
         For i = 0 To L_Sondages_Pressio.Count - 1
             ' Variables declared inside the loop without an initializer keep the previous
-            ' borehole's value in VB. Only Semelle_Pieu and Calcul_Pointe are reset to True on
+            ' borehole's value in VB. Only CSnote1 and CSHd are reset to True on
             ' each pass, so the rest rely on the Rb routine setting them.
-            Dim Semelle_Pieu As Boolean = True
-            Dim Calcul_Pointe As Boolean = True
-            Dim PLNmoyH As Double
-            Dim PLNmoyK As Double
-            Dim PLNequiH As Double
-            Dim PLNequiAK As Double
-            Dim PLNequiBK As Double
-            Dim qs_1 As Double
-            Dim qu_1 As Double
-            Dim PLNequiH_B As Double
-            Dim Rb_SommeHDetK As Double
-            Dim γRd2 As Double
+            Dim CSnote1 As Boolean = True
+            Dim CSHd As Boolean = True
+            Dim a As Double
+            Dim b As Double
+            Dim Db As Double
+            Dim D3a As Double
+            Dim pl_dz As Double
+            Dim hD As Double
+            Dim pl_dzk As Double
+            Dim kpMax As Double
+            Dim DefB As Double
+            Dim Kp As Double
 
             Pieu_Portance_EssaisPressiometriques_PieuModele_Rb(L_Sondages_Pressio(i), Rb(i), rtf, Verif,
-                                                               PLNmoyH, PLNmoyK, PLNequiH, PLNequiAK, PLNequiBK, PLN_Equi(i), Semelle_Pieu, qs_1, qu_1, kp(i), Rb_SommeHDetK, Calcul_Pointe,
-                                                               PLNequiH_B, γRd2)
+                                                               a, b, Db, D3a, pl_dz, PLN_Equi(i), CSnote1, hD, pl_dzk, Def(i), DefB, CSHd,
+                                                               kpMax, Kp)
 
-            ' i + 1 is the 1-based borehole number shown in the table. The product γRd2 × P*le is
+            ' i + 1 is the 1-based borehole number shown in the table. The product Kp × P*le is
             ' passed as a separate value for display.
-            Tableaux_Rb(i + 1, Pieux.Hencastr, PLNmoyH, PLNmoyK, PLNequiH, PLNequiAK, PLNequiBK, PLN_Equi(i), Semelle_Pieu, qs_1, qu_1,
-                        kp(i), Calcul_Pointe, Rb_SommeHDetK, PLNequiH_B, γRd2,
-                        γRd2 * PLN_Equi(i), Rb(i), rtf)
+            Tableaux_Rb(i + 1, Pieux.Hencastr, a, b, Db, D3a, pl_dz, PLN_Equi(i), CSnote1, hD, pl_dzk,
+                        Def(i), CSHd, DefB, kpMax, Kp,
+                        Kp * PLN_Equi(i), Rb(i), rtf)
         Next
 
 
@@ -128,7 +128,7 @@ Partial Module CalculJalreZa
             rtf.Bold = False
             rtf.NewLine()
             rtf.WriteEndGroup()
-            Pieu_Portance_EssaisPressiometriques_PieuModele_Rs(L_Sondages_Pressio(i), Qs(i), Rs(i), rtf, Verif)
+            Pieu_Portance_EssaisPressiometriques_PieuModele_Rs(L_Sondages_Pressio(i), ʃqs(i), Rs(i), rtf, Verif)
 
         Next
 
@@ -170,16 +170,16 @@ Partial Module CalculJalreZa
         End If
         rtf.WriteEndGroup()
         'Valeurs des tableaux de frottements calculés ci-dessus
-        Tableaux_Rs(Qs, Rs, rtf)
+        Tableaux_Rs(ʃqs, Rs, rtf)
         ' This clears only the local reference. SondagesPressio itself is left as it is, and the
         ' local must not be used after this point.
         L_Sondages_Pressio = Nothing
         'Appel du calcul de la portance du pieu  et de la charge admissible.
-        Portance_Pieu_Modele(i_rtf, 1, Rb, Rs, Rs_SommeG, Rs_SommeP, rtf)
+        Portance_Pieu_Modele(i_rtf, 1, Rb, Rs, Rbk, Rsk, rtf)
         If Pieux.EffetGroupe = True Then
-            Effet_de_Groupe(i_rtf, Rs_SommeG, Rs_SommeP, rtf)
-            ' kp and PLN_Equi come from the tip loop, so that loop must run first.
-            Effet_de_Groupe_Bloc(i_rtf, rtf, 0, 0, kp, PLN_Equi) 'Portance du groupe
+            Effet_de_Groupe(i_rtf, Rbk, Rsk, rtf)
+            ' Def and PLN_Equi come from the tip loop, so that loop must run first.
+            Effet_de_Groupe_Bloc(i_rtf, rtf, 0, 0, Def, PLN_Equi) 'Portance du groupe
         End If
         If Pieux.Tassement = True Then Evaluation_tassement(i_rtf, rtf)
 
