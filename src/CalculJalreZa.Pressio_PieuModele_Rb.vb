@@ -438,7 +438,7 @@ Partial Module CalculJalreZa
             End With
         Next inum
 
-        Dim pl_sup, pl_inf, pl_zb, pl_z3a As Double
+        Dim pl_min, pl_max, pl_zb, pl_z3a As Double
 
         With Sondage
 
@@ -454,9 +454,9 @@ Partial Module CalculJalreZa
                 pl_zb = .MesurePressio(ipl_dz).Pl + (.MesurePressio(iz).Pl - .MesurePressio(ipl_dz).Pl) / (.MesurePressio(iz).Z - .MesurePressio(ipl_dz).Z) * (zb - .MesurePressio(ipl_dz).Z)
             End If
 
-            ' pl_sup keeps the smallest and pl_inf the largest pl seen on [zb, z3a], including the
+            ' pl_min keeps the smallest and pl_max the largest pl seen on [zb, z3a], including the
             ' interpolated end values. The homogeneity check further down compares these two.
-            pl_sup = pl_zb : pl_inf = pl_zb
+            pl_min = pl_zb : pl_max = pl_zb
 
             If izP = iz3a Then
                 pl_z3a = .MesurePressio(izP).Pl
@@ -464,20 +464,20 @@ Partial Module CalculJalreZa
                 pl_z3a = .MesurePressio(iz3a).Pl + (.MesurePressio(izP).Pl - .MesurePressio(iz3a).Pl) / (.MesurePressio(izP).Z - .MesurePressio(iz3a).Z) * (z3a - .MesurePressio(iz3a).Z)
             End If
 
-            If pl_sup > pl_z3a Then
-                pl_sup = pl_z3a
+            If pl_min > pl_z3a Then
+                pl_min = pl_z3a
             End If
-            If pl_inf < pl_z3a Then pl_inf = pl_z3a
+            If pl_max < pl_z3a Then pl_max = pl_z3a
 
             ' Integration is by trapezoids, and this is the first part: from zb down to the first
             ' reading below it. The three parts must cover [zb, z3a] without overlap for ple to be
             ' a true average.
             pl_dz = (.MesurePressio(iz).Z - zb) * (pl_zb + .MesurePressio(iz).Pl) / 2
 
-            If pl_sup > .MesurePressio(iz).Pl Then
-                pl_sup = .MesurePressio(iz).Pl
+            If pl_min > .MesurePressio(iz).Pl Then
+                pl_min = .MesurePressio(iz).Pl
             End If
-            If pl_inf < .MesurePressio(iz).Pl Then pl_inf = .MesurePressio(iz).Pl
+            If pl_max < .MesurePressio(iz).Pl Then pl_max = .MesurePressio(iz).Pl
 
             ' Second part: whole intervals between readings. The loop is empty when iz = iz3a.
             For i = iz To iz3a - 1
@@ -485,25 +485,25 @@ Partial Module CalculJalreZa
                 (.MesurePressio(i + 1).Z - .MesurePressio(i).Z) _
                 * (.MesurePressio(i + 1).Pl + .MesurePressio(i).Pl) / 2
 
-                If pl_sup > .MesurePressio(i + 1).Pl Then
-                    pl_sup = .MesurePressio(i + 1).Pl
+                If pl_min > .MesurePressio(i + 1).Pl Then
+                    pl_min = .MesurePressio(i + 1).Pl
                 End If
-                If pl_inf < .MesurePressio(i + 1).Pl Then pl_inf = .MesurePressio(i + 1).Pl
+                If pl_max < .MesurePressio(i + 1).Pl Then pl_max = .MesurePressio(i + 1).Pl
 
-                If pl_sup > .MesurePressio(i).Pl Then
-                    pl_sup = .MesurePressio(i).Pl
+                If pl_min > .MesurePressio(i).Pl Then
+                    pl_min = .MesurePressio(i).Pl
                 End If
-                If pl_inf < .MesurePressio(i).Pl Then pl_inf = .MesurePressio(i).Pl
+                If pl_max < .MesurePressio(i).Pl Then pl_max = .MesurePressio(i).Pl
             Next i
 
             ' Last part: from the last reading above z3a down to z3a. Its length is zero when z3a
             ' falls on a reading.
             pl_dz += (z3a - .MesurePressio(iz3a).Z) * (pl_z3a + .MesurePressio(iz3a).Pl) / 2
 
-            If pl_sup > .MesurePressio(iz3a).Pl Then
-                pl_sup = .MesurePressio(iz3a).Pl
+            If pl_min > .MesurePressio(iz3a).Pl Then
+                pl_min = .MesurePressio(iz3a).Pl
             End If
-            If pl_inf < .MesurePressio(iz3a).Pl Then pl_inf = .MesurePressio(iz3a).Pl
+            If pl_max < .MesurePressio(iz3a).Pl Then pl_max = .MesurePressio(iz3a).Pl
         End With
 
         Dim zD As Double
@@ -614,7 +614,7 @@ Partial Module CalculJalreZa
             '-----CS Note 1 sur l'homogénéité de plè---------
             '------------------------------------------------
 
-            If pl_inf < (2 * pl_sup) Then
+            If pl_max < (2 * pl_min) Then
                 ' The layer counts as homogeneous only when the largest pl is below twice the
                 ' smallest. Example: with a minimum of 1.0 MPa, a maximum of 1.9 MPa passes and
                 ' 2.0 MPa fails. Each failed check adds one warning per call.
@@ -650,13 +650,13 @@ Partial Module CalculJalreZa
 
             With Sondage.Lithologie
                 '-----Kp Max facteur maximal de la formule de Bustamante et Gianeselli de calcul de kp------------------------------------------------------
-                Dim Toit_Couche_Porteuse As Double = 0
+                Dim Base_Couche As Double = 0
                 ' Layer bottoms are found by summing hcouche from the surface, and the first layer
                 ' whose bottom is strictly below D gives kpMax. If D is at or below the last
                 ' layer's bottom, the last layer gives it.
                 For inum = 1 To .Count
-                    Toit_Couche_Porteuse += .Item(inum - 1).hcouche
-                    If zD < Toit_Couche_Porteuse OrElse inum = .Count Then
+                    Base_Couche += .Item(inum - 1).hcouche
+                    If zD < Base_Couche OrElse inum = .Count Then
                         KpMax_Determination(.Item(inum - 1).Categorie, kpMax)
                         Exit For
                     End If
