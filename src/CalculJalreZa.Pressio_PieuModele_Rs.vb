@@ -32,7 +32,7 @@ Partial Module CalculJalreZa
         Dim icouche As Integer = 0
 
         'Variables utilisées pour le calcul de qs
-        Dim α, a, b, c, Qs_initial(Sondage.MesurePressio.Count), Coef As Double
+        Dim α, a, b, c, Qs_initial(Sondage.MesurePressio.Count), qsi As Double
 
         'Variable utilisées pour le calcul de qsmax
         Dim Qsmax As Double
@@ -76,13 +76,13 @@ Partial Module CalculJalreZa
                         ' 1.1, pl = 1.0 MPa gives a·pl + b = 0.043 and 1 - e^-3.5 = 0.970, so qs =
                         ' 1.1 × 0.043 × 0.970 ≈ 0.046 MPa.
                         Qs_initial(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
-                        ' Coef keeps the value computed before the qsmax step, so the report can
+                        ' qsi keeps the value computed before the qsmax step, so the report can
                         ' show the initial qs beside the retained one in the last column.
-                        Coef = Qs_initial(j)
+                        qsi = Qs_initial(j)
                         Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, Qs_initial(j))
                         ' Entete is passed by reference and cleared by Tableaux_qs, so only the
                         ' first row of the run gets the header.
-                        Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, Coef, Qsmax, Qs_initial(j), rtf)
+                        Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, Qs_initial(j), rtf)
 
                     Else
                         ' A measure exactly at a layer bottom (Z = zr) belongs to the upper layer.
@@ -99,9 +99,9 @@ Partial Module CalculJalreZa
                             End If
                             Call Coef_a_b_c_fsol(.Lithologie(icouche).Categorie, a, b, c)
                             Qs_initial(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
-                            Coef = Qs_initial(j)
+                            qsi = Qs_initial(j)
                             Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, Qs_initial(j))
-                            Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, Coef, Qsmax, Qs_initial(j), rtf)
+                            Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, Qs_initial(j), rtf)
                             zb = j + 1
                         Else
                             zb = j

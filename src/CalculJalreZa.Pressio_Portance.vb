@@ -69,7 +69,7 @@ Partial Module CalculJalreZa
         ' Introduction d'un test sur les caractéristiques pressiometriques d'homogénéité de la couche porteuse
         '-----------------------------------------------------------------------------------------                
         Dim pLm As Double
-        Dim Hcr, qsp, qsMax, Integrale_qs, Coef_c As Double
+        Dim qsi, qsp, qsMax, Integrale_qs, Coef_c As Double
         Dim qs_Couche(), qs_Pressio() As Double
         Dim α_pieu_sol As Double
         Select Case General.Aff.ModeleCalcul
@@ -546,13 +546,13 @@ Partial Module CalculJalreZa
                         ' qs = α(a·pLm + b)(1 − e^(−c·pLm)). For example, α = 1, a = 0.003, b =
                         ' 0.04, c = 3.5 and pLm = 1 MPa give 0.043 × 0.970 ≈ 0.0417 MPa.
                         qs_Couche(iTroncon) = α_pieu_sol * (Val_a * pLm + Val_b) * (1 - E ^ (-Coef_c * pLm))
-                        ' Hcr keeps qs as computed, before qs_Couche(iTroncon) is handed to
+                        ' qsi keeps qs as computed, before qs_Couche(iTroncon) is handed to
                         ' Val_maximale_FrottementAxialUnitaire with qsMax. Tableaux_qs receives
                         ' both values.
-                        Hcr = qs_Couche(iTroncon)
+                        qsi = qs_Couche(iTroncon)
                         Call Val_maximale_FrottementAxialUnitaire(.Item(iTroncon).Categorie, qsMax, qs_Couche(iTroncon))
                         Call Tableaux_qs(Coupure_50qs1, .Item(iTroncon).Ztoit, .Item(iTroncon).Categorie,
-                                         .Item(iTroncon).hcouche, pLm, α_pieu_sol, Val_a, Val_b, Coef_c, Hcr, qsMax, qs_Couche(iTroncon), rtf)
+                                         .Item(iTroncon).hcouche, pLm, α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Couche(iTroncon), rtf)
                     End With
                 Case 2 ' methode pressio
                     ' Cote_Cumul is the base depth of the current layer, taken from the summed
@@ -573,11 +573,11 @@ Partial Module CalculJalreZa
                                 End If
                                 Call Coef_a_b_c_fsol(General.SondageModele.Lithologie.Item(iTroncon).Categorie, Val_a, Val_b, Coef_c)
                                 qs_Pressio(iBoucle) = α_pieu_sol * (Val_a * General.SondageModele.MesurePressio.Item(iBoucle).Pl + Val_b) * (1 - E ^ (-Coef_c * General.SondageModele.MesurePressio.Item(iBoucle).Pl))         '(3) F.5.2.2
-                                Hcr = qs_Pressio(iBoucle)
+                                qsi = qs_Pressio(iBoucle)
                                 Call Val_maximale_FrottementAxialUnitaire(General.SondageModele.Lithologie.Item(iTroncon).Categorie, qsMax, qs_Pressio(iBoucle))
                                 Call Tableaux_qs(Coupure_50qs1, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
                                                  General.SondageModele.Lithologie.Item(iTroncon).hcouche, General.SondageModele.MesurePressio.Item(iBoucle).Pl,
-                                                 α_pieu_sol, Val_a, Val_b, Coef_c, Hcr, qsMax, qs_Pressio(iBoucle), rtf)
+                                                 α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Pressio(iBoucle), rtf)
                             Case Else
                                 ' A measure exactly at a layer base belongs to the upper layer.
                                 If General.SondageModele.MesurePressio.Item(iBoucle).Z <= Cote_Cumul Then
@@ -591,11 +591,11 @@ Partial Module CalculJalreZa
                                     End If
                                     Call Coef_a_b_c_fsol(General.SondageModele.Lithologie.Item(iTroncon).Categorie, Val_a, Val_b, Coef_c)
                                     qs_Pressio(iBoucle) = α_pieu_sol * (Val_a * General.SondageModele.MesurePressio.Item(iBoucle).Pl + Val_b) * (1 - E ^ (-Coef_c * General.SondageModele.MesurePressio.Item(iBoucle).Pl))         '(3) F.5.2.2
-                                    Hcr = qs_Pressio(iBoucle)
+                                    qsi = qs_Pressio(iBoucle)
                                     Call Val_maximale_FrottementAxialUnitaire(General.SondageModele.Lithologie.Item(iTroncon).Categorie, qsMax, qs_Pressio(iBoucle))
                                     Call Tableaux_qs(Coupure_50qs1, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
                                                      General.SondageModele.Lithologie.Item(iTroncon).hcouche, General.SondageModele.MesurePressio.Item(iBoucle).Pl,
-                                                     α_pieu_sol, Val_a, Val_b, Coef_c, Hcr, qsMax, qs_Pressio(iBoucle), rtf)
+                                                     α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Pressio(iBoucle), rtf)
                                     iInf = iBoucle + 1
                                 Else      ' tous les qs de la couche déterminés, on passe à la suivante jusqu'à la dernière
                                     ' The next layer restarts at this first measure below the
