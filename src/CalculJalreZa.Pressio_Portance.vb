@@ -674,7 +674,7 @@ Partial Module CalculJalreZa
                     Next iBoucle
                     '
                     'qs(z) de base
-                    Dim τ_pression_35D As Double = 1
+                    Dim τ_pression_25D As Double = 1
                     ' For these pile types with the flag set, friction above D-25 is halved.
                     ' Without the flag, only a warning is added.
                     If General.Pieux.D >= 25 Then
@@ -682,7 +682,7 @@ Partial Module CalculJalreZa
                            General.Pieux.Abreviation = "FSR" OrElse General.Pieux.Abreviation = "FBR" OrElse
                            General.Pieux.Abreviation = "PU" Then
                             If General.Pieux.AbattementGrandeLongueur = True Then   'pour les pieux de grandes longueurs prév = 0.5
-                                τ_pression_35D = 0.5              ' Note F5.1 de la NF P94-262  - 2013 --> abattement de 50% au dela de 25 m
+                                τ_pression_25D = 0.5              ' Note F5.1 de la NF P94-262  - 2013 --> abattement de 50% au dela de 25 m
                             Else
                                 avert = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                                 General.Aff.msg_Avertiss.Add(avert)
@@ -696,12 +696,12 @@ Partial Module CalculJalreZa
                     ' m to 8 m give 3 m at full qs and 2 m at half qs.
                     For iTroncon = 0 To iInf
                         If .Item(iTroncon + 1).Ztoit < General.Pieux.D - 25 Then               ' Le long du fût du pieu on applique l'abattement pour les pieux de grande longueur de 50% au-dessus de la cote D - 25 m
-                            Integrale_qs = (.Item(iTroncon + 1).Ztoit - .Item(iTroncon).Ztoit) * qs_Couche(iTroncon) * τ_pression_35D + Integrale_qs
+                            Integrale_qs = (.Item(iTroncon + 1).Ztoit - .Item(iTroncon).Ztoit) * qs_Couche(iTroncon) * τ_pression_25D + Integrale_qs
                         ElseIf .Item(iTroncon).Ztoit > General.Pieux.D - 25 Then            ' couche entièrement sous la cote D - 25 m : pas d'abattement
                             Integrale_qs = (.Item(iTroncon + 1).Ztoit - .Item(iTroncon).Ztoit) * qs_Couche(iTroncon) + Integrale_qs
                         Else
                             Integrale_qs = (.Item(iTroncon + 1).Ztoit - (General.Pieux.D - 25)) * qs_Couche(iTroncon) + Integrale_qs
-                            Integrale_qs = (General.Pieux.D - 25 - .Item(iTroncon).Ztoit) * qs_Couche(iTroncon) * τ_pression_35D + Integrale_qs
+                            Integrale_qs = (General.Pieux.D - 25 - .Item(iTroncon).Ztoit) * qs_Couche(iTroncon) * τ_pression_25D + Integrale_qs
                         End If
                     Next iTroncon
                     'partie comprise entre D et le bas de la couche contenant la base de la fondation.
