@@ -32,7 +32,7 @@ Partial Module CalculJalreZa
         Dim icouche As Integer = 0
 
         'Variables utilisées pour le calcul de qs
-        Dim α, a, b, c, Qs_initial(Sondage.MesurePressio.Count), qsi As Double
+        Dim α, a, b, c, qs_Pressio(Sondage.MesurePressio.Count), qsi As Double
 
         'Variable utilisées pour le calcul de qsmax
         Dim Qsmax As Double
@@ -75,14 +75,14 @@ Partial Module CalculJalreZa
                         ' Unit shaft friction from the limit pressure. Example: category 1, α =
                         ' 1.1, pl = 1.0 MPa gives a·pl + b = 0.043 and 1 - e^-3.5 = 0.970, so qs =
                         ' 1.1 × 0.043 × 0.970 ≈ 0.046 MPa.
-                        Qs_initial(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
+                        qs_Pressio(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
                         ' qsi keeps the value computed before the qsmax step, so the report can
                         ' show the initial qs beside the retained one in the last column.
-                        qsi = Qs_initial(j)
-                        Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, Qs_initial(j))
+                        qsi = qs_Pressio(j)
+                        Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, qs_Pressio(j))
                         ' Entete is passed by reference and cleared by Tableaux_qs, so only the
                         ' first row of the run gets the header.
-                        Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, Qs_initial(j), rtf)
+                        Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, qs_Pressio(j), rtf)
 
                     Else
                         ' A measure exactly at a layer bottom (Z = zr) belongs to the upper layer.
@@ -98,10 +98,10 @@ Partial Module CalculJalreZa
                                 α = 1
                             End If
                             Call Coef_a_b_c_fsol(.Lithologie(icouche).Categorie, a, b, c)
-                            Qs_initial(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
-                            qsi = Qs_initial(j)
-                            Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, Qs_initial(j))
-                            Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, Qs_initial(j), rtf)
+                            qs_Pressio(j) = α * (a * .MesurePressio(j).Pl + b) * (1 - Math.E ^ (-c * .MesurePressio(j).Pl))
+                            qsi = qs_Pressio(j)
+                            Call Val_maximale_FrottementAxialUnitaire(.Lithologie(icouche).Categorie, Qsmax, qs_Pressio(j))
+                            Tableaux_qs(Entete, .MesurePressio(j).Z, .Lithologie(icouche).Categorie, .Lithologie(icouche).hcouche, .MesurePressio(j).Pl, α, a, b, c, qsi, Qsmax, qs_Pressio(j), rtf)
                             zb = j + 1
                         Else
                             zb = j
@@ -147,14 +147,14 @@ Partial Module CalculJalreZa
                         ' D above the first measure: qs grows from zero at the surface, and the
                         ' negative step to D below trims the first triangle back to D.
                         zb = 0
-                        qs_extra = Qs_initial(0) * Pieux.D / .Item(0).Z
+                        qs_extra = qs_Pressio(0) * Pieux.D / .Item(0).Z
                         Exit For
                     End If
 
                     ' Linear interpolation of qs at the pile base depth Pieux.D. Example: Z = 10 m
                     ' with qs = 0.05 MPa and Z = 11 m with qs = 0.07 MPa, with D = 10.4 m, gives
                     ' qs_extra = 0.058 MPa.
-                    qs_extra = Qs_initial(zb) + ((Qs_initial(zi) - Qs_initial(zb)) / (.Item(zi).Z - .Item(zb).Z)) * (Pieux.D - .Item(zb).Z)
+                    qs_extra = qs_Pressio(zb) + ((qs_Pressio(zi) - qs_Pressio(zb)) / (.Item(zi).Z - .Item(zb).Z)) * (Pieux.D - .Item(zb).Z)
                     Exit For
                 End If
             Next z
@@ -178,7 +178,7 @@ Partial Module CalculJalreZa
                 End If
             End If
 
-            ʃqs = (.Item(0).Z * Qs_initial(0)) / 2.0
+            ʃqs = (.Item(0).Z * qs_Pressio(0)) / 2.0
             ' The first segment is reduced only when the first measure lies above D - 25 m. With
             ' klong = 1 this test has no effect.
             If .Item(0).Z < (Pieux.D - 25.0) Then
@@ -192,13 +192,13 @@ Partial Module CalculJalreZa
             ' at 12.5 m, giving 0.5 m at full value and 0.5 m times klong.
             For z = 0 To zb - 1
                 If .Item(z + 1).Z < (Pieux.D - 25.0) Then
-                    ʃqs = ʃqs + klong * (.Item(z + 1).Z - .Item(z).Z) * (Qs_initial(z + 1) + Qs_initial(z)) / 2.0
+                    ʃqs = ʃqs + klong * (.Item(z + 1).Z - .Item(z).Z) * (qs_Pressio(z + 1) + qs_Pressio(z)) / 2.0
                 Else
                     If .Item(z).Z > (Pieux.D - 25.0) Then
-                        ʃqs = ʃqs + ((.Item(z + 1).Z - .Item(z).Z) * (Qs_initial(z + 1) + Qs_initial(z))) / 2.0
+                        ʃqs = ʃqs + ((.Item(z + 1).Z - .Item(z).Z) * (qs_Pressio(z + 1) + qs_Pressio(z))) / 2.0
                     Else
-                        ʃqs = ʃqs + (((.Item(z + 1).Z - (Pieux.D - 25.0)) * (Qs_initial(z + 1) + Qs_initial(z))) / 2.0)
-                        ʃqs = ʃqs + klong * ((Pieux.D - 25.0) - .Item(z).Z) * (Qs_initial(z + 1) + Qs_initial(z)) / 2.0
+                        ʃqs = ʃqs + (((.Item(z + 1).Z - (Pieux.D - 25.0)) * (qs_Pressio(z + 1) + qs_Pressio(z))) / 2.0)
+                        ʃqs = ʃqs + klong * ((Pieux.D - 25.0) - .Item(z).Z) * (qs_Pressio(z + 1) + qs_Pressio(z)) / 2.0
                     End If
                 End If
 
@@ -206,7 +206,7 @@ Partial Module CalculJalreZa
 
             '---------------------------------------------------------------------------------------------------------
             'Extrapolation de la courbe pression
-            ʃqs = ʃqs + ((Pieux.D - .Item(zb).Z) * (qs_extra + Qs_initial(zb))) / 2.0
+            ʃqs = ʃqs + ((Pieux.D - .Item(zb).Z) * (qs_extra + qs_Pressio(zb))) / 2.0
 
             '------------------------------------------------------------------------------------------------------
             'Calcul de Rs
