@@ -366,9 +366,9 @@ Partial Module CalculJalreZa
 
         '----pl_dz = Valeur de l'intégrale P*lzz entre les bornes D-b et D+3a en MPa.m-----------
         Dim i, iz, iz3a, izP, ipl_dz As Integer
-        Dim ok, ple_special As Boolean
+        Dim zb_Trouve, z3a_Trouve As Boolean
         ipl_dz = 0 : iz = 0 : iz3a = 0 : izP = 0
-        ok = False : ple_special = False
+        zb_Trouve = False : z3a_Trouve = False
         ' Walks the readings from the deepest one upward. izP ends as the first reading below z3a
         ' and iz3a as the last reading at or above it. iz ends as the shallowest reading at or
         ' below zb and ipl_dz as the one at or above it. When a bound falls exactly on a reading,
@@ -382,57 +382,57 @@ Partial Module CalculJalreZa
                             izP = inum - 1
                         Else
                             ' z3a on or below the deepest reading: that reading's pl is kept down to z3a.
-                            ple_special = True
+                            z3a_Trouve = True
                             izP = inum - 1
                             iz3a = izP
                         End If
                     Case Is <= 2
-                        If ple_special = False AndAlso inum = 2 AndAlso z3a >= .Z Then
+                        If z3a_Trouve = False AndAlso inum = 2 AndAlso z3a >= .Z Then
                             ' z3a between readings 1 and 2 is bracketed here; zb is placed at reading 0.
-                            ple_special = True : iz3a = inum - 1
+                            z3a_Trouve = True : iz3a = inum - 1
                             If z3a = .Z Then izP = iz3a
-                        ElseIf ple_special = False Then
+                        ElseIf z3a_Trouve = False Then
                             ' Reached when z3a still lies above reading 1 by the time the scan gets
                             ' to the two shallowest readings. The bottom bound is then pinned to
                             ' reading 1 and the top bound to reading 0, and the loop stops at
                             ' once.
-                            ple_special = True : ok = True : izP = 1 : iz3a = izP : ipl_dz = 0 : iz = ipl_dz
+                            z3a_Trouve = True : zb_Trouve = True : izP = 1 : iz3a = izP : ipl_dz = 0 : iz = ipl_dz
                         Else
                             If zb < .Z Then
                                 iz = inum - 1
                             ElseIf zb = .Z Then
-                                ok = True : ipl_dz = inum - 1 : iz = ipl_dz
+                                zb_Trouve = True : ipl_dz = inum - 1 : iz = ipl_dz
                             Else
-                                ok = True : ipl_dz = inum - 1 : iz = inum
+                                zb_Trouve = True : ipl_dz = inum - 1 : iz = inum
                             End If
                         End If
                     Case Else
-                        If ple_special = False Then
+                        If z3a_Trouve = False Then
                             If .Z > z3a Then
                                 izP = inum - 1
                             ElseIf z3a = .Z Then
-                                ple_special = True
+                                z3a_Trouve = True
                                 izP = inum - 1
                                 iz3a = izP
                             Else
-                                ple_special = True
+                                z3a_Trouve = True
                                 iz3a = inum - 1
                             End If
                         Else
                             If zb < .Z Then
                                 iz = inum - 1
                             ElseIf zb = .Z Then
-                                ok = True : ipl_dz = inum - 1 : iz = ipl_dz
+                                zb_Trouve = True : ipl_dz = inum - 1 : iz = ipl_dz
                             Else
                                 ' zb falls between two readings: ipl_dz is the reading above it
                                 ' and iz the reading below it, which completes both searches.
-                                ok = True : ipl_dz = inum - 1 : iz = inum
+                                zb_Trouve = True : ipl_dz = inum - 1 : iz = inum
                             End If
                         End If
                 End Select
                 ' Stops as soon as both bounds are placed, so shallower readings cannot overwrite
                 ' iz.
-                If ple_special = True AndAlso ok = True Then
+                If z3a_Trouve = True AndAlso zb_Trouve = True Then
                     Exit For
                 End If
             End With
