@@ -154,7 +154,7 @@ Partial Module CalculJalreZa
                     rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause F.5.2(6).")
                     rtf.NewLine()
                 Else
-                    Msg = "Application de la clause des pieux de grande longueur: Pieu de type " & Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
+                    Msg = "Application de la clause des pieux de grande longueur: Pieu de type " & Pieux.Abreviation & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                     Aff.msg_Avertiss.Add(Msg)
                 End If
             End If
@@ -197,7 +197,7 @@ Partial Module CalculJalreZa
         rtf.NewLine()
         If Aff.msg_Avertiss.Count > 0 Then
             For l As Integer = 0 To Aff.msg_Avertiss.Count - 1
-                rtf.WriteString(Aff.msg_Avertiss.Item(l).ToString)
+                rtf.WriteString(Aff.msg_Avertiss.Item(l))
                 rtf.NewLine()
             Next
         Else
@@ -259,7 +259,7 @@ Partial Module CalculJalreZa
                 End Select
                 ' For an anchorage code outside both groups, NatureSol stays empty and γrd1 keeps
                 ' the caller's value, yet this line is still written.
-                rtf.WriteString(" ► γrd1 : Pieux de catégorie " & Pieux.Categorie.ToString("#0") & " ancré  dans les " & NatureSol.ToString & " - γrd1 = " & γrd1.ToString("#0.00"))
+                rtf.WriteString(" ► γrd1 : Pieux de catégorie " & Pieux.Categorie.ToString("#0") & " ancré  dans les " & NatureSol & " - γrd1 = " & γrd1.ToString("#0.00"))
                 rtf.NewLine()
         End Select
         rtf.WriteEndGroup()

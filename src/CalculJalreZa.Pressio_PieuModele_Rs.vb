@@ -170,7 +170,7 @@ Partial Module CalculJalreZa
                         klong = 0.5
                     Else
                         strChaine = "Application de la clause des pieux de grande longueur: Pieu de type " &
-                        Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, " &
+                        Pieux.Abreviation & " et longueur du pieu excédant les 25 m, " &
                         "aucun coefficient d'abattement n'a été appliqué."
                         Aff.msg_Avertiss.Add(strChaine)
 

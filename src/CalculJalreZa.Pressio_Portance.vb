@@ -684,7 +684,7 @@ Partial Module CalculJalreZa
                             If General.Pieux.AbattementGrandeLongueur = True Then   'pour les pieux de grandes longueurs prév = 0.5
                                 τ_pression_25D = 0.5              ' Note F5.1 de la NF P94-262  - 2013 --> abattement de 50% au dela de 25 m
                             Else
-                                avert = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
+                                avert = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                                 General.Aff.msg_Avertiss.Add(avert)
                             End If
                         End If
@@ -747,7 +747,7 @@ Partial Module CalculJalreZa
                             rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (General.Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause F.5.2(6).")
                             rtf.NewLine()
                         Else
-                            avert = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
+                            avert = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                             General.Aff.msg_Avertiss.Add(avert)
                         End If
                     End If

@@ -57,7 +57,7 @@ Partial Module CalculJalreZa
             ' Reusing i as the loop index is possible only because the section number is not
             ' needed after the heading is written.
             For i = 0 To General.Aff.msg_Avertiss.Count - 1
-                rtf.WriteString(General.Aff.msg_Avertiss.Item(i).ToString)
+                rtf.WriteString(General.Aff.msg_Avertiss.Item(i))
                 rtf.NewLine()
             Next
         Else
