@@ -16,7 +16,6 @@ Partial Module CalculJalreZa
         Dim ʃqs(SondagesPressio.Count) As Double 'Intégrale de qs(z) sur D
         Dim i As Integer
         Dim Msg As String = String.Empty 'Message d'avertissement
-        Dim Semelle_Pieu_ As Boolean = False 'Indicateur de semelle (ancrage) (=True) ou de fondation de pieu) 
         Dim i_rtf As Integer = 2
         Dim L_Sondages_Pressio As List(Of clsSondagePressio) = SondagesPressio
 

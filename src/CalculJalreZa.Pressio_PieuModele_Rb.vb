@@ -267,7 +267,6 @@ Partial Module CalculJalreZa
 
         rtf.FontSize = 12
         rtf.FontSize = 8
-        Dim st As String = String.Empty
         rtf.NewParagraph()
         rtf.BeginRow(70, 70, 70, 70, 70)
 
