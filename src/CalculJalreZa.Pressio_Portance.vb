@@ -509,7 +509,7 @@ Partial Module CalculJalreZa
         ' without Preserve sets both to 0 on each call.
         ReDim qs_Couche(General.SondageModele.Lithologie.Count), qs_Pressio(General.SondageModele.MesurePressio.Count) ' les tableaux démarrent à 0 => on calcule pour n valeurs avec un tableau de n+1 valeurs (de 0 à n)
         ' Shared by every Tableaux_qs call in the loop, starting True.
-        Dim Coupure_50qs1 = True
+        Dim Entete = True
         iInf = 0 : Cote_Cumul = 0
         ' Cleared so that the αpieu_sol note after the loop is printed only when this loop stored
         ' a warning. The homogeneity and Def warnings set earlier must not trigger it.
@@ -551,7 +551,7 @@ Partial Module CalculJalreZa
                         ' both values.
                         qsi = qs_Couche(iTroncon)
                         Call Val_maximale_FrottementAxialUnitaire(.Item(iTroncon).Categorie, qsMax, qs_Couche(iTroncon))
-                        Call Tableaux_qs(Coupure_50qs1, .Item(iTroncon).Ztoit, .Item(iTroncon).Categorie,
+                        Call Tableaux_qs(Entete, .Item(iTroncon).Ztoit, .Item(iTroncon).Categorie,
                                          .Item(iTroncon).hcouche, pLm, α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Couche(iTroncon), rtf)
                     End With
                 Case 2 ' methode pressio
@@ -575,7 +575,7 @@ Partial Module CalculJalreZa
                                 qs_Pressio(iBoucle) = α_pieu_sol * (Val_a * General.SondageModele.MesurePressio.Item(iBoucle).Pl + Val_b) * (1 - E ^ (-Coef_c * General.SondageModele.MesurePressio.Item(iBoucle).Pl))         '(3) F.5.2.2
                                 qsi = qs_Pressio(iBoucle)
                                 Call Val_maximale_FrottementAxialUnitaire(General.SondageModele.Lithologie.Item(iTroncon).Categorie, qsMax, qs_Pressio(iBoucle))
-                                Call Tableaux_qs(Coupure_50qs1, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
+                                Call Tableaux_qs(Entete, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
                                                  General.SondageModele.Lithologie.Item(iTroncon).hcouche, General.SondageModele.MesurePressio.Item(iBoucle).Pl,
                                                  α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Pressio(iBoucle), rtf)
                             Case Else
@@ -593,7 +593,7 @@ Partial Module CalculJalreZa
                                     qs_Pressio(iBoucle) = α_pieu_sol * (Val_a * General.SondageModele.MesurePressio.Item(iBoucle).Pl + Val_b) * (1 - E ^ (-Coef_c * General.SondageModele.MesurePressio.Item(iBoucle).Pl))         '(3) F.5.2.2
                                     qsi = qs_Pressio(iBoucle)
                                     Call Val_maximale_FrottementAxialUnitaire(General.SondageModele.Lithologie.Item(iTroncon).Categorie, qsMax, qs_Pressio(iBoucle))
-                                    Call Tableaux_qs(Coupure_50qs1, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
+                                    Call Tableaux_qs(Entete, General.SondageModele.MesurePressio.Item(iBoucle).Z, General.SondageModele.Lithologie.Item(iTroncon).Categorie,
                                                      General.SondageModele.Lithologie.Item(iTroncon).hcouche, General.SondageModele.MesurePressio.Item(iBoucle).Pl,
                                                      α_pieu_sol, Val_a, Val_b, Coef_c, qsi, qsMax, qs_Pressio(iBoucle), rtf)
                                     iInf = iBoucle + 1
