@@ -319,12 +319,12 @@ Partial Module CalculJalreZa
         ' Rb, shaft friction Rs, bearing capacity, then the optional group effect and settlement,
         ' then warnings. The Rb and Rs calculations use index 0.
         Dim Rb As Double
+        Dim ʃqs As Double
         Dim Rs As Double
-        Dim qs As Double
-        Dim Rc As Double
-        Dim limite As Double
-        Dim Kc As Double
-        Dim rb_Modele As Double
+        Dim Rbk As Double
+        Dim Rsk As Double
+        Dim kcMax As Double
+        Dim DefB As Double
         Dim chaine As String = String.Empty
         Dim avert As Boolean = 0
 
@@ -363,27 +363,27 @@ Partial Module CalculJalreZa
         rtf.WriteEndGroup()
 
         '********************************************************************************
-        Dim Ph As Boolean = 1
-        Dim Zb1 As Double
-        Dim Zb2 As Double
-        Dim kp1 As Double
-        Dim kp2 As Double
-        Dim Kp As Double
-        ' Under Option Strict Off, As Boolean = 1 gives True. Ph and Z start as True before the Rb
+        Dim CSnote1 As Boolean = 1
+        Dim a As Double
+        Dim b As Double
+        Dim Db As Double
+        Dim D3a As Double
+        Dim qc_dz As Double
+        ' Under Option Strict Off, As Boolean = 1 gives True. CSnote1 and CSHd start as True before the Rb
         ' calculation.
-        Dim Z As Boolean = 1
-        Dim Zh As Double
-        Dim Zb As Double
-        Dim qc As Double
+        Dim CSHd As Boolean = 1
         Dim qce As Double
-        Dim Facteur As Double
+        Dim hD As Double
+        Dim qc_dzk As Double
+        Dim Def As Double
+        Dim Kc As Double
 
         ' The values set here are read afterwards: the Rb table uses them, and the block group
-        ' effect uses qce and Zh. This call must therefore come first.
-        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(0, Rb, rtf, Verif, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, rb_Modele, Z, Kc, Facteur)
+        ' effect uses Def and qce. This call must therefore come first.
+        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(0, Rb, rtf, Verif, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, DefB, CSHd, kcMax, Kc)
 
         'Tableau de calcul de Rb pour chaque essai (sauf pour micropieux BAO, PP, HB)
-        Tableaux_Rb_Penetro(1, General.Pieux.Hencastr, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, Z, rb_Modele, Kc, Facteur, Facteur * Zh, Rb, rtf)
+        Tableaux_Rb_Penetro(1, General.Pieux.Hencastr, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, CSHd, DefB, kcMax, Kc, Kc * qce, Rb, rtf)
 
         '********************************************************************************
         rtf.WriteStartGroup()
@@ -426,9 +426,9 @@ Partial Module CalculJalreZa
         rtf.NewLine()
         rtf.WriteEndGroup()
 
-        ' The qs left by this call is the value passed to Tableaux_Rs_Penetro and
+        ' The Rs left by this call is the value passed to Tableaux_Rs_Penetro and
         ' Portance_Modele_de_Terrain.
-        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(0, Rs, qs, rtf, Verif)
+        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(0, ʃqs, Rs, rtf, Verif)
 
         rtf.WriteStartGroup()
         rtf.NewParagraph()
@@ -481,22 +481,22 @@ Partial Module CalculJalreZa
         End If
         rtf.WriteEndGroup()
 
-        ' Scalar Rs and qs with Nothing arrays select the ground-model form of the table.
-        Tableaux_Rs_Penetro(rtf, Nothing, Nothing, Rs, qs)
+        ' Scalar ʃqs and Rs with Nothing arrays select the ground-model form of the table.
+        Tableaux_Rs_Penetro(rtf, Nothing, Nothing, ʃqs, Rs)
 
-        ' Rc and limite come out of this call and are needed by the group effect below, so this
+        ' Rbk and Rsk come out of this call and are needed by the group effect below, so this
         ' call must come first.
-        Portance_Modele_de_Terrain(PhaseCalcul, 2, Rb, qs, Rc, limite, rtf)
+        Portance_Modele_de_Terrain(PhaseCalcul, 2, Rb, Rs, Rbk, Rsk, rtf)
 
 
         'Effet de groupe pieu-pieu
         If General.Pieux.EffetGroupe Then
-            ' The block group effect below gets the model's qce and Zh from the Rb step, with no
+            ' The block group effect below gets the model's Def and qce from the Rb step, with no
             ' per-sounding arrays.
-            Effet_de_Groupe(PhaseCalcul, Rc, limite, rtf)
+            Effet_de_Groupe(PhaseCalcul, Rbk, Rsk, rtf)
 
             'Effet de groupe pieu-pieu pour des pieux sous bloc
-            Effet_de_Groupe_Bloc(PhaseCalcul, rtf, qce, Zh, Nothing, Nothing)
+            Effet_de_Groupe_Bloc(PhaseCalcul, rtf, Def, qce, Nothing, Nothing)
 
         End If
 
