@@ -538,12 +538,12 @@ Partial Module CalculJalreZa
         ' These arrays are declared with upper bound Count, so they hold Count + 1 entries. Only
         ' indices 0 to Count - 1 are filled; the last entry stays 0.
         Dim Rb(General.SondagePenetro.Count) As Double
-        Dim Rc As Double
-        Dim limite As Double
+        Dim Rbk As Double
+        Dim Rsk As Double
+        Dim Def_Sondages(General.SondagePenetro.Count) As Double
+        Dim ʃqs_Sondages(General.SondagePenetro.Count) As Double
+        Dim Rs_Sondages(General.SondagePenetro.Count) As Double
         Dim qce_Sondages(General.SondagePenetro.Count) As Double
-        Dim Rs_moyen(General.SondagePenetro.Count) As Double
-        Dim qs_moyen(General.SondagePenetro.Count) As Double
-        Dim Zh_Sondages(General.SondagePenetro.Count) As Double
         Dim i As Integer
         Dim chaine As String = String.Empty
         Dim avert As Boolean = 0
@@ -595,38 +595,38 @@ Partial Module CalculJalreZa
 
         '******************************************************************************
 
-        Dim Zb1 As Double
-        Dim Zb2 As Double
-        Dim kp1 As Double
-        Dim kp2 As Double
-        Dim Kp As Double
-        Dim Zh As Double
-        Dim Zb As Double
-        Dim qc As Double
+        Dim a As Double
+        Dim b As Double
+        Dim Db As Double
+        Dim D3a As Double
+        Dim qc_dz As Double
         Dim qce As Double
-        Dim rb_Modele As Double
+        Dim hD As Double
+        Dim qc_dzk As Double
+        Dim Def As Double
+        Dim DefB As Double
+        Dim kcMax As Double
         Dim Kc As Double
-        Dim Facteur As Double
 
 
         For i = 0 To sondages.Count - 1
-            ' Because Ph and Z are declared inside the loop with an initializer, they are reset to
+            ' Because CSnote1 and CSHd are declared inside the loop with an initializer, they are reset to
             ' True for every sounding. The other Rb outputs declared above the loop keep the
             ' previous sounding's values when they enter the next call.
-            Dim Ph As Boolean = 1
-            Dim Z As Boolean = 1
+            Dim CSnote1 As Boolean = 1
+            Dim CSHd As Boolean = 1
 
             ' The sounding index i is passed here, while the table below receives i + 1.
-            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(i, Rb(i), rtf, Verif, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph,
-                                                               Zb, qc, qce, rb_Modele, Z, Kc, Facteur)
-            ' qce and Zh are overwritten by the next sounding, so they are saved per sounding here
+            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(i, Rb(i), rtf, Verif, a, b, Db, D3a, qc_dz, qce, CSnote1,
+                                                               hD, qc_dzk, Def, DefB, CSHd, kcMax, Kc)
+            ' Def and qce are overwritten by the next sounding, so they are saved per sounding here
             ' for the block group effect.
+            Def_Sondages(i) = Def
             qce_Sondages(i) = qce
-            Zh_Sondages(i) = Zh
 
             'Tableau de calcul de Rb pour chaque essai (sauf pour micropieux BAO, PP, HB)
-            Tableaux_Rb_Penetro(i + 1, General.Pieux.Hencastr, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, Z, rb_Modele,
-                                Kc, Facteur, Facteur * Zh, Rb(i), rtf)
+            Tableaux_Rb_Penetro(i + 1, General.Pieux.Hencastr, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, CSHd, DefB,
+                                kcMax, Kc, Kc * qce, Rb(i), rtf)
 
         Next
 
@@ -693,9 +693,9 @@ Partial Module CalculJalreZa
             rtf.NewLine()
             rtf.WriteEndGroup()
 
-            ' Each sounding's Rs and qs go into their own slot, read later by the table and the
+            ' Each sounding's ʃqs and Rs go into their own slot, read later by the table and the
             ' bearing capacity step.
-            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(i, Rs_moyen(i), qs_moyen(i), rtf, Verif)
+            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(i, ʃqs_Sondages(i), Rs_Sondages(i), rtf, Verif)
 
         Next
 
@@ -748,23 +748,23 @@ Partial Module CalculJalreZa
         rtf.WriteEndGroup()
 
         ' Passing the per-sounding arrays with zero scalars selects the per-sounding table. The
-        ' ground-model report passes Nothing arrays with scalar Rs and qs instead.
-        Tableaux_Rs_Penetro(rtf, Rs_moyen, qs_moyen, 0, 0)
+        ' ground-model report passes Nothing arrays with scalar ʃqs and Rs instead.
+        Tableaux_Rs_Penetro(rtf, ʃqs_Sondages, Rs_Sondages, 0, 0)
         ' This drops only the local reference. General.SondagePenetro still holds the list.
         sondages = Nothing
 
-        ' Rc and limite come out of this call and are needed by the group effect below, so this
-        ' call must come first. Rs_moyen is only used by the table above.
-        Call Portance_Pieu_Modele(PhaseCalcul, 2, Rb, qs_moyen, Rc, limite, rtf)
+        ' Rbk and Rsk come out of this call and are needed by the group effect below, so this
+        ' call must come first. ʃqs_Sondages is only used by the table above.
+        Call Portance_Pieu_Modele(PhaseCalcul, 2, Rb, Rs_Sondages, Rbk, Rsk, rtf)
 
         'Effet de groupe pieu-pieu
         If General.Pieux.EffetGroupe Then
-            ' The block group effect gets the per-sounding qce and Zh arrays collected in the Rb
+            ' The block group effect gets the per-sounding Def and qce arrays collected in the Rb
             ' loop, with zero scalars.
-            Call Effet_de_Groupe(PhaseCalcul, Rc, limite, rtf)
+            Call Effet_de_Groupe(PhaseCalcul, Rbk, Rsk, rtf)
 
             'Effet de groupe pieu-pieu pour des pieux sous bloc
-            Call Effet_de_Groupe_Bloc(PhaseCalcul, rtf, 0, 0, qce_Sondages, Zh_Sondages)
+            Call Effet_de_Groupe_Bloc(PhaseCalcul, rtf, 0, 0, Def_Sondages, qce_Sondages)
 
         End If
 
