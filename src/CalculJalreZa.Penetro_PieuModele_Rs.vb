@@ -248,21 +248,21 @@ Partial Module CalculJalreZa
             ' qs(Zinf) = 0.06, qs_Dmoins25 = 0.05 and a factor of 0.5. The full part is
             ' 2×(0.06+0.05)/2 = 0.11, the reduced part is 0.5×2×(0.04+0.05)/2 = 0.045, and the sum
             ' is 0.155 MPa·m.
-            For iLitho As Integer = 2 To Qs_Zinf_MPa.Length - 1
+            For iTroncon As Integer = 2 To Qs_Zinf_MPa.Length - 1
 
                 ' Depth increases downwards, so Zinf < D−25 means the whole interval lies above
                 ' D−25.
-                If Qzinf_m(iLitho) < General.Pieux.D - 25.0# Then
+                If Qzinf_m(iTroncon) < General.Pieux.D - 25.0# Then
                     ' === On n'oublie pas qsAbattement()
-                    ʃqs += qsAbattement * (Qzinf_m(iLitho) - Qzsup_m(iLitho)) * (Qs_Zinf_MPa(iLitho) + Qs_Zsup_MPa(iLitho)) / 2.0#
+                    ʃqs += qsAbattement * (Qzinf_m(iTroncon) - Qzsup_m(iTroncon)) * (Qs_Zinf_MPa(iTroncon) + Qs_Zsup_MPa(iTroncon)) / 2.0#
                 Else
 
-                    If Qzsup_m(iLitho) > General.Pieux.D - 25.0# Then
-                        ʃqs += (Qzinf_m(iLitho) - Qzsup_m(iLitho)) * (Qs_Zinf_MPa(iLitho) + Qs_Zsup_MPa(iLitho)) / 2.0#
+                    If Qzsup_m(iTroncon) > General.Pieux.D - 25.0# Then
+                        ʃqs += (Qzinf_m(iTroncon) - Qzsup_m(iTroncon)) * (Qs_Zinf_MPa(iTroncon) + Qs_Zsup_MPa(iTroncon)) / 2.0#
                     Else
-                        ʃqs += (Qzinf_m(iLitho) - (General.Pieux.D - 25.0#)) * (Qs_Zinf_MPa(iLitho) + qs_Dmoins25) / 2.0#
+                        ʃqs += (Qzinf_m(iTroncon) - (General.Pieux.D - 25.0#)) * (Qs_Zinf_MPa(iTroncon) + qs_Dmoins25) / 2.0#
                         ' === On n'oublie pas qsAbattement()
-                        ʃqs += qsAbattement * (General.Pieux.D - 25.0# - Qzsup_m(iLitho)) * (Qs_Zsup_MPa(iLitho) + qs_Dmoins25) / 2.0#
+                        ʃqs += qsAbattement * (General.Pieux.D - 25.0# - Qzsup_m(iTroncon)) * (Qs_Zsup_MPa(iTroncon) + qs_Dmoins25) / 2.0#
                     End If
 
                 End If
