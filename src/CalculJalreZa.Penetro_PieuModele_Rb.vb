@@ -12,7 +12,7 @@ Partial Module CalculJalreZa
     Private Sub Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(i_Sond As Integer, ByRef Rb As Double, ByRef rtf As RtfAnsiTextWriter, ByRef Verif As Boolean, ByRef a As Double, ByRef b As Double, ByRef Db As Double, ByRef D3a As Double, ByRef qc_dz As Double, ByRef qce As Double, ByRef CSnote1 As Boolean, ByRef hD As Double, ByRef qc_dzk As Double, ByRef Def As Double, ByRef DefB As Double, ByRef CSHd As Boolean, ByRef kcMax As Double, ByRef Kc As Double)
         'Calcul de la portance sur essais pénétrométriques pour les pieux modèles
 
-        Dim Db0cc, D3acc, Qcc, Qcb, Qct, qcbmax, qcbmin As Double
+        Dim Zh_Def, Zb_Def, Qcc, Qcb, Qct, qcbmax, qcbmin As Double
         Dim Qcck, D3ak As Double
         Dim qcmin, qcmax, hcouche As Double
         Dim i As Integer
@@ -191,11 +191,11 @@ Partial Module CalculJalreZa
         hD = Math.Min(10 * Pieux.Bmin, Pieux.D)
         ' The window for Def runs from D-hD down to the tip D. For example, Bmin = 0.6 and D = 10
         ' give hD = 6, so the window is 4 m to 10 m.
-        Db0cc = Pieux.D - hD
-        D3acc = Pieux.D
+        Zh_Def = Pieux.D - hD
+        Zb_Def = Pieux.D
 
-        If Db0cc < 0 Then
-            Db0cc = 0
+        If Zh_Def < 0 Then
+            Zh_Def = 0
         End If
 
         qc_dzk = 0
@@ -203,23 +203,23 @@ Partial Module CalculJalreZa
             ' The first measure whose bottom lies below D-hD starts the integration. The following
             ' measures are then added until the one holding D.
             For i = 1 To SondagePenetro(i_Sond).MesurePenetro.Count
-                If Db0cc < .Item(i - 1).Zb Then
-                    Qcc = (.Item(i - 1).a * Db0cc + .Item(i - 1).b)
-                    If D3acc < .Item(i - 1).Zb Then
-                        Qcck = (.Item(i - 1).a * D3acc + .Item(i - 1).b)
-                        qc_dzk = (D3acc - Db0cc) * (Qcc + Qcck) / 2
+                If Zh_Def < .Item(i - 1).Zb Then
+                    Qcc = (.Item(i - 1).a * Zh_Def + .Item(i - 1).b)
+                    If Zb_Def < .Item(i - 1).Zb Then
+                        Qcck = (.Item(i - 1).a * Zb_Def + .Item(i - 1).b)
+                        qc_dzk = (Zb_Def - Zh_Def) * (Qcc + Qcck) / 2
                         Exit For
                     Else
                         D3ak = (.Item(i - 1).a * .Item(i - 1).Zb + .Item(i - 1).b)
-                        qc_dzk = (.Item(i - 1).Zb - Db0cc) * (Qcc + D3ak) / 2
+                        qc_dzk = (.Item(i - 1).Zb - Zh_Def) * (Qcc + D3ak) / 2
                         ' Advances the For variable by hand so the Do can walk the next measures.
                         ' An Exit For inside the Do leaves both loops at once.
                         i = i + 1
                         Do While i <= SondagePenetro(i_Sond).MesurePenetro.Count
-                            If D3acc < .Item(i - 1).Zb Then
-                                Qcck = (.Item(i - 1).a * D3acc + .Item(i - 1).b)
+                            If Zb_Def < .Item(i - 1).Zb Then
+                                Qcck = (.Item(i - 1).a * Zb_Def + .Item(i - 1).b)
                                 D3ak = (.Item(i - 1).a * .Item(i - 1).Zh + .Item(i - 1).b)
-                                qc_dzk = qc_dzk + (D3acc - .Item(i - 1).Zh) * (D3ak + Qcck) / 2
+                                qc_dzk = qc_dzk + (Zb_Def - .Item(i - 1).Zh) * (D3ak + Qcck) / 2
                                 Exit For
                             Else
                                 D3ak = (.Item(i - 1).a * .Item(i - 1).Zh + .Item(i - 1).b)
@@ -294,9 +294,9 @@ Partial Module CalculJalreZa
                 hcouche = 0
                 For i = 1 To .Count
                     hcouche = hcouche + .Item(i - 1).hcouche
-                    ' D3acc still holds Pieux.D here. A tip lying exactly on a layer boundary
+                    ' Zb_Def still holds Pieux.D here. A tip lying exactly on a layer boundary
                     ' takes the layer below it.
-                    If D3acc < hcouche Then
+                    If Zb_Def < hcouche Then
                         KcMax_Determination_Penetrometrique(.Item(i - 1).Categorie, kcMax)
                         Exit For
                     End If
