@@ -615,12 +615,12 @@ Partial Module CalculJalreZa
         Dim Rsd As Double
         Dim RGk_calc As Double
 
-        Dim Aff_w As clsPieux
-        Aff_w = General.Pieux
+        Dim Pieux_w As clsPieux
+        Pieux_w = General.Pieux
 
         ' Détermination du nombre de pieux de manière théorique, par défaut
-        If Aff_w.ef_Gr_my = 0 Then
-            Nt_gr_pieu = Aff_w.ef_Gr_nx
+        If Pieux_w.ef_Gr_my = 0 Then
+            Nt_gr_pieu = Pieux_w.ef_Gr_nx
             rtf.WriteString("La fondation comporte une seule ligne de pieux avec un nombre total de pieux égal à " & Nt_gr_pieu.ToString("#"))
             rtf.NewLine()
             rtf.NewLine()
@@ -629,29 +629,29 @@ Partial Module CalculJalreZa
             ' Cd falls as the spacing-to-Bmin ratio grows and reaches 0 at dx = 3 Bmin, which
             ' gives Ce = 1. Example: dx = 2 Bmin gives Cd = 0.25. With mx = 1 and nx = 4 the
             ' bracket is 2 - 1.25 = 0.75, and Ce = 1 - 0.1875 = 0.8125.
-            Cd_x = 1 - 0.25 * (1 + Aff_w.ef_Gr_dx / Aff_w.Bmin)
+            Cd_x = 1 - 0.25 * (1 + Pieux_w.ef_Gr_dx / Pieux_w.Bmin)
 
-            Ce = 1 - Cd_x * (2 - (1 / Aff_w.ef_Gr_mx + 1 / Aff_w.ef_Gr_nx))
+            Ce = 1 - Cd_x * (2 - (1 / Pieux_w.ef_Gr_mx + 1 / Pieux_w.ef_Gr_nx))
 
             rtf.WriteString("Coefficient d'efficacité : Ce = " & Ce.ToString("#0.0") & " (Cd = " & Cd_x.ToString("#0.000") & ")")
             rtf.NewLine()
 
         Else
 
-            Nt_gr_pieu = Aff_w.ef_Gr_nx * Aff_w.ef_Gr_mx
+            Nt_gr_pieu = Pieux_w.ef_Gr_nx * Pieux_w.ef_Gr_mx
             rtf.WriteString("La fondation comporte plusieurs ligne de pieux avec un nombre total de pieux égal à " & Nt_gr_pieu.ToString("#"))
             rtf.NewLine()
             rtf.NewLine()
 
             ' Cf Annexe A - Page 74 / 98 - NF P 94 262 Juillet 2012
-            Cd_x = 1 - 0.25 * (1 + Aff_w.ef_Gr_dx / Aff_w.Bmin)
+            Cd_x = 1 - 0.25 * (1 + Pieux_w.ef_Gr_dx / Pieux_w.Bmin)
             ' Same expression as the single-row case, applied to the X direction with spacing dx.
-            Cex = 1 - Cd_x * (2 - (1 / Aff_w.ef_Gr_mx + 1 / Aff_w.ef_Gr_nx))
+            Cex = 1 - Cd_x * (2 - (1 / Pieux_w.ef_Gr_mx + 1 / Pieux_w.ef_Gr_nx))
 
             ' Cf Annexe A - Page 74 / 98 - NF P 94 262 Juillet 2012
-            Cd_y = 1 - 0.25 * (1 + Aff_w.ef_Gr_dy / Aff_w.Bmin)
+            Cd_y = 1 - 0.25 * (1 + Pieux_w.ef_Gr_dy / Pieux_w.Bmin)
             ' The Y direction uses dy, my and ny in the same expression.
-            Cey = 1 - Cd_y * (2 - (1 / Aff_w.ef_Gr_my + 1 / Aff_w.ef_Gr_ny))
+            Cey = 1 - Cd_y * (2 - (1 / Pieux_w.ef_Gr_my + 1 / Pieux_w.ef_Gr_ny))
 
             ' The smaller of the two directional efficiencies governs.
             If Cex > Cey Then
@@ -871,7 +871,7 @@ Partial Module CalculJalreZa
 
 
         ' This clears only the local reference; General.Pieux itself is left as it was.
-        Aff_w = Nothing
+        Pieux_w = Nothing
 
 
     End Sub
