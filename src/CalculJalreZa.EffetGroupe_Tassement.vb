@@ -598,12 +598,12 @@ Public Class clsAffaire
     ' Car il ne faut pas avoir affiché par défaut toujours le même fichier 
     ' Dès l'ouverture de l'application, cela a été testé et c'est très embêtant
 
-    Private _msgData As String = IO.Directory.GetCurrentDirectory().ToString() & "\Data"
+    Private _msgData As String = IO.Directory.GetCurrentDirectory() & "\Data"
     ''' <summary>
     ''' The default folders follow the current directory at the time the object is built, not the
     ''' executable's folder.
     ''' </summary>
-    Private _msgResult As String = IO.Directory.GetCurrentDirectory().ToString() & "\Note_de_calcul"
+    Private _msgResult As String = IO.Directory.GetCurrentDirectory() & "\Note_de_calcul"
 
     Private _Redacteur As String = "GalvoVel_Ingenierie"
     Private _Chantier As String = "A_definir"

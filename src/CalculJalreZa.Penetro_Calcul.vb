@@ -457,7 +457,7 @@ Partial Module CalculJalreZa
                     rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (General.Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause G.5.2(6).")
                     rtf.NewLine()
                 Else
-                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString() &
+                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation &
                         " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                     ' When the reduction is not selected, this notice goes to msg_Avertiss rather
                     ' than the report body. It appears in the warnings section at the end.
@@ -723,7 +723,7 @@ Partial Module CalculJalreZa
                     rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (General.Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause G.5.2(6).")
                     rtf.NewLine()
                 Else
-                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString() &
+                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation &
                         " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                     ' When the reduction is not selected, this notice goes to msg_Avertiss and
                     ' appears in the warnings section at the end.

@@ -231,7 +231,7 @@ Partial Module CalculJalreZa
                     If General.Pieux.AbattementGrandeLongueur Then
                         qsAbattement = 0.5
                     Else
-                        Msg = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
+                        Msg = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation & " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                         General.Aff.msg_Avertiss.Add(Msg)
 
                     End If

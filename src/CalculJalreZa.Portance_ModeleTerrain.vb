@@ -124,7 +124,7 @@ Partial Module CalculJalreZa
                         γrd1 = 2.0
                 End Select
                 rtf.WriteString(" ► γrd1 : Pieux de catégorie " & General.Pieux.Categorie.ToString("#0") &
-                                " ancré  dans les " & Ancrage.ToString & " - γrd1 = " & γrd1.ToString("#0.00"))
+                                " ancré  dans les " & Ancrage & " - γrd1 = " & γrd1.ToString("#0.00"))
                 rtf.NewLine()
         End Select
         rtf.WriteEndGroup()
