@@ -319,12 +319,12 @@ Partial Module CalculJalreZa
         ' Rb, shaft friction Rs, bearing capacity, then the optional group effect and settlement,
         ' then warnings. The Rb and Rs calculations use index 0.
         Dim Rb As Double
+        Dim ʃqs As Double
         Dim Rs As Double
-        Dim qs As Double
-        Dim Rc As Double
-        Dim limite As Double
-        Dim Kc As Double
-        Dim rb_Modele As Double
+        Dim Rbk As Double
+        Dim Rsk As Double
+        Dim kcMax As Double
+        Dim DefB As Double
         Dim chaine As String = String.Empty
         Dim avert As Boolean = 0
 
@@ -363,27 +363,27 @@ Partial Module CalculJalreZa
         rtf.WriteEndGroup()
 
         '********************************************************************************
-        Dim Ph As Boolean = 1
-        Dim Zb1 As Double
-        Dim Zb2 As Double
-        Dim kp1 As Double
-        Dim kp2 As Double
-        Dim Kp As Double
-        ' Under Option Strict Off, As Boolean = 1 gives True. Ph and Z start as True before the Rb
+        Dim CSnote1 As Boolean = 1
+        Dim a As Double
+        Dim b As Double
+        Dim Db As Double
+        Dim D3a As Double
+        Dim qc_dz As Double
+        ' Under Option Strict Off, As Boolean = 1 gives True. CSnote1 and CSHd start as True before the Rb
         ' calculation.
-        Dim Z As Boolean = 1
-        Dim Zh As Double
-        Dim Zb As Double
-        Dim qc As Double
+        Dim CSHd As Boolean = 1
         Dim qce As Double
-        Dim Facteur As Double
+        Dim hD As Double
+        Dim qc_dzk As Double
+        Dim Def As Double
+        Dim Kc As Double
 
         ' The values set here are read afterwards: the Rb table uses them, and the block group
-        ' effect uses qce and Zh. This call must therefore come first.
-        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(0, Rb, rtf, Verif, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, rb_Modele, Z, Kc, Facteur)
+        ' effect uses Def and qce. This call must therefore come first.
+        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(0, Rb, rtf, Verif, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, DefB, CSHd, kcMax, Kc)
 
         'Tableau de calcul de Rb pour chaque essai (sauf pour micropieux BAO, PP, HB)
-        Tableaux_Rb_Penetro(1, General.Pieux.Hencastr, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, Z, rb_Modele, Kc, Facteur, Facteur * Zh, Rb, rtf)
+        Tableaux_Rb_Penetro(1, General.Pieux.Hencastr, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, CSHd, DefB, kcMax, Kc, Kc * qce, Rb, rtf)
 
         '********************************************************************************
         rtf.WriteStartGroup()
@@ -426,9 +426,9 @@ Partial Module CalculJalreZa
         rtf.NewLine()
         rtf.WriteEndGroup()
 
-        ' The qs left by this call is the value passed to Tableaux_Rs_Penetro and
+        ' The Rs left by this call is the value passed to Tableaux_Rs_Penetro and
         ' Portance_Modele_de_Terrain.
-        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(0, Rs, qs, rtf, Verif)
+        Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(0, ʃqs, Rs, rtf, Verif)
 
         rtf.WriteStartGroup()
         rtf.NewParagraph()
@@ -457,7 +457,7 @@ Partial Module CalculJalreZa
                     rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (General.Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause G.5.2(6).")
                     rtf.NewLine()
                 Else
-                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString() &
+                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation &
                         " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                     ' When the reduction is not selected, this notice goes to msg_Avertiss rather
                     ' than the report body. It appears in the warnings section at the end.
@@ -481,22 +481,22 @@ Partial Module CalculJalreZa
         End If
         rtf.WriteEndGroup()
 
-        ' Scalar Rs and qs with Nothing arrays select the ground-model form of the table.
-        Tableaux_Rs_Penetro(rtf, Nothing, Nothing, Rs, qs)
+        ' Scalar ʃqs and Rs with Nothing arrays select the ground-model form of the table.
+        Tableaux_Rs_Penetro(rtf, Nothing, Nothing, ʃqs, Rs)
 
-        ' Rc and limite come out of this call and are needed by the group effect below, so this
+        ' Rbk and Rsk come out of this call and are needed by the group effect below, so this
         ' call must come first.
-        Portance_Modele_de_Terrain(PhaseCalcul, 2, Rb, qs, Rc, limite, rtf)
+        Portance_Modele_de_Terrain(PhaseCalcul, 2, Rb, Rs, Rbk, Rsk, rtf)
 
 
         'Effet de groupe pieu-pieu
         If General.Pieux.EffetGroupe Then
-            ' The block group effect below gets the model's qce and Zh from the Rb step, with no
+            ' The block group effect below gets the model's Def and qce from the Rb step, with no
             ' per-sounding arrays.
-            Effet_de_Groupe(PhaseCalcul, Rc, limite, rtf)
+            Effet_de_Groupe(PhaseCalcul, Rbk, Rsk, rtf)
 
             'Effet de groupe pieu-pieu pour des pieux sous bloc
-            Effet_de_Groupe_Bloc(PhaseCalcul, rtf, qce, Zh, Nothing, Nothing)
+            Effet_de_Groupe_Bloc(PhaseCalcul, rtf, Def, qce, Nothing, Nothing)
 
         End If
 
@@ -538,12 +538,12 @@ Partial Module CalculJalreZa
         ' These arrays are declared with upper bound Count, so they hold Count + 1 entries. Only
         ' indices 0 to Count - 1 are filled; the last entry stays 0.
         Dim Rb(General.SondagePenetro.Count) As Double
-        Dim Rc As Double
-        Dim limite As Double
+        Dim Rbk As Double
+        Dim Rsk As Double
+        Dim Def_Sondages(General.SondagePenetro.Count) As Double
+        Dim ʃqs_Sondages(General.SondagePenetro.Count) As Double
+        Dim Rs_Sondages(General.SondagePenetro.Count) As Double
         Dim qce_Sondages(General.SondagePenetro.Count) As Double
-        Dim Rs_moyen(General.SondagePenetro.Count) As Double
-        Dim qs_moyen(General.SondagePenetro.Count) As Double
-        Dim Zh_Sondages(General.SondagePenetro.Count) As Double
         Dim i As Integer
         Dim chaine As String = String.Empty
         Dim avert As Boolean = 0
@@ -595,38 +595,38 @@ Partial Module CalculJalreZa
 
         '******************************************************************************
 
-        Dim Zb1 As Double
-        Dim Zb2 As Double
-        Dim kp1 As Double
-        Dim kp2 As Double
-        Dim Kp As Double
-        Dim Zh As Double
-        Dim Zb As Double
-        Dim qc As Double
+        Dim a As Double
+        Dim b As Double
+        Dim Db As Double
+        Dim D3a As Double
+        Dim qc_dz As Double
         Dim qce As Double
-        Dim rb_Modele As Double
+        Dim hD As Double
+        Dim qc_dzk As Double
+        Dim Def As Double
+        Dim DefB As Double
+        Dim kcMax As Double
         Dim Kc As Double
-        Dim Facteur As Double
 
 
         For i = 0 To sondages.Count - 1
-            ' Because Ph and Z are declared inside the loop with an initializer, they are reset to
+            ' Because CSnote1 and CSHd are declared inside the loop with an initializer, they are reset to
             ' True for every sounding. The other Rb outputs declared above the loop keep the
             ' previous sounding's values when they enter the next call.
-            Dim Ph As Boolean = 1
-            Dim Z As Boolean = 1
+            Dim CSnote1 As Boolean = 1
+            Dim CSHd As Boolean = 1
 
             ' The sounding index i is passed here, while the table below receives i + 1.
-            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(i, Rb(i), rtf, Verif, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph,
-                                                               Zb, qc, qce, rb_Modele, Z, Kc, Facteur)
-            ' qce and Zh are overwritten by the next sounding, so they are saved per sounding here
+            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rb(i, Rb(i), rtf, Verif, a, b, Db, D3a, qc_dz, qce, CSnote1,
+                                                               hD, qc_dzk, Def, DefB, CSHd, kcMax, Kc)
+            ' Def and qce are overwritten by the next sounding, so they are saved per sounding here
             ' for the block group effect.
+            Def_Sondages(i) = Def
             qce_Sondages(i) = qce
-            Zh_Sondages(i) = Zh
 
             'Tableau de calcul de Rb pour chaque essai (sauf pour micropieux BAO, PP, HB)
-            Tableaux_Rb_Penetro(i + 1, General.Pieux.Hencastr, Zb1, Zb2, kp1, kp2, Kp, Zh, Ph, Zb, qc, qce, Z, rb_Modele,
-                                Kc, Facteur, Facteur * Zh, Rb(i), rtf)
+            Tableaux_Rb_Penetro(i + 1, General.Pieux.Hencastr, a, b, Db, D3a, qc_dz, qce, CSnote1, hD, qc_dzk, Def, CSHd, DefB,
+                                kcMax, Kc, Kc * qce, Rb(i), rtf)
 
         Next
 
@@ -693,9 +693,9 @@ Partial Module CalculJalreZa
             rtf.NewLine()
             rtf.WriteEndGroup()
 
-            ' Each sounding's Rs and qs go into their own slot, read later by the table and the
+            ' Each sounding's ʃqs and Rs go into their own slot, read later by the table and the
             ' bearing capacity step.
-            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(i, Rs_moyen(i), qs_moyen(i), rtf, Verif)
+            Pieu_Portance_EssaisPenetrometriques_PieuModele_Rs(i, ʃqs_Sondages(i), Rs_Sondages(i), rtf, Verif)
 
         Next
 
@@ -723,7 +723,7 @@ Partial Module CalculJalreZa
                     rtf.WriteString("Application d'un coefficient d'abattement de 50% sur les valeurs de frottements pour les premiers " & (General.Pieux.D - 25).ToString("#0.00") & " m du pieu suivant la clause G.5.2(6).")
                     rtf.NewLine()
                 Else
-                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation.ToString() &
+                    chaine = "Application de la clause des pieux de grande longueur: Pieu de type " & General.Pieux.Abreviation &
                         " et longueur du pieu excédant les 25 m, aucun coefficient d'abattement n'a été appliqué."
                     ' When the reduction is not selected, this notice goes to msg_Avertiss and
                     ' appears in the warnings section at the end.
@@ -748,23 +748,23 @@ Partial Module CalculJalreZa
         rtf.WriteEndGroup()
 
         ' Passing the per-sounding arrays with zero scalars selects the per-sounding table. The
-        ' ground-model report passes Nothing arrays with scalar Rs and qs instead.
-        Tableaux_Rs_Penetro(rtf, Rs_moyen, qs_moyen, 0, 0)
+        ' ground-model report passes Nothing arrays with scalar ʃqs and Rs instead.
+        Tableaux_Rs_Penetro(rtf, ʃqs_Sondages, Rs_Sondages, 0, 0)
         ' This drops only the local reference. General.SondagePenetro still holds the list.
         sondages = Nothing
 
-        ' Rc and limite come out of this call and are needed by the group effect below, so this
-        ' call must come first. Rs_moyen is only used by the table above.
-        Call Portance_Pieu_Modele(PhaseCalcul, 2, Rb, qs_moyen, Rc, limite, rtf)
+        ' Rbk and Rsk come out of this call and are needed by the group effect below, so this
+        ' call must come first. ʃqs_Sondages is only used by the table above.
+        Call Portance_Pieu_Modele(PhaseCalcul, 2, Rb, Rs_Sondages, Rbk, Rsk, rtf)
 
         'Effet de groupe pieu-pieu
         If General.Pieux.EffetGroupe Then
-            ' The block group effect gets the per-sounding qce and Zh arrays collected in the Rb
+            ' The block group effect gets the per-sounding Def and qce arrays collected in the Rb
             ' loop, with zero scalars.
-            Call Effet_de_Groupe(PhaseCalcul, Rc, limite, rtf)
+            Call Effet_de_Groupe(PhaseCalcul, Rbk, Rsk, rtf)
 
             'Effet de groupe pieu-pieu pour des pieux sous bloc
-            Call Effet_de_Groupe_Bloc(PhaseCalcul, rtf, 0, 0, qce_Sondages, Zh_Sondages)
+            Call Effet_de_Groupe_Bloc(PhaseCalcul, rtf, 0, 0, Def_Sondages, qce_Sondages)
 
         End If
 
