@@ -111,13 +111,13 @@ Partial Public Class frmPieu_Terrain_Pressio
                         Pieux = New clsPieux
                         SondageModele = New clsSondagePressio
                         Aff = New clsAffaire
-                        Dim msg As String = String.Empty
+                        Dim Racine As String = String.Empty
                         Dim fn As String = String.Empty
                         Dim bln As Boolean = True
-                        ' This fills msg, fn and bln. fn is the name shown in the window title.
-                        Lecture_chaine_Racine(.FileName, msg, fn, bln)
+                        ' This fills Racine, fn and bln. fn is the name shown in the window title.
+                        Lecture_chaine_Racine(.FileName, Racine, fn, bln)
                         If bln Then
-                            DeSerializeData(.FileName, msg, bln)
+                            DeSerializeData(.FileName, Racine, bln)
                             If bln Then
                                 ' The path that was actually opened replaces the one stored in the
                                 ' file. A later save writes back to this file, because saving only

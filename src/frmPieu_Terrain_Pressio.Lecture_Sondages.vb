@@ -241,14 +241,14 @@ Suite:
             ' Gestion_CelluleDbl is consulted only when Double.TryParse rejects the text.
             If Not Double.TryParse(.Item(k, j).Value.ToString, X) Then
                 Try
-                    Dim msg = .Item(k, j).Value.ToString
-                    Gestion_CelluleDbl(msg, Verif)
+                    Dim valdbl = .Item(k, j).Value.ToString
+                    Gestion_CelluleDbl(valdbl, Verif)
                     If Not Verif Then
                         .Rows(j).ErrorText = "La valeur n'est pas numérique"
                     Else
                         ' Option Strict Off lets the string convert to Double implicitly. A
                         ' conversion failure falls to the Catch below.
-                        X = msg
+                        X = valdbl
                         If Positif And X < 0.0 Then .Rows(j).ErrorText = "La valeur doit être positive" : Verif = False Else Verif = True
                     End If
                 Catch ex As Exception
@@ -385,10 +385,10 @@ Suite:
                         If .FileName <> "" Then
                             Dim Verif As Boolean = True
 
-                            Dim msgR As String = String.Empty, msg As String = String.Empty
-                            ' Fills msg, which becomes the file name shown in the title once the
-                            ' read succeeds.
-                            Lecture_chaine_Racine(.FileName, msgR, msg, Verif)
+                            Dim Racine As String = String.Empty, NomEtendu As String = String.Empty
+                            ' Fills NomEtendu, which becomes the file name shown in the title once
+                            ' the read succeeds.
+                            Lecture_chaine_Racine(.FileName, Racine, NomEtendu, Verif)
 
                             ' Model 3 uses the same reader as model 2.
                             Select Case Aff.ModeleCalcul
@@ -408,7 +408,7 @@ Suite:
                             ' was read.
                             If Verif Then
                                 Affichage_onglet2()
-                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & msg.ToString & " ]"
+                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & NomEtendu.ToString & " ]"
                             End If
                         Else
                             Me.Text = "Calcul de pieux suivant essais pressiométriques : [ aucun fichier de données ]"
