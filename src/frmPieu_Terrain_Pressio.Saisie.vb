@@ -520,52 +520,52 @@ Partial Public Class frmPieu_Terrain_Pressio
         ' its Em, Pf and Pl onto that entry and is removed. Rows at new depths stay appended at
         ' the end. Example: a list with Z = 1, 2, 3 and a grid with Z = 2, 4 gives 1, 2 (grid
         ' values), 3, 4.
-        Dim i, UnReadColonne, UnReadLigne, NbreMesPress As Integer
+        Dim i, Colonne, Ligne, NbreMesPress As Integer
         Dim Errmsg As String = "Une valeur du profil pressiométrique n'est pas numérique ou positive : la ligne est signalée dans le tableau."
         Try
             Dim NumLigne As Integer = 0
-            Dim iPl As Integer
-            Dim RPl As Integer
+            Dim iPremier As Integer
+            Dim iDernier As Integer
             ' Rows.Count - 2 stops before the last grid row. That row is the extra one the display
             ' routines add beyond the list count, and the validators skip it as IsNewRow.
-            For UnReadLigne = 0 To DgvCoucheModTerrain.Rows.Count - 2     'Lecture par ligne 
+            For Ligne = 0 To DgvCoucheModTerrain.Rows.Count - 2     'Lecture par ligne 
                 Dim NewMesPress As New clsValPressio
-                For UnReadColonne = 0 To 3
+                For Colonne = 0 To 3
                     With DgvCoucheModTerrain
-                        Select Case UnReadColonne
+                        Select Case Colonne
                             Case 0
                                 ' The column order Z, Em, Pf, Pl matches the order the display
                                 ' routine writes, so a grid filled from the list reads back into
                                 ' the same fields.
-                                Call Lecture_Cellule(DgvCoucheModTerrain, UnReadColonne, UnReadLigne, True, NewMesPress.Z, Verif)
+                                Call Lecture_Cellule(DgvCoucheModTerrain, Colonne, Ligne, True, NewMesPress.Z, Verif)
                             Case 1
-                                Call Lecture_Cellule(DgvCoucheModTerrain, UnReadColonne, UnReadLigne, True, NewMesPress.Em, Verif)
+                                Call Lecture_Cellule(DgvCoucheModTerrain, Colonne, Ligne, True, NewMesPress.Em, Verif)
                             Case 2
-                                Call Lecture_Cellule(DgvCoucheModTerrain, UnReadColonne, UnReadLigne, True, NewMesPress.Pf, Verif)
+                                Call Lecture_Cellule(DgvCoucheModTerrain, Colonne, Ligne, True, NewMesPress.Pf, Verif)
                             Case 3
-                                Call Lecture_Cellule(DgvCoucheModTerrain, UnReadColonne, UnReadLigne, True, NewMesPress.Pl, Verif)
+                                Call Lecture_Cellule(DgvCoucheModTerrain, Colonne, Ligne, True, NewMesPress.Pl, Verif)
                         End Select
                     End With
                 Next
                 SondageModele.MesurePressio.Add(NewMesPress)
-                ' iPl keeps the index of the first appended entry and RPl that of the last.
-                ' LastIndexOf on the item just added returns Count - 1, so in the example iPl = 3
-                ' and RPl = 4.
+                ' iPremier keeps the index of the first appended entry and iDernier that of the last.
+                ' LastIndexOf on the item just added returns Count - 1, so in the example iPremier = 3
+                ' and iDernier = 4.
                 If NumLigne = 0 Then
-                    iPl = SondageModele.MesurePressio.LastIndexOf(NewMesPress)
-                    RPl = iPl
+                    iPremier = SondageModele.MesurePressio.LastIndexOf(NewMesPress)
+                    iDernier = iPremier
                 Else
-                    RPl = SondageModele.MesurePressio.LastIndexOf(NewMesPress)
+                    iDernier = SondageModele.MesurePressio.LastIndexOf(NewMesPress)
                 End If
                 NumLigne += 1
             Next
-            ' From here on UnReadLigne is reused as the count of appended entries already removed
+            ' From here on Ligne is reused as the count of appended entries already removed
             ' by the merge.
-            UnReadLigne = 0
-            ' iPl is 0 when the list was empty before reading, so there is nothing to merge with.
+            Ligne = 0
+            ' iPremier is 0 when the list was empty before reading, so there is nothing to merge with.
             ' It is also 0 when the grid had no committed rows, since it keeps its initial value.
             ' Leaving here also skips the Verif message below.
-            If iPl = 0 Then Exit Sub
+            If iPremier = 0 Then Exit Sub
             With SondageModele.MesurePressio
                 ' NbreMesPress is the number of entries that were in the list before this read: 5
                 ' - 2 = 3 in the example. Only those entries are matched against. Appended entries
@@ -574,21 +574,21 @@ Partial Public Class frmPieu_Terrain_Pressio
                 NbreMesPress = .Count - NumLigne
                 For i = 1 To NbreMesPress
                     ' Each removal shifts the later appended entries down by one. The upper bound
-                    ' therefore shrinks by UnReadLigne to stay inside the appended range; after
+                    ' therefore shrinks by Ligne to stay inside the appended range; after
                     ' one removal in the example the range is 3 to 3. The bound is fixed when each
                     ' inner loop starts.
-                    For UnReadColonne = iPl To RPl - UnReadLigne
+                    For Colonne = iPremier To iDernier - Ligne
                         ' Depths are compared as Doubles with exact equality, so 2 and 2.0000001
                         ' count as different depths and do not merge.
-                        If .Item(i - 1).Z = .Item(UnReadColonne).Z Then
-                            .Item(i - 1).Em = .Item(UnReadColonne).Em
-                            .Item(i - 1).Pf = .Item(UnReadColonne).Pf
-                            .Item(i - 1).Pl = .Item(UnReadColonne).Pl
-                            ' The removed index is always iPl or above, so the outer index i - 1
+                        If .Item(i - 1).Z = .Item(Colonne).Z Then
+                            .Item(i - 1).Em = .Item(Colonne).Em
+                            .Item(i - 1).Pf = .Item(Colonne).Pf
+                            .Item(i - 1).Pl = .Item(Colonne).Pl
+                            ' The removed index is always iPremier or above, so the outer index i - 1
                             ' over the older entries stays valid. Exit For then limits each older
                             ' entry to a single match.
-                            .RemoveAt(UnReadColonne)
-                            UnReadLigne = UnReadLigne + 1
+                            .RemoveAt(Colonne)
+                            Ligne = Ligne + 1
                             Exit For
                         End If
                     Next
@@ -601,7 +601,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                                 MessageBoxIcon.Warning)
             End If
         Catch ex As Exception
-            MessageBox.Show("Erreur lors de la lecture des valeurs pressiométriques renseignées - cellule colonne " & (UnReadColonne + 1).ToString & " ligne " & (UnReadLigne + 1).ToString &
+            MessageBox.Show("Erreur lors de la lecture des valeurs pressiométriques renseignées - cellule colonne " & (Colonne + 1).ToString & " ligne " & (Ligne + 1).ToString &
                             Environment.NewLine & "Exception: " & ex.Message & Environment.NewLine & ex.StackTrace,
                             "Module Lecture_ValeurPressiometriqueModTerrain",
                             MessageBoxButtons.OK,
