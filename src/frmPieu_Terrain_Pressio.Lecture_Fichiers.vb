@@ -9,7 +9,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         Dim tSplit() As String
         Dim MessError As String
         Dim idt As String = String.Empty
-        Dim iPress As Integer
+        Dim NumLigne As Integer
         Dim Nbcol As Integer = 0
         Dim Mesures As List(Of clsValPressio) = SondageModele.MesurePressio
         Dim Couches As List(Of clsLithologie) = SondageModele.Lithologie
@@ -18,7 +18,7 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         Try
             Reader = File.OpenText(FileName)
-            iPress = 0
+            NumLigne = 0
             Nbcol = 2
             ' The model gets new empty lists before reading; Finally puts the former lists, date,
             ' water level and water level controls back when the read fails, so a failure part way
@@ -41,8 +41,8 @@ Partial Public Class frmPieu_Terrain_Pressio
                     Exit Sub
                 End If
                 MessError = String.Empty
-                iPress += 1
-                Select Case iPress
+                NumLigne += 1
+                Select Case NumLigne
                     Case 1  'Date du sondage
 
                         If tSplit(2) Is Nothing Then
@@ -292,9 +292,9 @@ Partial Public Class frmPieu_Terrain_Pressio
         Dim tSplit() As String
         Dim MessError As String
         Dim idt As String = String.Empty
-        Dim iPress As Integer
+        Dim NumLigne As Integer
         Dim Nbcol As Integer = 0
-        Dim SricTexte As Boolean = False
+        Dim LigneDonnees As Boolean = False
         Dim iEssai As Integer
         ' Everything is read into this new borehole and is only handed to the model or the list
         ' after the loop.
@@ -305,7 +305,7 @@ Partial Public Class frmPieu_Terrain_Pressio
 
         Try
             Reader = File.OpenText(FileName)
-            iPress = 0
+            NumLigne = 0
             Nbcol = 2
             OneLine = Reader.ReadLine
 
@@ -318,8 +318,8 @@ Partial Public Class frmPieu_Terrain_Pressio
                     Exit Sub
                 End If
                 MessError = String.Empty
-                iPress += 1
-                Select Case iPress
+                NumLigne += 1
+                Select Case NumLigne
                     Case 1  'Date du sondage
 
                         If tSplit(2) Is Nothing Then
@@ -437,19 +437,19 @@ Partial Public Class frmPieu_Terrain_Pressio
                         idt = tSplit(1).Substring(0, 1)
                         If idt = "p" Then
                             iEssai = 1
-                            SricTexte = False
+                            LigneDonnees = False
                             ' Rows after a p marker are read with four fields.
                             Nbcol = 4
                         ElseIf idt = "l" Then
                             iEssai = 2
-                            SricTexte = False
+                            LigneDonnees = False
                             ' Rows after an l marker are read with up to 15 fields: Ztoit, Zbase,
                             ' the name words and the soil class.
                             Nbcol = 15
                         Else
-                            SricTexte = True
+                            LigneDonnees = True
                         End If
-                        If SricTexte Then
+                        If LigneDonnees Then
                             ' iEssai stays 0 until a marker line is seen, so data lines before the
                             ' first marker match no case and are skipped.
                             Select Case iEssai
@@ -677,22 +677,22 @@ Partial Public Class frmPieu_Terrain_Pressio
                     SondageModele = SondageLecturePressio
                 Case 3
                     ' Non-numeric label text makes CInt throw; the Catch below reports it.
-                    Dim NbScdg As Integer = CInt(LblSondagesNB.Text)
-                    Dim NoScdg As Integer = CbSondages.SelectedIndex + 1
+                    Dim NbreSondages As Integer = CInt(LblSondagesNB.Text)
+                    Dim NumCbSond As Integer = CbSondages.SelectedIndex + 1
 
-                    ' NbScdg is the borehole count shown on the form and NoScdg is the 1-based
+                    ' NbreSondages is the borehole count shown on the form and NumCbSond is the 1-based
                     ' selected borehole. When the list is full, the selected slot is replaced.
                     ' When it is not yet full, the borehole is appended if the last borehole is
                     ' selected and replaces the selected one if that one is already stored. Any
                     ' other case stores nothing.
-                    If SondagesPressio.Count < NbScdg And NbScdg = NoScdg Then
+                    If SondagesPressio.Count < NbreSondages And NbreSondages = NumCbSond Then
                         SondagesPressio.Add(SondageLecturePressio)
-                    ElseIf SondagesPressio.Count < NbScdg And NoScdg < NbScdg And SondagesPressio.Count >= NoScdg Then
-                        SondagesPressio.RemoveAt(NoScdg - 1)
-                        SondagesPressio.Insert(NoScdg - 1, SondageLecturePressio)
-                    ElseIf NbScdg >= NoScdg And SondagesPressio.Count = NbScdg Then
-                        SondagesPressio.RemoveAt(NoScdg - 1)
-                        SondagesPressio.Insert(NoScdg - 1, SondageLecturePressio)
+                    ElseIf SondagesPressio.Count < NbreSondages And NumCbSond < NbreSondages And SondagesPressio.Count >= NumCbSond Then
+                        SondagesPressio.RemoveAt(NumCbSond - 1)
+                        SondagesPressio.Insert(NumCbSond - 1, SondageLecturePressio)
+                    ElseIf NbreSondages >= NumCbSond And SondagesPressio.Count = NbreSondages Then
+                        SondagesPressio.RemoveAt(NumCbSond - 1)
+                        SondagesPressio.Insert(NumCbSond - 1, SondageLecturePressio)
                     End If
             End Select
 
