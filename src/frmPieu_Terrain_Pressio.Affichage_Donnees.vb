@@ -702,11 +702,11 @@ Partial Public Class frmPieu_Terrain_Pressio
                     If SondageModele.NappeEau Then SondageModele.Zeau = Valeur(TxtZeauModTerrain) Else SondageModele.Zeau = 1001
                     Pieux.Tassement = ChkbTassementModTerrain.Checked
                 Case 3
-                    Dim i2 As Integer = CbSondages.SelectedIndex + 1
-                    Lecture_ValeurPressiometriquePieuModele(i2, Verif)
-                    Lecture_LithologiePieuModele(i2, Verif)
+                    Dim numSond As Integer = CbSondages.SelectedIndex + 1
+                    Lecture_ValeurPressiometriquePieuModele(numSond, Verif)
+                    Lecture_LithologiePieuModele(numSond, Verif)
                     If Not Verif Then Exit Sub
-                    With SondagesPressio(i2 - 1)
+                    With SondagesPressio(numSond - 1)
                         .NappeEau = RbtnNappeEauReconnuePM.Checked
                         If .NappeEau Then .Zeau = Valeur(txtZeauModPieuModele) Else .Zeau = 1001
                     End With

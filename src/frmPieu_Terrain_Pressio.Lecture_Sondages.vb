@@ -3,10 +3,10 @@ Partial Public Class frmPieu_Terrain_Pressio
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' i2 is the 1-based borehole number. If it is past the end of SondagesPressio a new borehole
+    ''' numSond is the 1-based borehole number. If it is past the end of SondagesPressio a new borehole
     ''' is appended; otherwise that borehole's readings are replaced in place.
     ''' </summary>
-    Private Sub Lecture_ValeurPressiometriquePieuModele(i2 As Integer, ByRef Verif As Boolean)
+    Private Sub Lecture_ValeurPressiometriquePieuModele(numSond As Integer, ByRef Verif As Boolean)
 
         Dim Fct = "Module Lecture_ValeurPressiometriquePieuModele"
         Dim msg As String = String.Empty
@@ -44,13 +44,13 @@ Partial Public Class frmPieu_Terrain_Pressio
                 Next
             End With
 
-            If i2 > SondagesPressio.Count Then
+            If numSond > SondagesPressio.Count Then
                 SondagesPressio.Add(p)
             Else
                 ' The existing borehole object is kept and only its readings list is refilled, so
                 ' its lithology list is left as it was.
-                SondagesPressio(i2 - 1).MesurePressio.Clear()
-                With SondagesPressio(i2 - 1).MesurePressio
+                SondagesPressio(numSond - 1).MesurePressio.Clear()
+                With SondagesPressio(numSond - 1).MesurePressio
                     ' This uses the same bound as the read loop above. A failed row exits before
                     ' this point, so p holds exactly one entry per data row.
                     For i = 0 To DgvCouches.Rows.Count - 2
@@ -67,7 +67,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         End Try
     End Sub
 
-    Private Sub Lecture_LithologiePieuModele(i2 As Integer, ByRef Verif As Boolean)
+    Private Sub Lecture_LithologiePieuModele(numSond As Integer, ByRef Verif As Boolean)
 
         Dim Fct = "Module Lecture_LithologiePieuModele"
         Dim msg As String = String.Empty
@@ -124,11 +124,11 @@ Suite:
                 Next
             End With
 
-            If i2 > SondagesPressio.Count Then
+            If numSond > SondagesPressio.Count Then
                 SondagesPressio.Add(p)
             Else
-                SondagesPressio(i2 - 1).Lithologie.Clear()
-                With SondagesPressio(i2 - 1).Lithologie
+                SondagesPressio(numSond - 1).Lithologie.Clear()
+                With SondagesPressio(numSond - 1).Lithologie
                     For i = 0 To DgvLithologie.Rows.Count - 2
                         .Add(p.Lithologie(i))
                     Next
