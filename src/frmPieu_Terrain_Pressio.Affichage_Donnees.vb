@@ -25,9 +25,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                 ' Empty input with OK, or Cancel, ends the save with FileName still empty, so the
                 ' next click prompts again.
                 If String.IsNullOrEmpty(userInput) And InBxFileName.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim msg As String = String.Empty
-                    msg = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
-                    MessageBox.Show("Erreur:" & Environment.NewLine & msg, Caption, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Erreur:" & Environment.NewLine & "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée.", Caption, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     InBxFileName.Dispose()
                     Exit Sub
                 ElseIf InBxFileName.DialogResult = Windows.Forms.DialogResult.Cancel Then

@@ -103,11 +103,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                     If General.Aff.ModeleCalcul = 1 Then .Width = 90
                     .ToolTipText = "Pression limite nette"
             End Select
-            ' The new style object only carries the centre alignment, which is copied onto the
-            ' column's own default style.
-            Dim dataGridViewCellStyle As New DataGridViewCellStyle
-            dataGridViewCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .DefaultCellStyle.Alignment = dataGridViewCellStyle.Alignment
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         End With
 
         Return Tbc
@@ -135,9 +131,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                             "Craies",
                             "Marnes et calcaires marneux",
                             "Rocher")
-            Dim dataGridViewCellStyle As New DataGridViewCellStyle
-            dataGridViewCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .DefaultCellStyle.Alignment = dataGridViewCellStyle.Alignment
+            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         End With
 
         Return Cbx
@@ -255,10 +249,9 @@ Partial Public Class frmPieu_Terrain_Pressio
     Private Sub SaveXmlData(Path As String, Objet As Object)
 
         ' création d'un serializer d'un type particulier : du type de la classe donnée
-        Dim type As Type = Objet.GetType()
         ' The serializer is built from the runtime type, so a file saved from one type only loads
         ' back through a global holding that same type.
-        Dim serializer As Xml.Serialization.XmlSerializer = New Xml.Serialization.XmlSerializer(type)
+        Dim serializer As Xml.Serialization.XmlSerializer = New Xml.Serialization.XmlSerializer(Objet.GetType())
 
         ' Test de la présence du répertoire et eventuellement (re)crée le répertoire
         Dim fich As System.IO.FileInfo = New System.IO.FileInfo(Path)
@@ -380,8 +373,7 @@ Partial Public Class frmPieu_Terrain_Pressio
     Private Sub LoadXmlData(Path As String, ByRef Objet As Object)
 
         ' création d'un serializer d'un type particulier : du type de la classe donnée
-        Dim type As Type = Objet.GetType()
-        Dim serializer As Xml.Serialization.XmlSerializer = New Xml.Serialization.XmlSerializer(type)
+        Dim serializer As Xml.Serialization.XmlSerializer = New Xml.Serialization.XmlSerializer(Objet.GetType())
 
         ' Test de la présence du répertoire et eventuellement (re)crée le répertoire
         Dim fich As System.IO.FileInfo = New System.IO.FileInfo(Path)

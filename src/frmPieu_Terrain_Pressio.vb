@@ -124,8 +124,7 @@ Partial Public Class frmPieu_Terrain_Pressio
             Fichier_NotedeCalcul = Aff.msgResult & "\" & str
 
             rtfWriter.Generate()
-            Dim rtfContent = writer.ToString()
-            IO.File.WriteAllText(Fichier_NotedeCalcul, rtfContent)
+            IO.File.WriteAllText(Fichier_NotedeCalcul, writer.ToString())
             ' Warnings collected in Aff.msg_Avertiss during the calculation only change the
             ' closing message; the report is already written by this point.
             If Aff.msg_Avertiss.Count = 0 Then
@@ -168,8 +167,7 @@ Partial Public Class frmPieu_Terrain_Pressio
             BtnNotedeCalcul.Visible = True
 
         Catch ex As Exception
-            Dim msg = "Impossible d'afficher la note de calcul" & Environment.NewLine & "Exception: " & ex.Message & ex.StackTrace
-            MessageBox.Show(msg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Impossible d'afficher la note de calcul" & Environment.NewLine & "Exception: " & ex.Message & ex.StackTrace, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
@@ -203,8 +201,7 @@ Partial Public Class frmPieu_Terrain_Pressio
             End Select
 
         Catch ex As Exception
-            Dim msg = "Impossible d'afficher la note de calcul" & Environment.NewLine & "Exception: " & ex.Message & ex.StackTrace
-            MessageBox.Show(msg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Impossible d'afficher la note de calcul" & Environment.NewLine & "Exception: " & ex.Message & ex.StackTrace, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 End Class
