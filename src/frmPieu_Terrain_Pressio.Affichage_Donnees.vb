@@ -25,9 +25,7 @@ Partial Public Class frmPieu_Terrain_Pressio
                 ' Empty input with OK, or Cancel, ends the save with FileName still empty, so the
                 ' next click prompts again.
                 If String.IsNullOrEmpty(userInput) And InBxFileName.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim msg As String = String.Empty
-                    msg = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
-                    MessageBox.Show("Erreur:" & Environment.NewLine & msg, Caption, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Erreur:" & Environment.NewLine & "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée.", Caption, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     InBxFileName.Dispose()
                     Exit Sub
                 ElseIf InBxFileName.DialogResult = Windows.Forms.DialogResult.Cancel Then
@@ -111,13 +109,13 @@ Partial Public Class frmPieu_Terrain_Pressio
                         Pieux = New clsPieux
                         SondageModele = New clsSondagePressio
                         Aff = New clsAffaire
-                        Dim msg As String = String.Empty
+                        Dim Racine As String = String.Empty
                         Dim fn As String = String.Empty
                         Dim bln As Boolean = True
-                        ' This fills msg, fn and bln. fn is the name shown in the window title.
-                        Lecture_chaine_Racine(.FileName, msg, fn, bln)
+                        ' This fills Racine, fn and bln. fn is the name shown in the window title.
+                        Lecture_chaine_Racine(.FileName, Racine, fn, bln)
                         If bln Then
-                            DeSerializeData(.FileName, msg, bln)
+                            DeSerializeData(.FileName, Racine, bln)
                             If bln Then
                                 ' The path that was actually opened replaces the one stored in the
                                 ' file. A later save writes back to this file, because saving only
@@ -702,11 +700,11 @@ Partial Public Class frmPieu_Terrain_Pressio
                     If SondageModele.NappeEau Then SondageModele.Zeau = Valeur(TxtZeauModTerrain) Else SondageModele.Zeau = 1001
                     Pieux.Tassement = ChkbTassementModTerrain.Checked
                 Case 3
-                    Dim i2 As Integer = CbSondages.SelectedIndex + 1
-                    Lecture_ValeurPressiometriquePieuModele(i2, Verif)
-                    Lecture_LithologiePieuModele(i2, Verif)
+                    Dim numSond As Integer = CbSondages.SelectedIndex + 1
+                    Lecture_ValeurPressiometriquePieuModele(numSond, Verif)
+                    Lecture_LithologiePieuModele(numSond, Verif)
                     If Not Verif Then Exit Sub
-                    With SondagesPressio(i2 - 1)
+                    With SondagesPressio(numSond - 1)
                         .NappeEau = RbtnNappeEauReconnuePM.Checked
                         If .NappeEau Then .Zeau = Valeur(txtZeauModPieuModele) Else .Zeau = 1001
                     End With

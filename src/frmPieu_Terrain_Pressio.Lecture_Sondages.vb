@@ -3,10 +3,10 @@ Partial Public Class frmPieu_Terrain_Pressio
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' i2 is the 1-based borehole number. If it is past the end of SondagesPressio a new borehole
+    ''' numSond is the 1-based borehole number. If it is past the end of SondagesPressio a new borehole
     ''' is appended; otherwise that borehole's readings are replaced in place.
     ''' </summary>
-    Private Sub Lecture_ValeurPressiometriquePieuModele(i2 As Integer, ByRef Verif As Boolean)
+    Private Sub Lecture_ValeurPressiometriquePieuModele(numSond As Integer, ByRef Verif As Boolean)
 
         Dim Fct = "Module Lecture_ValeurPressiometriquePieuModele"
         Dim msg As String = String.Empty
@@ -44,13 +44,13 @@ Partial Public Class frmPieu_Terrain_Pressio
                 Next
             End With
 
-            If i2 > SondagesPressio.Count Then
+            If numSond > SondagesPressio.Count Then
                 SondagesPressio.Add(p)
             Else
                 ' The existing borehole object is kept and only its readings list is refilled, so
                 ' its lithology list is left as it was.
-                SondagesPressio(i2 - 1).MesurePressio.Clear()
-                With SondagesPressio(i2 - 1).MesurePressio
+                SondagesPressio(numSond - 1).MesurePressio.Clear()
+                With SondagesPressio(numSond - 1).MesurePressio
                     ' This uses the same bound as the read loop above. A failed row exits before
                     ' this point, so p holds exactly one entry per data row.
                     For i = 0 To DgvCouches.Rows.Count - 2
@@ -67,7 +67,7 @@ Partial Public Class frmPieu_Terrain_Pressio
         End Try
     End Sub
 
-    Private Sub Lecture_LithologiePieuModele(i2 As Integer, ByRef Verif As Boolean)
+    Private Sub Lecture_LithologiePieuModele(numSond As Integer, ByRef Verif As Boolean)
 
         Dim Fct = "Module Lecture_LithologiePieuModele"
         Dim msg As String = String.Empty
@@ -124,11 +124,11 @@ Suite:
                 Next
             End With
 
-            If i2 > SondagesPressio.Count Then
+            If numSond > SondagesPressio.Count Then
                 SondagesPressio.Add(p)
             Else
-                SondagesPressio(i2 - 1).Lithologie.Clear()
-                With SondagesPressio(i2 - 1).Lithologie
+                SondagesPressio(numSond - 1).Lithologie.Clear()
+                With SondagesPressio(numSond - 1).Lithologie
                     For i = 0 To DgvLithologie.Rows.Count - 2
                         .Add(p.Lithologie(i))
                     Next
@@ -241,14 +241,14 @@ Suite:
             ' Gestion_CelluleDbl is consulted only when Double.TryParse rejects the text.
             If Not Double.TryParse(.Item(k, j).Value.ToString, X) Then
                 Try
-                    Dim msg = .Item(k, j).Value.ToString
-                    Gestion_CelluleDbl(msg, Verif)
+                    Dim valdbl = .Item(k, j).Value.ToString
+                    Gestion_CelluleDbl(valdbl, Verif)
                     If Not Verif Then
                         .Rows(j).ErrorText = "La valeur n'est pas numérique"
                     Else
                         ' Option Strict Off lets the string convert to Double implicitly. A
                         ' conversion failure falls to the Catch below.
-                        X = msg
+                        X = valdbl
                         If Positif And X < 0.0 Then .Rows(j).ErrorText = "La valeur doit être positive" : Verif = False Else Verif = True
                     End If
                 Catch ex As Exception
@@ -385,10 +385,10 @@ Suite:
                         If .FileName <> "" Then
                             Dim Verif As Boolean = True
 
-                            Dim msgR As String = String.Empty, msg As String = String.Empty
-                            ' Fills msg, which becomes the file name shown in the title once the
-                            ' read succeeds.
-                            Lecture_chaine_Racine(.FileName, msgR, msg, Verif)
+                            Dim Racine As String = String.Empty, NomEtendu As String = String.Empty
+                            ' Fills NomEtendu, which becomes the file name shown in the title once
+                            ' the read succeeds.
+                            Lecture_chaine_Racine(.FileName, Racine, NomEtendu, Verif)
 
                             ' Model 3 uses the same reader as model 2.
                             Select Case Aff.ModeleCalcul
@@ -408,7 +408,7 @@ Suite:
                             ' was read.
                             If Verif Then
                                 Affichage_onglet2()
-                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & msg.ToString & " ]"
+                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & NomEtendu.ToString & " ]"
                             End If
                         Else
                             Me.Text = "Calcul de pieux suivant essais pressiométriques : [ aucun fichier de données ]"
