@@ -69,7 +69,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' therefore tests for False, not True.
         Dim Erreur As Boolean = True
 
-        Dim CalculTerminé As String = String.Empty
+        Dim NomFichierNote As String = String.Empty
         ' Création d'un RtfTextWriter qui va produire le rtf dans un StringWriter
         ' (un RtfTextWriter nécessite un TextWriter et non pas directement un StringBuilder, d'où l'intérêt d'avoir un StringWriter
         ' qui implémente TextWriter et qui utilise un StringBuilder en interne)
@@ -134,10 +134,10 @@ Partial Public Class frmPieu_Terrain_Penetro
 
         Try
             ' Ecriture de la note de calcul
-            CalculTerminé = "Pieux_" & Mise_en_Forme_date(Date.Now) & ".rtf"
+            NomFichierNote = "Pieux_" & Mise_en_Forme_date(Date.Now) & ".rtf"
             ' Aff.msgResult is used as the output folder. The file is created there, not in the
             ' application folder.
-            Fichier_NotedeCalcul = Aff.msgResult & "\" & CalculTerminé
+            Fichier_NotedeCalcul = Aff.msgResult & "\" & NomFichierNote
 
             ' on génère la note dans le StringWriter
             MyRtf.Generate()
