@@ -168,58 +168,58 @@ Partial Public Class frmPieu_Terrain_Penetro
 
     Private Sub BtnHlpNiveauEauTerrain_Click_1(sender As Object, e As EventArgs) Handles BtnHlpNiveauEauModTerrain.Click, BtnHlpNiveauEauModPieuModel.Click
 
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         ' The topic number goes on Aff before the help form is shown. Both buttons of each handler
         ' open the same topic.
         Aff.FichierAide = 5
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpConeJupe_Click(sender As Object, e As EventArgs) Handles BtnHlpConeJupeModTerrain.Click, BtnHlpConeJupeModPieuModel.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 7
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpProfilPenetro_Click(sender As Object, e As EventArgs) Handles BtnHlpProfilPenetroModTerrain.Click, BtnHlpProfilPenetroModPieuModel.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 8
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpTassementModPieuModele_Click(sender As Object, e As EventArgs) Handles BtnHlpTassementModTerrain.Click, BtnHlpTassementModPieuModele.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 9
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpAbbat50_Click(sender As Object, e As EventArgs) Handles BtnHlpAbbat50.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 10
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpEffetdeGroupe_Click(sender As Object, e As EventArgs) Handles BtnHlpEffetdeGroupe.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 11
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpVibrofoncage_Click(sender As Object, e As EventArgs) Handles BtnHlpVibrofoncage.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 12
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnHlpResistancePointe_Click(sender As Object, e As EventArgs) Handles BtnHlpResistancePointe.Click
-        Dim MySender As New frmAide
+        Dim F As New frmAide
         Aff.FichierAide = 13
-        MySender.Show()
+        F.Show()
     End Sub
 
     Private Sub BtnConfig_Click(sender As Object, e As EventArgs) Handles BtnConfig.Click
-        Dim MySender As New frmConfig
-        MySender.Show()
+        Dim F As New frmConfig
+        F.Show()
     End Sub
 
 #End Region
