@@ -18,50 +18,50 @@ Partial Public Class frmPieu_Terrain_Penetro
     ''' </summary>
     Sub DeSerializeData(PathFileData As String, Racine As String, ByRef Verif As Boolean)
         Dim Myline As String
-        Dim AA(1) As String
-        Dim XMLFileName1 As String = String.Empty, XMLFileName2 As String = String.Empty, XMLFileName3 As String = String.Empty ' les nom des fichiers debute apres le mot cle
-        Dim StillReading As StreamReader = Nothing
+        Dim Champs(1) As String
+        Dim FichierPieux As String = String.Empty, FichierSondages As String = String.Empty, FichierAffaire As String = String.Empty ' les nom des fichiers debute apres le mot cle
+        Dim Lecteur As StreamReader = Nothing
 
 
         Try
-            StillReading = File.OpenText(PathFileData)
+            Lecteur = File.OpenText(PathFileData)
             ' The first line is skipped. Each of the next three lines holds a file name (without
-            ' .xml) in its second field, AA(1), in the order piles, soundings, case.
-            Myline = StillReading.ReadLine
-            Myline = StillReading.ReadLine
-            LectureGen(Myline, AA, Verif, 2)
+            ' .xml) in its second field, Champs(1), in the order piles, soundings, case.
+            Myline = Lecteur.ReadLine
+            Myline = Lecteur.ReadLine
+            LectureGen(Myline, Champs, Verif, 2)
             ' Returning inside Try still runs Finally, so the reader is closed on every path.
             If Not Verif Then Return
-            XMLFileName1 = AA(1)
-            Myline = StillReading.ReadLine
-            LectureGen(Myline, AA, Verif, 2)
+            FichierPieux = Champs(1)
+            Myline = Lecteur.ReadLine
+            LectureGen(Myline, Champs, Verif, 2)
             If Not Verif Then Return
-            XMLFileName2 = AA(1)
-            Myline = StillReading.ReadLine
-            LectureGen(Myline, AA, Verif, 2)
+            FichierSondages = Champs(1)
+            Myline = Lecteur.ReadLine
+            LectureGen(Myline, Champs, Verif, 2)
             If Not Verif Then Return
-            XMLFileName3 = AA(1)
+            FichierAffaire = Champs(1)
         Catch ex As Exception
             MessageBox.Show("Le fichier de sauvegarde ne peut être lu." & Environment.NewLine &
                             "SVP, verifiez que le nom du fichier est correct, et que vouz avez la permission de lire ou d'écrire dans le répertoire indiqué." & Environment.NewLine & Environment.NewLine _
                             & "Erreur: " & ex.Message, "Lecture des données", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Verif = False
         Finally
-            If Not IsNothing(StillReading) Then StillReading.Close()
+            If Not IsNothing(Lecteur) Then Lecteur.Close()
         End Try
         ' Only the reading of the index is guarded. Errors while loading the XML files below go to
         ' the caller.
         If Not Verif Then Return
         If Racine <> Aff.msgData Then
             ' The case is loaded first, before the piles and soundings.
-            DeSerializeSysKeys(Racine & "\" & XMLFileName3 & ".xml", Aff, 1) 'Affaires
-            DeSerializeSysKeys(Racine & "\" & XMLFileName1 & ".xml", Pieux, 2) 'Pieux
-            DeSerializeSysKeys(Racine & "\" & XMLFileName2 & ".xml", SondagePenetro, 3) 'Sondages
+            DeSerializeSysKeys(Racine & "\" & FichierAffaire & ".xml", Aff, 1) 'Affaires
+            DeSerializeSysKeys(Racine & "\" & FichierPieux & ".xml", Pieux, 2) 'Pieux
+            DeSerializeSysKeys(Racine & "\" & FichierSondages & ".xml", SondagePenetro, 3) 'Sondages
         Else
             ' Aff is replaced here, so the next two paths use msgData from the case just loaded.
-            DeSerializeSysKeys(Aff.msgData & "\" & XMLFileName3 & ".xml", Aff, 1) 'Affaires
-            DeSerializeSysKeys(Aff.msgData & "\" & XMLFileName1 & ".xml", Pieux, 2) 'Pieux
-            DeSerializeSysKeys(Aff.msgData & "\" & XMLFileName2 & ".xml", SondagePenetro, 3) 'Sondages
+            DeSerializeSysKeys(Aff.msgData & "\" & FichierAffaire & ".xml", Aff, 1) 'Affaires
+            DeSerializeSysKeys(Aff.msgData & "\" & FichierPieux & ".xml", Pieux, 2) 'Pieux
+            DeSerializeSysKeys(Aff.msgData & "\" & FichierSondages & ".xml", SondagePenetro, 3) 'Sondages
         End If
 
     End Sub
