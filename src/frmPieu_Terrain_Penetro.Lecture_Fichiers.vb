@@ -75,9 +75,9 @@ Partial Public Class frmPieu_Terrain_Penetro
         Dim TableData() As String
         Dim Message As String
         Dim LgMotsCle As String = String.Empty
-        Dim SwitchCote As Integer
+        Dim Section As Integer
         Dim cpt As Integer = 0
-        Dim codeDeSortie As Boolean = False
+        Dim LigneDeDonnees As Boolean = False
         Dim Racine As String
         Dim NomEtendu As String
         Dim SondPenetro As New clsSondagePenetrometrique
@@ -255,27 +255,27 @@ Partial Public Class frmPieu_Terrain_Penetro
                         ' Catch below.
                         LgMotsCle = TableData(1).Substring(0, 1)
                         If LgMotsCle = "p" Then
-                            SwitchCote = 1
+                            Section = 1
 
-                            codeDeSortie = False
+                            LigneDeDonnees = False
                             SsChamp = 4
 
                         Else
                             If LgMotsCle = "l" Then
-                                SwitchCote = 2
-                                codeDeSortie = False
+                                Section = 2
+                                LigneDeDonnees = False
                                 SsChamp = 15
                             Else
-                                codeDeSortie = True
+                                LigneDeDonnees = True
                             End If
                         End If
 
                         ' Donnée valeur pénétromètrique
-                        If codeDeSortie Then
-                            ' SwitchCote keeps the last section seen until the next header. Before
+                        If LigneDeDonnees Then
+                            ' Section keeps the last section seen until the next header. Before
                             ' any "p" or "l" line it is 0, so data lines placed there match no
                             ' case and are ignored.
-                            Select Case SwitchCote
+                            Select Case Section
                                 Case 1 ' Valeur du pénétromètre
                                     If TableData.Length < 4 Then
                                         Select Case TableData.Length
@@ -294,9 +294,9 @@ Partial Public Class frmPieu_Terrain_Penetro
                                         Exit Do
                                     Else
 
-                                        Dim SondageManuel As New clsValPenetro
+                                        Dim Mesure As New clsValPenetro
 
-                                        With SondageManuel
+                                        With Mesure
                                             ' Zh
                                             Call Gestion_CelluleDbl(TableData(1), Verif)
                                             ' Gestion_CelluleDbl has already left Verif False on
@@ -362,7 +362,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                             End If
                                             .b = CType(TableData(4), Double)
                                         End With
-                                        SondPenetro.MesurePenetro.Add(SondageManuel)
+                                        SondPenetro.MesurePenetro.Add(Mesure)
                                     End If
                                     SsChamp = 4
                                 Case 2
