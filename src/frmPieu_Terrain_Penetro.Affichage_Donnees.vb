@@ -41,15 +41,15 @@ Partial Public Class frmPieu_Terrain_Penetro
                         Pieux = New clsPieux
                         SondagePenetro = New List(Of clsSondagePenetrometrique)
                         Aff = New clsAffaire
-                        Dim chaineFichierData As String = String.Empty
+                        Dim Racine As String = String.Empty
                         Dim Projet As String = String.Empty
                         Dim Etat As Boolean = True
                         ' Deserialization is attempted only when Etat is still True after this
                         ' call.
-                        Lecture_chaine_Racine(.FileName, chaineFichierData, Projet, Etat)
+                        Lecture_chaine_Racine(.FileName, Racine, Projet, Etat)
                         If Etat = True Then
                             'Deserializing process
-                            DeSerializeData(.FileName, chaineFichierData, Etat)
+                            DeSerializeData(.FileName, Racine, Etat)
                             'file data loaded
                             If Etat = True Then
                                 ' Aff.FileName is set to the path that was actually opened. The
