@@ -139,7 +139,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub BtnReinitialiser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReinitialiser.Click
         Pieux = New clsPieux
         SondagePenetro = New List(Of clsSondagePenetrometrique)
-        If Aff.ModeleCalcul = 4 Then SondagePenetro.Add(New clsSondagePenetrometrique)
+        If Aff.ModeleCalcul = ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre Then SondagePenetro.Add(New clsSondagePenetrometrique)
         LblSondagesNB.Text = "1"
         CbSondages.Items.Clear()
         CbSondages.Items.Add("Sondage n°1")
@@ -468,7 +468,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' Only models 4 and 5 are handled. Any other ModeleCalcul leaves tab 2 and the title as
         ' they were.
         Select Case Aff.ModeleCalcul
-            Case 4 'Portance pieu /Modele de terrain
+            Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre 'Portance pieu /Modele de terrain
                 ' Only the text after the last backslash is kept. For example, "dossier\pieu.txt"
                 ' shows "pieu.txt". A name with no backslash gives LastIndexOf = -1, so the whole
                 ' name is kept.
@@ -510,7 +510,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Else
                     ChkbTassementModTerrain.Checked = False
                 End If
-            Case 5 'Portance pieu /Modele Pieu
+            Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre 'Portance pieu /Modele Pieu
                 Me.Text = "Portance pieu - Pieu Modèle: [" & Aff.FileName.Substring(Aff.FileName.LastIndexOf("\") + 1) & " ]"
                 'Zone Geotechnique Homogene
                 TxtZhomoLongueur.Text = Aff.SurfInvestGeotechLongueur.ToString("#0.00")
@@ -664,7 +664,7 @@ Partial Public Class frmPieu_Terrain_Penetro
             If Not Verif Then Exit Sub
 
             Select Case Aff.ModeleCalcul
-                Case 4 'sondage unique du modèle de terrain
+                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre 'sondage unique du modèle de terrain
                     Lecture_ValeurPenetrometrique(1, DgvCoucheModTerrain, Verif)
                     If Verif Then Lecture_Lithologie(1, DgvLithologieModTerrain, Verif)
                     With SondagePenetro(0)
@@ -677,7 +677,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                         SondageModele.Zeau = .Zeau
                     End With
                     Pieux.Tassement = ChkbTassementModTerrain.Checked
-                Case 5 'sondage choisi du pieu modèle
+                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre 'sondage choisi du pieu modèle
                     Dim i2 As Integer = CbSondages.SelectedIndex + 1
                     ' Sans sondage choisi, rien n'est lu ; Coherence_donnees signale l'absence de sondage
                     If i2 > 0 Then
@@ -735,7 +735,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     ''' </summary>
     Friend Function Defaut_Donnees() As String
         With Pieux
-            If SondagePenetro.Count = 0 OrElse (Aff.ModeleCalcul = 4 AndAlso SondagePenetro.Count > 1) Then
+            If SondagePenetro.Count = 0 OrElse (Aff.ModeleCalcul = ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre AndAlso SondagePenetro.Count > 1) Then
                 Return "Le modèle de terrain demande un sondage, le pieu modèle au moins un."
             ElseIf .LongPieu <= 0 Then
                 Return "La pointe du pieu doit se trouver sous sa tête."

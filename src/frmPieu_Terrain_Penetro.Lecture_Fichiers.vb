@@ -44,9 +44,9 @@ Partial Public Class frmPieu_Terrain_Penetro
                         ' False on return from here.
                         Lecture_chaine_Racine(.FileName, Racine, NomEtendu, Verif)
                         Select Case Aff.ModeleCalcul
-                            Case 4
+                            Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                 Lecture_DataPenetroLitho(.FileName, Verif)
-                            Case 5
+                            Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                 Dim NbSondagesAvant As Integer = SondagePenetro.Count
                                 Lecture_DataPenetroLitho(.FileName, Verif)
                         End Select
@@ -175,12 +175,12 @@ Partial Public Class frmPieu_Terrain_Penetro
                                 SondPenetro.Zeau = CType(TableData(2), Double)
                                 If SondPenetro.Zeau = 1001 Then ' Correspond à l'absence de nappe d'eau
                                     Select Case Aff.ModeleCalcul
-                                        Case 4
+                                        Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                             Me.RbtnNappeEauabsente.Checked = True
                                             Me.lblNappeEauAltimetrie.Visible = False
                                             Me.TxtZeauModTerrain.Visible = False
                                             Me.lblNappeEau_m.Visible = False
-                                        Case 5
+                                        Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                             Me.RbtnNappeEauabsentePM.Checked = True
                                             Me.lblNappeEauAltimetriePM.Visible = False
                                             Me.txtZeauModPieuModele.Visible = False
@@ -190,7 +190,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                     SondPenetro.NappeEau = False
                                 Else
                                     Select Case Aff.ModeleCalcul
-                                        Case 4
+                                        Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                             Me.RbtnNappeEauReconnue.Checked = True
                                             Me.lblNappeEauAltimetrie.Visible = True
                                             Me.TxtZeauModTerrain.Visible = True
@@ -198,7 +198,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                             ' Shown with two decimals, e.g. 12.5 is displayed as
                                             ' "12.50" and 0.5 as "0.50".
                                             Me.TxtZeauModTerrain.Text = SondPenetro.Zeau.ToString("#0.00")
-                                        Case 5
+                                        Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                             Me.RbtnNappeEauReconnuePM.Checked = True
                                             Me.lblNappeEauAltimetriePM.Visible = True
                                             Me.txtZeauModPieuModele.Visible = True
@@ -224,7 +224,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                             ' throws here and is caught below.
                             TableData(2) = TableData(2).Substring(0, 1)
                             Select Case Aff.ModeleCalcul
-                                Case 4
+                                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                     If TableData(2) = "o" Then
                                         SondPenetro.Jupe = True
                                         Me.ChkbPeneAvecJupeModTerrain.Checked = True
@@ -232,7 +232,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                         SondPenetro.Jupe = False
                                         Me.ChkbPeneAvecJupeModTerrain.Checked = False
                                     End If
-                                Case 5
+                                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                     If TableData(2) = "o" Then
                                         SondPenetro.Jupe = True
                                         Me.ChkbPeneAvecJupePieuModele.Checked = True
@@ -469,10 +469,10 @@ Partial Public Class frmPieu_Terrain_Penetro
 
             ' Model 4 keeps a single survey, so the list is replaced by the one just read.
             Select Case Aff.ModeleCalcul
-                Case 4
+                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                     SondagePenetro.Clear()
                     SondagePenetro.Add(SondPenetro)
-                Case 5
+                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                     ' Throws if the label does not hold an integer; the Catch below then reports
                     ' it and sets Verif to False.
                     Dim NbreSondages As Integer = CType(LblSondagesNB.Text, Integer)

@@ -155,7 +155,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     ''' travaille sur un sondage unique, SondagePenetro(0), que Affichage_onglet2 suppose présent.
     ''' </summary>
     Private Sub frmPieu_Terrain_Penetro_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        If Aff.ModeleCalcul = 4 AndAlso SondagePenetro.Count <> 1 Then
+        If Aff.ModeleCalcul = ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre AndAlso SondagePenetro.Count <> 1 Then
             SondagePenetro = New List(Of clsSondagePenetrometrique) From {New clsSondagePenetrometrique}
         End If
         Affichage_onglet1()
