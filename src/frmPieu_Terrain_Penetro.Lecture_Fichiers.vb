@@ -47,7 +47,6 @@ Partial Public Class frmPieu_Terrain_Penetro
                             Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                 Lecture_DataPenetroLitho(.FileName, Verif)
                             Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
-                                Dim NbSondagesAvant As Integer = SondagePenetro.Count
                                 Lecture_DataPenetroLitho(.FileName, Verif)
                         End Select
                         ' The tab and title are refreshed only when every check on the file
@@ -78,8 +77,6 @@ Partial Public Class frmPieu_Terrain_Penetro
         Dim Section As Integer
         Dim cpt As Integer = 0
         Dim LigneDeDonnees As Boolean = False
-        Dim Racine As String
-        Dim NomEtendu As String
         Dim SondPenetro As New clsSondagePenetrometrique
         Dim SsChamp As Integer
         ' The water level and skirt controls as they stand: Finally puts them back when the file
@@ -93,7 +90,6 @@ Partial Public Class frmPieu_Terrain_Penetro
             objReader = File.OpenText(FileName) ' Read from the source file.
 
             Dim sLine As String
-            Dim ValPenetroExistant As Boolean
 
             cpt = 0 ' valeur positive ou nulle quand c'est le nom des champs de reconaissance qui est traité
             SsChamp = 2
@@ -516,7 +512,6 @@ Partial Public Class frmPieu_Terrain_Penetro
             If Aff.FileName = String.Empty Then
                 Dim Msg1 As String = "Validez le nom de l'affaire"
                 Dim Msg2 As String = "Calcul de la portance de pieux par la méthode pénétrométrique"
-                Dim Msg3 As String = "Exemple 1"
                 Dim Demande As New InputBox
                 Demande.Text = Msg2
                 Demande.Lbl.Text = Msg1

@@ -263,8 +263,6 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub DgvCoucheModTerrain_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvCoucheModTerrain.CellValidating
         ' Module qui effectue la validation sur le contenu de la cellule
         ' Verification si numérique et positif
-        Dim RowIndex As Integer = e.RowIndex
-        Dim ColIndex As Integer = e.ColumnIndex
         ' The row's error is cleared first, so a message left by an earlier cell disappears once
         ' this cell passes.
         DgvCoucheModTerrain.Rows(e.RowIndex).ErrorText = ""
@@ -299,7 +297,6 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub DgvLithologieModTerrain_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvLithologieModTerrain.CellValidating
         ' Module qui effectue la validation sur le contenu de la cellule
         ' Verification si numérique et positif
-        Dim RowIndex As Integer = e.RowIndex
         Dim ColIndex As Integer = e.ColumnIndex
         ' Columns 2 and 3 hold the layer name and category text, so they skip the numeric check.
         ' They exit before the row error is cleared.
@@ -334,8 +331,6 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub DgvCouches_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvCouches.CellValidating
         ' Module qui effectue la validation sur le contenu de la cellule
         ' Verification si numérique et positif
-        Dim RowIndex As Integer = e.RowIndex
-        Dim ColIndex As Integer = e.ColumnIndex
         DgvCouches.Rows(e.RowIndex).ErrorText = ""
         Dim newDbl As Double
         If Not Double.TryParse(e.FormattedValue.ToString(), newDbl) _
@@ -365,7 +360,6 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub DgvLithologie_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvLithologie.CellValidating
         ' Module qui effectue la validation sur le contenu de la cellule
         ' Verification si numérique et positif
-        Dim RowIndex As Integer = e.RowIndex
         Dim ColIndex As Integer = e.ColumnIndex
         ' Name and category columns skip the numeric check and leave the row error as it is.
         If ColIndex = 2 Or ColIndex = 3 Then

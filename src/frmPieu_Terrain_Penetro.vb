@@ -178,8 +178,6 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                 Case Editeur.Wordpad
 
-                    Dim MyPath As String = My.Application.Info.DirectoryPath
-
                     Dim startInfo As New System.Diagnostics.ProcessStartInfo("wordpad.exe")
 
                     startInfo.WindowStyle = ProcessWindowStyle.Normal
@@ -188,8 +186,6 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                     System.Diagnostics.Process.Start(startInfo.Arguments)
                 Case Editeur.Word
-
-                    Dim MyPath As String = My.Application.Info.DirectoryPath
 
                     Dim startInfo As New System.Diagnostics.ProcessStartInfo("word.exe")
 
@@ -228,8 +224,6 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                 Case Editeur.Wordpad
 
-                    Dim MyPath As String = My.Application.Info.DirectoryPath
-
                     Dim startInfo As New System.Diagnostics.ProcessStartInfo("wordpad.exe")
 
                     startInfo.WindowStyle = ProcessWindowStyle.Normal
@@ -238,8 +232,6 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                     System.Diagnostics.Process.Start(startInfo.Arguments)
                 Case Editeur.Word
-
-                    Dim MyPath As String = My.Application.Info.DirectoryPath
 
                     Dim startInfo As New System.Diagnostics.ProcessStartInfo("word.exe")
 
