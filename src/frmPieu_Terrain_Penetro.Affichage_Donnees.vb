@@ -64,41 +64,41 @@ Partial Public Class frmPieu_Terrain_Penetro
                                 ' case is still rewritten and the message is shown. For a custom
                                 ' folder (Else branch) that no longer exists, the code falls back
                                 ' to the default folder and sets i_data to 1.
-                                If Aff.i_data = 1 AndAlso Aff.msgData <> Directory.GetCurrentDirectory.ToString & "\Data" Then  'strings are casesensitive
-                                    Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                If Aff.i_data = 1 AndAlso Aff.msgData <> Directory.GetCurrentDirectory & "\Data" Then  'strings are casesensitive
+                                    Aff.msgData = Directory.GetCurrentDirectory & "\Data"
                                     MessageBox.Show("L'adresse du répertoire par défaut du fichier de données a été modifiée." & Environment.NewLine & _
                                "Voir dans le formulaire Configuration, la nouvelle adresse.", Me.Text,
                                MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then
                                         Aff.i_data = 1
-                                        Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                        Aff.msgData = Directory.GetCurrentDirectory & "\Data"
                                         MessageBox.Show("L'adresse du répertoire du fichier de données n'est pas accessible ou n'existe pas." & Environment.NewLine & _
-                                                        "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData.ToString, Me.Text,
+                                                        "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData, Me.Text,
                                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' This follows the same rule as the data folder. i_result = 1
                                 ' forces the working directory plus "\Note_de_calcul". A missing
                                 ' custom folder switches to that default.
-                                If Aff.i_result = 1 AndAlso Aff.msgResult <> Directory.GetCurrentDirectory.ToString & "\Note_de_calcul" Then
-                                    Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                If Aff.i_result = 1 AndAlso Aff.msgResult <> Directory.GetCurrentDirectory & "\Note_de_calcul" Then
+                                    Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
                                     MessageBox.Show("L'adresse du répertoire par défaut des notes de calcul a été modifiée." & Environment.NewLine & _
                                            "Voir ci-dessous la nouvelle adresse.", Me.Text,
                                            MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then
                                         Aff.i_result = 1
-                                        Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                        Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
                                         MessageBox.Show("L'adresse du répertoire de la note de calcul n'est pas accessible ou n'existe pas." & Environment.NewLine & _
-                                                        "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult.ToString, Me.Text,
+                                                        "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult, Me.Text,
                                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' Affichage_onglet2 runs after this and replaces the title again
                                 ' when ModeleCalcul is 4 or 5. This caption stays only for other
                                 ' models.
-                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ " & Projet.ToString & " ]"
+                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ " & Projet & " ]"
                                 Affichage_onglet1()
                                 Affichage_onglet2()
                             Else 'Pb sur la Deserialisation

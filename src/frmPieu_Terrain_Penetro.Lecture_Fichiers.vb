@@ -53,7 +53,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                         ' passed.
                         If Verif Then
                             Affichage_onglet2()
-                            Me.Text = "Calcul de pieux suivant essais " + "pénétroométriques : " & "[ " & NomEtendu.ToString() & " ]"
+                            Me.Text = "Calcul de pieux suivant essais " + "pénétroométriques : " & "[ " & NomEtendu & " ]"
                         End If
                     Else
                         Me.Text = "Calcul de pieux suivant essais pénétrométriques : [ aucun fichier de données ]"
@@ -537,8 +537,8 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Aff.FileName = NvFile
                 ' The folders are checked before the path is built, so a missing data or result
                 ' folder falls back to the current directory.
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = System.IO.Directory.GetCurrentDirectory().ToString()
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = System.IO.Directory.GetCurrentDirectory().ToString()
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = System.IO.Directory.GetCurrentDirectory()
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = System.IO.Directory.GetCurrentDirectory()
                 ' Turns the bare name into a full path, e.g. data folder "C:\Etudes" and name
                 ' "Pont" give "C:\Etudes\Pont.txt".
                 Aff.FileName = Aff.msgData + "\" + Aff.FileName + ".txt"
