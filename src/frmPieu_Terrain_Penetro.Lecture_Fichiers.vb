@@ -522,9 +522,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                 ' An empty name confirmed with OK stops the save with a message, while Cancel
                 ' stops it silently.
                 If String.IsNullOrEmpty(NvFile) And Demande.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim MessageOut As String = String.Empty
-                    MessageOut = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
-                    MessageBox.Show("Erreur:" + System.Environment.NewLine + MessageOut, Msg2, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Erreur:" + System.Environment.NewLine + "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée.", Msg2, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Demande.Dispose()
                     Exit Sub
                 ElseIf Demande.DialogResult = Windows.Forms.DialogResult.Cancel Then
