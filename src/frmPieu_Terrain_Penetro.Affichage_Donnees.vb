@@ -41,15 +41,15 @@ Partial Public Class frmPieu_Terrain_Penetro
                         Pieux = New clsPieux
                         SondagePenetro = New List(Of clsSondagePenetrometrique)
                         Aff = New clsAffaire
-                        Dim chaineFichierData As String = String.Empty
+                        Dim Racine As String = String.Empty
                         Dim Projet As String = String.Empty
                         Dim Etat As Boolean = True
                         ' Deserialization is attempted only when Etat is still True after this
                         ' call.
-                        Lecture_chaine_Racine(.FileName, chaineFichierData, Projet, Etat)
+                        Lecture_chaine_Racine(.FileName, Racine, Projet, Etat)
                         If Etat = True Then
                             'Deserializing process
-                            DeSerializeData(.FileName, chaineFichierData, Etat)
+                            DeSerializeData(.FileName, Racine, Etat)
                             'file data loaded
                             If Etat = True Then
                                 ' Aff.FileName is set to the path that was actually opened. The
@@ -64,41 +64,41 @@ Partial Public Class frmPieu_Terrain_Penetro
                                 ' case is still rewritten and the message is shown. For a custom
                                 ' folder (Else branch) that no longer exists, the code falls back
                                 ' to the default folder and sets i_data to 1.
-                                If Aff.i_data = 1 AndAlso Aff.msgData <> Directory.GetCurrentDirectory.ToString & "\Data" Then  'strings are casesensitive
-                                    Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                If Aff.i_data = 1 AndAlso Aff.msgData <> Directory.GetCurrentDirectory & "\Data" Then  'strings are casesensitive
+                                    Aff.msgData = Directory.GetCurrentDirectory & "\Data"
                                     MessageBox.Show("L'adresse du répertoire par défaut du fichier de données a été modifiée." & Environment.NewLine & _
                                "Voir dans le formulaire Configuration, la nouvelle adresse.", Me.Text,
                                MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then
                                         Aff.i_data = 1
-                                        Aff.msgData = Directory.GetCurrentDirectory.ToString & "\Data"
+                                        Aff.msgData = Directory.GetCurrentDirectory & "\Data"
                                         MessageBox.Show("L'adresse du répertoire du fichier de données n'est pas accessible ou n'existe pas." & Environment.NewLine & _
-                                                        "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData.ToString, Me.Text,
+                                                        "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData, Me.Text,
                                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' This follows the same rule as the data folder. i_result = 1
                                 ' forces the working directory plus "\Note_de_calcul". A missing
                                 ' custom folder switches to that default.
-                                If Aff.i_result = 1 AndAlso Aff.msgResult <> Directory.GetCurrentDirectory.ToString & "\Note_de_calcul" Then
-                                    Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                If Aff.i_result = 1 AndAlso Aff.msgResult <> Directory.GetCurrentDirectory & "\Note_de_calcul" Then
+                                    Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
                                     MessageBox.Show("L'adresse du répertoire par défaut des notes de calcul a été modifiée." & Environment.NewLine & _
                                            "Voir ci-dessous la nouvelle adresse.", Me.Text,
                                            MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then
                                         Aff.i_result = 1
-                                        Aff.msgResult = Directory.GetCurrentDirectory.ToString & "\Note_de_calcul"
+                                        Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
                                         MessageBox.Show("L'adresse du répertoire de la note de calcul n'est pas accessible ou n'existe pas." & Environment.NewLine & _
-                                                        "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult.ToString, Me.Text,
+                                                        "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult, Me.Text,
                                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' Affichage_onglet2 runs after this and replaces the title again
                                 ' when ModeleCalcul is 4 or 5. This caption stays only for other
                                 ' models.
-                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ " & Projet.ToString & " ]"
+                                Me.Text = "Portance de pieu par mesures pénétrométriques : [ " & Projet & " ]"
                                 Affichage_onglet1()
                                 Affichage_onglet2()
                             Else 'Pb sur la Deserialisation
@@ -139,7 +139,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub BtnReinitialiser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReinitialiser.Click
         Pieux = New clsPieux
         SondagePenetro = New List(Of clsSondagePenetrometrique)
-        If Aff.ModeleCalcul = 4 Then SondagePenetro.Add(New clsSondagePenetrometrique)
+        If Aff.ModeleCalcul = ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre Then SondagePenetro.Add(New clsSondagePenetrometrique)
         LblSondagesNB.Text = "1"
         CbSondages.Items.Clear()
         CbSondages.Items.Add("Sondage n°1")
@@ -468,7 +468,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         ' Only models 4 and 5 are handled. Any other ModeleCalcul leaves tab 2 and the title as
         ' they were.
         Select Case Aff.ModeleCalcul
-            Case 4 'Portance pieu /Modele de terrain
+            Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre 'Portance pieu /Modele de terrain
                 ' Only the text after the last backslash is kept. For example, "dossier\pieu.txt"
                 ' shows "pieu.txt". A name with no backslash gives LastIndexOf = -1, so the whole
                 ' name is kept.
@@ -510,7 +510,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Else
                     ChkbTassementModTerrain.Checked = False
                 End If
-            Case 5 'Portance pieu /Modele Pieu
+            Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre 'Portance pieu /Modele Pieu
                 Me.Text = "Portance pieu - Pieu Modèle: [" & Aff.FileName.Substring(Aff.FileName.LastIndexOf("\") + 1) & " ]"
                 'Zone Geotechnique Homogene
                 TxtZhomoLongueur.Text = Aff.SurfInvestGeotechLongueur.ToString("#0.00")
@@ -664,7 +664,7 @@ Partial Public Class frmPieu_Terrain_Penetro
             If Not Verif Then Exit Sub
 
             Select Case Aff.ModeleCalcul
-                Case 4 'sondage unique du modèle de terrain
+                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre 'sondage unique du modèle de terrain
                     Lecture_ValeurPenetrometrique(1, DgvCoucheModTerrain, Verif)
                     If Verif Then Lecture_Lithologie(1, DgvLithologieModTerrain, Verif)
                     With SondagePenetro(0)
@@ -677,7 +677,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                         SondageModele.Zeau = .Zeau
                     End With
                     Pieux.Tassement = ChkbTassementModTerrain.Checked
-                Case 5 'sondage choisi du pieu modèle
+                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre 'sondage choisi du pieu modèle
                     Dim i2 As Integer = CbSondages.SelectedIndex + 1
                     ' Sans sondage choisi, rien n'est lu ; Coherence_donnees signale l'absence de sondage
                     If i2 > 0 Then
@@ -735,7 +735,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     ''' </summary>
     Friend Function Defaut_Donnees() As String
         With Pieux
-            If SondagePenetro.Count = 0 OrElse (Aff.ModeleCalcul = 4 AndAlso SondagePenetro.Count > 1) Then
+            If SondagePenetro.Count = 0 OrElse (Aff.ModeleCalcul = ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre AndAlso SondagePenetro.Count > 1) Then
                 Return "Le modèle de terrain demande un sondage, le pieu modèle au moins un."
             ElseIf .LongPieu <= 0 Then
                 Return "La pointe du pieu doit se trouver sous sa tête."

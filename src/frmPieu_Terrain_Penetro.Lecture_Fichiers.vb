@@ -44,17 +44,16 @@ Partial Public Class frmPieu_Terrain_Penetro
                         ' False on return from here.
                         Lecture_chaine_Racine(.FileName, Racine, NomEtendu, Verif)
                         Select Case Aff.ModeleCalcul
-                            Case 4
+                            Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                 Lecture_DataPenetroLitho(.FileName, Verif)
-                            Case 5
-                                Dim NbSondagesAvant As Integer = SondagePenetro.Count
+                            Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                 Lecture_DataPenetroLitho(.FileName, Verif)
                         End Select
                         ' The tab and title are refreshed only when every check on the file
                         ' passed.
                         If Verif Then
                             Affichage_onglet2()
-                            Me.Text = "Calcul de pieux suivant essais " + "pénétroométriques : " & "[ " & NomEtendu.ToString() & " ]"
+                            Me.Text = "Calcul de pieux suivant essais " + "pénétroométriques : " & "[ " & NomEtendu & " ]"
                         End If
                     Else
                         Me.Text = "Calcul de pieux suivant essais pénétrométriques : [ aucun fichier de données ]"
@@ -75,11 +74,9 @@ Partial Public Class frmPieu_Terrain_Penetro
         Dim TableData() As String
         Dim Message As String
         Dim LgMotsCle As String = String.Empty
-        Dim SwitchCote As Integer
+        Dim Section As Integer
         Dim cpt As Integer = 0
-        Dim codeDeSortie As Boolean = False
-        Dim Racine As String
-        Dim NomEtendu As String
+        Dim LigneDeDonnees As Boolean = False
         Dim SondPenetro As New clsSondagePenetrometrique
         Dim SsChamp As Integer
         ' The water level and skirt controls as they stand: Finally puts them back when the file
@@ -93,7 +90,6 @@ Partial Public Class frmPieu_Terrain_Penetro
             objReader = File.OpenText(FileName) ' Read from the source file.
 
             Dim sLine As String
-            Dim ValPenetroExistant As Boolean
 
             cpt = 0 ' valeur positive ou nulle quand c'est le nom des champs de reconaissance qui est traité
             SsChamp = 2
@@ -175,12 +171,12 @@ Partial Public Class frmPieu_Terrain_Penetro
                                 SondPenetro.Zeau = CType(TableData(2), Double)
                                 If SondPenetro.Zeau = 1001 Then ' Correspond à l'absence de nappe d'eau
                                     Select Case Aff.ModeleCalcul
-                                        Case 4
+                                        Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                             Me.RbtnNappeEauabsente.Checked = True
                                             Me.lblNappeEauAltimetrie.Visible = False
                                             Me.TxtZeauModTerrain.Visible = False
                                             Me.lblNappeEau_m.Visible = False
-                                        Case 5
+                                        Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                             Me.RbtnNappeEauabsentePM.Checked = True
                                             Me.lblNappeEauAltimetriePM.Visible = False
                                             Me.txtZeauModPieuModele.Visible = False
@@ -190,7 +186,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                     SondPenetro.NappeEau = False
                                 Else
                                     Select Case Aff.ModeleCalcul
-                                        Case 4
+                                        Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                             Me.RbtnNappeEauReconnue.Checked = True
                                             Me.lblNappeEauAltimetrie.Visible = True
                                             Me.TxtZeauModTerrain.Visible = True
@@ -198,7 +194,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                             ' Shown with two decimals, e.g. 12.5 is displayed as
                                             ' "12.50" and 0.5 as "0.50".
                                             Me.TxtZeauModTerrain.Text = SondPenetro.Zeau.ToString("#0.00")
-                                        Case 5
+                                        Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                             Me.RbtnNappeEauReconnuePM.Checked = True
                                             Me.lblNappeEauAltimetriePM.Visible = True
                                             Me.txtZeauModPieuModele.Visible = True
@@ -224,7 +220,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                             ' throws here and is caught below.
                             TableData(2) = TableData(2).Substring(0, 1)
                             Select Case Aff.ModeleCalcul
-                                Case 4
+                                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                                     If TableData(2) = "o" Then
                                         SondPenetro.Jupe = True
                                         Me.ChkbPeneAvecJupeModTerrain.Checked = True
@@ -232,7 +228,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                         SondPenetro.Jupe = False
                                         Me.ChkbPeneAvecJupeModTerrain.Checked = False
                                     End If
-                                Case 5
+                                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                                     If TableData(2) = "o" Then
                                         SondPenetro.Jupe = True
                                         Me.ChkbPeneAvecJupePieuModele.Checked = True
@@ -255,27 +251,27 @@ Partial Public Class frmPieu_Terrain_Penetro
                         ' Catch below.
                         LgMotsCle = TableData(1).Substring(0, 1)
                         If LgMotsCle = "p" Then
-                            SwitchCote = 1
+                            Section = 1
 
-                            codeDeSortie = False
+                            LigneDeDonnees = False
                             SsChamp = 4
 
                         Else
                             If LgMotsCle = "l" Then
-                                SwitchCote = 2
-                                codeDeSortie = False
+                                Section = 2
+                                LigneDeDonnees = False
                                 SsChamp = 15
                             Else
-                                codeDeSortie = True
+                                LigneDeDonnees = True
                             End If
                         End If
 
                         ' Donnée valeur pénétromètrique
-                        If codeDeSortie Then
-                            ' SwitchCote keeps the last section seen until the next header. Before
+                        If LigneDeDonnees Then
+                            ' Section keeps the last section seen until the next header. Before
                             ' any "p" or "l" line it is 0, so data lines placed there match no
                             ' case and are ignored.
-                            Select Case SwitchCote
+                            Select Case Section
                                 Case 1 ' Valeur du pénétromètre
                                     If TableData.Length < 4 Then
                                         Select Case TableData.Length
@@ -294,9 +290,9 @@ Partial Public Class frmPieu_Terrain_Penetro
                                         Exit Do
                                     Else
 
-                                        Dim SondageManuel As New clsValPenetro
+                                        Dim Mesure As New clsValPenetro
 
-                                        With SondageManuel
+                                        With Mesure
                                             ' Zh
                                             Call Gestion_CelluleDbl(TableData(1), Verif)
                                             ' Gestion_CelluleDbl has already left Verif False on
@@ -362,7 +358,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                                             End If
                                             .b = CType(TableData(4), Double)
                                         End With
-                                        SondPenetro.MesurePenetro.Add(SondageManuel)
+                                        SondPenetro.MesurePenetro.Add(Mesure)
                                     End If
                                     SsChamp = 4
                                 Case 2
@@ -469,10 +465,10 @@ Partial Public Class frmPieu_Terrain_Penetro
 
             ' Model 4 keeps a single survey, so the list is replaced by the one just read.
             Select Case Aff.ModeleCalcul
-                Case 4
+                Case ModeleCalcul_PieuTerrain_Penetro.TerrainModele_Penetrometre
                     SondagePenetro.Clear()
                     SondagePenetro.Add(SondPenetro)
-                Case 5
+                Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre
                     ' Throws if the label does not hold an integer; the Catch below then reports
                     ' it and sets Verif to False.
                     Dim NbreSondages As Integer = CType(LblSondagesNB.Text, Integer)
@@ -516,7 +512,6 @@ Partial Public Class frmPieu_Terrain_Penetro
             If Aff.FileName = String.Empty Then
                 Dim Msg1 As String = "Validez le nom de l'affaire"
                 Dim Msg2 As String = "Calcul de la portance de pieux par la méthode pénétrométrique"
-                Dim Msg3 As String = "Exemple 1"
                 Dim Demande As New InputBox
                 Demande.Text = Msg2
                 Demande.Lbl.Text = Msg1
@@ -527,9 +522,7 @@ Partial Public Class frmPieu_Terrain_Penetro
                 ' An empty name confirmed with OK stops the save with a message, while Cancel
                 ' stops it silently.
                 If String.IsNullOrEmpty(NvFile) And Demande.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim MessageOut As String = String.Empty
-                    MessageOut = "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée."
-                    MessageBox.Show("Erreur:" + System.Environment.NewLine + MessageOut, Msg2, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Erreur:" + System.Environment.NewLine + "Aucun nom de répertoire de sauvegarde n'a été indiqué. Aucune sauvegarde n'a été effectuée.", Msg2, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Demande.Dispose()
                     Exit Sub
                 ElseIf Demande.DialogResult = Windows.Forms.DialogResult.Cancel Then
@@ -542,8 +535,8 @@ Partial Public Class frmPieu_Terrain_Penetro
                 Aff.FileName = NvFile
                 ' The folders are checked before the path is built, so a missing data or result
                 ' folder falls back to the current directory.
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = System.IO.Directory.GetCurrentDirectory().ToString()
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = System.IO.Directory.GetCurrentDirectory().ToString()
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = System.IO.Directory.GetCurrentDirectory()
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = System.IO.Directory.GetCurrentDirectory()
                 ' Turns the bare name into a full path, e.g. data folder "C:\Etudes" and name
                 ' "Pont" give "C:\Etudes\Pont.txt".
                 Aff.FileName = Aff.msgData + "\" + Aff.FileName + ".txt"
