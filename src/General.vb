@@ -24,11 +24,11 @@ Module General
     ''' Replaces slashes, spaces and colons with underscores, so "day/month/year hh:mm:ss" becomes
     ''' "day_month_year_hh_mm_ss". The caller's string is unchanged, since it is passed ByVal.
     ''' </summary>
-    Public Function Mise_en_Forme_date(ByVal Toto As String) As String
-        Toto = Toto.Replace("/", "_")
-        Toto = Toto.Replace(" ", "_")
-        Toto = Toto.Replace(":", "_")
-        Return Toto
+    Public Function Mise_en_Forme_date(ByVal TexteDate As String) As String
+        TexteDate = TexteDate.Replace("/", "_")
+        TexteDate = TexteDate.Replace(" ", "_")
+        TexteDate = TexteDate.Replace(":", "_")
+        Return TexteDate
     End Function
 
     '***************************************************************************************************************************
@@ -274,7 +274,7 @@ Module General
         Dim strLine As String
         ' Index 0 is never filled, because LectureGen stores fields from index 1. Two further
         ' slots are needed for the i_result and i_data line.
-        Dim toto(2) As String
+        Dim Champs(2) As String
         Try
             objReader = System.IO.File.OpenText(filename)
             strLine = objReader.ReadLine()
@@ -295,25 +295,25 @@ Module General
             Aff.msgData = strLine
 
             strLine = objReader.ReadLine()
-            ' A line "1 1" gives toto(1) = "1" and toto(2) = "1". A value that is not an integer
+            ' A line "1 1" gives Champs(1) = "1" and Champs(2) = "1". A value that is not an integer
             ' makes CType throw, which lands in the Catch with Verif False.
-            LectureGen(strLine, toto, Verif, 2)
+            LectureGen(strLine, Champs, Verif, 2)
             If Verif = False Then
                 objReader.Close()
                 Exit Sub
             End If
-            Aff.i_result = CType(toto(1), Integer)
-            Aff.i_data = CType(toto(2), Integer)
+            Aff.i_result = CType(Champs(1), Integer)
+            Aff.i_data = CType(Champs(2), Integer)
 
             ' The first of these two reads is the section title and is skipped.
             strLine = objReader.ReadLine()
             strLine = objReader.ReadLine()
-            LectureGen(strLine, toto, Verif, 1)
+            LectureGen(strLine, Champs, Verif, 1)
             If Verif = False Then
                 objReader.Close()
                 Exit Sub
             End If
-            Aff.Editeur = CType(toto(1), Integer)
+            Aff.Editeur = CType(Champs(1), Integer)
 
         Catch Ex As Exception
             MessageBox.Show("Erreur lors de la lecture du fichier: " & _
@@ -371,24 +371,24 @@ Module General
     End Sub
     ''' <summary>
     ''' Lowercases and trims the line, splits it on single spaces and stores the non-empty pieces in
-    ''' titi from index 1 upward, with commas turned into points. titi must have at least Limite + 1
+    ''' Champs from index 1 upward, with commas turned into points. Champs must have at least Limite + 1
     ''' slots. On an error it shows a message and sets Verif False; it never sets Verif True.
     ''' </summary>
-    Public Sub LectureGen(ByVal toto As String, ByRef titi() As String, ByRef Verif As Boolean, Optional ByVal Limite As Integer = 2)
-        toto = toto.ToLower
-        toto = toto.Trim(" "c, ","c, ";"c, "_"c, ":"c)
+    Public Sub LectureGen(ByVal Ligne As String, ByRef Champs() As String, ByRef Verif As Boolean, Optional ByVal Limite As Integer = 2)
+        Ligne = Ligne.ToLower
+        Ligne = Ligne.Trim(" "c, ","c, ";"c, "_"c, ":"c)
         Dim i, j As Integer
-        Dim lol() As String
+        Dim Morceaux() As String
         Dim typesol As String
-        lol = toto.Split(" "c)
+        Morceaux = Ligne.Split(" "c)
         ' Pieces are counted before empty ones are dropped, so a doubled space counts as an extra
         ' piece. With Limite 1, extra words are accepted only when the first word starts with p or
         ' l, and then only that first word is stored. Any other overflow is an error. Trim has
-        ' removed leading spaces, so lol(0) is never empty here.
-        If lol.Length > Limite Then
+        ' removed leading spaces, so Morceaux(0) is never empty here.
+        If Morceaux.Length > Limite Then
             If Limite = 1 Then
                 typesol = String.Empty
-                typesol = lol(0).Substring(0, 1)
+                typesol = Morceaux(0).Substring(0, 1)
                 If typesol <> "p" And typesol <> "l" Then
                     MessageBox.Show("Erreur lors de la lecture du fichier: " & _
                                 Environment.NewLine & "Le mot-clé Pressiométrique ou lithologique n'a pas été indiqué.", _
@@ -398,11 +398,11 @@ Module General
                     Exit Sub
                 Else
                     'Le premier mot-clé est bien "p" ou "l".
-                    titi(1) = lol(0)
+                    Champs(1) = Morceaux(0)
                 End If
 
             Else
-                MessageBox.Show("Erreur lors de la lecture du fichier sur la ligne " & toto.ToString & " : " & _
+                MessageBox.Show("Erreur lors de la lecture du fichier sur la ligne " & Ligne.ToString & " : " & _
                                 Environment.NewLine & "Le nombre de chaines de caractères excède la limite indiquée.", _
                                 "Sous-Module de lecture fichier texte LectureGen()", MessageBoxButtons.OK, _
                                 MessageBoxIcon.Information)
@@ -412,15 +412,15 @@ Module General
         Else
             j = 0
             ' j advances only on non-empty pieces, so stored fields stay contiguous from index 1.
-            ' An empty line gives one empty piece, so nothing is written and titi keeps what the
+            ' An empty line gives one empty piece, so nothing is written and Champs keeps what the
             ' previous call stored.
-            For i = 1 To lol.Length
+            For i = 1 To Morceaux.Length
                 j = j + 1
-                If lol(i - 1) = "" Then
+                If Morceaux(i - 1) = "" Then
                     j = j - 1
                 Else
-                    titi(j) = lol(i - 1)
-                    titi(j) = titi(j).Replace(",", ".")
+                    Champs(j) = Morceaux(i - 1)
+                    Champs(j) = Champs(j).Replace(",", ".")
                 End If
             Next
         End If
@@ -431,13 +431,13 @@ Module General
     ''' gives Racine "dir\sub" and NomFichier "\f.txt". With no separator, LastIndexOfAny returns -1,
     ''' Substring throws and Verif is set False. Verif is never set True.
     ''' </summary>
-    Public Sub Lecture_chaine_Racine(ByRef toto As String, ByRef Racine As String, ByRef NomFichier As String, ByRef Verif As Boolean)
+    Public Sub Lecture_chaine_Racine(ByRef Chemin As String, ByRef Racine As String, ByRef NomFichier As String, ByRef Verif As Boolean)
         Try
-            toto.Trim(" "c, ","c, ";"c, "_"c, ":"c)
-            Racine = toto.Substring(0, toto.LastIndexOfAny("\/".ToCharArray))
-            NomFichier = toto.Substring(toto.LastIndexOfAny("\/".ToCharArray))
+            Chemin.Trim(" "c, ","c, ";"c, "_"c, ":"c)
+            Racine = Chemin.Substring(0, Chemin.LastIndexOfAny("\/".ToCharArray))
+            NomFichier = Chemin.Substring(Chemin.LastIndexOfAny("\/".ToCharArray))
         Catch ex As Exception
-            MessageBox.Show("Erreur lors de la lecture de la chaine " & toto.ToString() & _
+            MessageBox.Show("Erreur lors de la lecture de la chaine " & Chemin.ToString() & _
                            Environment.NewLine & ex.Message & ex.StackTrace, "Module Lecture_Chaine", MessageBoxButtons.OK, _
                            MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             Verif = False
@@ -459,19 +459,19 @@ Module General
         End With
     End Sub
     ''' <summary>
-    ''' Normalises toto in place: lowercased, trimmed, commas turned into points. Verif is set False
+    ''' Normalises Saisie in place: lowercased, trimmed, commas turned into points. Verif is set False
     ''' if the result does not parse as a Double under the current culture. Verif is never set True,
     ''' and the parsed value is not returned.
     ''' </summary>
-    Public Sub Gestion_CelluleDbl(ByRef toto As String, ByRef Verif As Boolean)
-        toto = toto.ToLower
+    Public Sub Gestion_CelluleDbl(ByRef Saisie As String, ByRef Verif As Boolean)
+        Saisie = Saisie.ToLower
 
-        toto = toto.Trim(" "c, ","c, ";"c, "_"c, ":"c)
+        Saisie = Saisie.Trim(" "c, ","c, ";"c, "_"c, ":"c)
 
-        toto = toto.Replace(",", ".")
+        Saisie = Saisie.Replace(",", ".")
         Dim valeur_double As Double
         Dim blnResult As Boolean
-        blnResult = Double.TryParse(toto, valeur_double)
+        blnResult = Double.TryParse(Saisie, valeur_double)
         If blnResult = False Then
             Verif = False
             Exit Sub
@@ -486,7 +486,7 @@ Module General
     Public Sub Pieux_Ecriture_Hypothese_Note_de_calcul(ByRef rtf As To_Rtf.RtfAnsiTextWriter)
         'déclaration des variables
         Dim flag As Boolean = True
-        Dim lol As String 'procédure technique de mise en oeuvre
+        Dim Texte As String 'procédure technique de mise en oeuvre
         ' The group opened here is closed only at the end. An exception from the unguarded
         ' indexing further down leaves this method with the group still open.
         rtf.WriteStartGroup()
@@ -512,8 +512,8 @@ Module General
         rtf.WriteString("Note de calcul du : ")
         ' DateTime.Now is converted to text with the current culture before its slashes, spaces
         ' and colons become underscores.
-        lol = Mise_en_Forme_date(System.DateTime.Now)
-        rtf.WriteString(lol)
+        Texte = Mise_en_Forme_date(System.DateTime.Now)
+        rtf.WriteString(Texte)
         rtf.NewLine()
         rtf.WriteString("Rédacteur : " & Aff.Redacteur)
         rtf.NewLine()
@@ -547,29 +547,29 @@ Module General
             Case Is = 1,
                         2,
                         4
-                lol = "Modèle de terrain."
+                Texte = "Modèle de terrain."
             Case Is = 3,
                         5 ' demande de calcul Pieu Modèle et pénétrométrique
-                lol = "Pieu Modèle."
+                Texte = "Pieu Modèle."
         End Select
-        rtf.WriteString("La capacité portante des fondations profondes est déterminée selon la Procédure " & lol)
+        rtf.WriteString("La capacité portante des fondations profondes est déterminée selon la Procédure " & Texte)
         rtf.NewLine()
         Select Case Aff.ModeleCalcul
             Case Is = 1 'demande de calcul et pressio modèle
-                lol = "Le Modèle géologique de terrain pour la détermination des valeurs pressiométriques et lithologiques caractéristiques a été déterminé par le Géotechnicien et figure dans son rapport."
+                Texte = "Le Modèle géologique de terrain pour la détermination des valeurs pressiométriques et lithologiques caractéristiques a été déterminé par le Géotechnicien et figure dans son rapport."
                 rtf.NewLine()
             Case Is = 2
-                lol = "Les valeurs pressiométriques et lithologiques du sondage situé à moins de 5 m du point d'implantation du pieu figurent dans le rapport du Géotechnicien et font valeurs caractéristiques au sens de la norme."
+                Texte = "Les valeurs pressiométriques et lithologiques du sondage situé à moins de 5 m du point d'implantation du pieu figurent dans le rapport du Géotechnicien et font valeurs caractéristiques au sens de la norme."
                 rtf.NewLine()
             Case Is = 3 ' demande de calcul Pieu Modèle et pressiométrique
-                lol = "Les valeurs pressiométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
+                Texte = "Les valeurs pressiométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
                 rtf.NewLine()
             Case Is = 4,
                         5 ' demande de calcul Pieu Modèle et pénétrométrique
-                lol = "Les valeurs pénétrométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
+                Texte = "Les valeurs pénétrométriques et lithologiques des sondages figurent dans le rapport du Géotechnicien."
                 rtf.NewLine()
         End Select
-        rtf.WriteString(lol)
+        rtf.WriteString(Texte)
         rtf.NewLine()
         rtf.WriteString("Selon l'annexe nationale à l'EC7-1, l'approche de calcul 2 a été adoptée dans le cadre de cette note de calcul.")
         rtf.NewLine()
@@ -884,11 +884,11 @@ Module General
                             My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         End Using
                     Catch ex As Exception
-                        lol = String.Empty
-                        lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
+                        Texte = String.Empty
+                        Texte = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
                             Environment.NewLine & "Erreur: " & ex.Message & ex.StackTrace & Environment.NewLine & _
                             "Note de calcul sans image"
-                        MessageBox.Show(lol, "Jalreza: Affichage_Sol_ModeleTerrain_Pressiometrique", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(Texte, "Jalreza: Affichage_Sol_ModeleTerrain_Pressiometrique", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         rtf.WriteString("La note de calcul n'a pas pu afficher les courbes des sondages pressiométriques du relevé Modèle de terrain.")
                         rtf.NewLine()
                     End Try
@@ -933,11 +933,11 @@ Module General
                             My.Computer.FileSystem.DeleteFile(Path.Combine(Directory.GetCurrentDirectory, "test1.bmp"))
                         End Using
                     Catch ex As Exception
-                        lol = String.Empty
-                        lol = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
+                        Texte = String.Empty
+                        Texte = "Le logiciel n'a pas pu charger l'image des diagrammes des sondages pressiométriques." & _
                             Environment.NewLine & "Erreur: " & ex.Message & ex.StackTrace & Environment.NewLine & _
                             "Note de calcul sans image"
-                        MessageBox.Show(lol, "Jalreza: Affichage_Sol_ModeleTerrain_Pressiometrique", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(Texte, "Jalreza: Affichage_Sol_ModeleTerrain_Pressiometrique", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         rtf.WriteString("La note de calcul n'a pas pu afficher les courbes des sondages pressiométriques du relevé Modèle de terrain.")
                         rtf.NewLine()
                     End Try
