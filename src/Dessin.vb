@@ -10,13 +10,13 @@ Module Dessin
 
         Dim Fonte As New Font("Times New Roman", 8)
         Dim FonteTit As New Font("Times New Roman", 12)
-        Dim FonteFraa12 As New Font("Times New Roman", 10)
-        Dim SolFraa12 As New SolidBrush(Color.Black)
+        Dim FonteSousTitre As New Font("Times New Roman", 10)
+        Dim PinceauNoir As New SolidBrush(Color.Black)
         Dim Stylo As New Pen(Color.Black, 1)
         Dim StyloRouge As New Pen(Color.Red, 1)
-        Dim StyloRed As New Pen(Color.Black, 1)
-        Dim Style_Trait_Orange As New Pen(Color.Black, 1)
-        Style_Trait_Orange.DashStyle = DashStyle.Dot
+        Dim StyloEpais As New Pen(Color.Black, 1)
+        Dim StyloPointille As New Pen(Color.Black, 1)
+        StyloPointille.DashStyle = DashStyle.Dot
         Dim size As SizeF
         Dim Libelle As String = String.Empty
         Dim Origine_X As Integer
@@ -93,7 +93,7 @@ Module Dessin
             ' 12.
             Case 1
 
-                StyloRed = New Pen(Color.Black, 2.0)
+                StyloEpais = New Pen(Color.Black, 2.0)
                 FonteTit = New Font("Times New Roman", 16, FontStyle.Bold)
 
                 Origine_X = 12
@@ -112,7 +112,7 @@ Module Dessin
 
             Case 2
 
-                StyloRed = New Pen(Color.Black, 2.0)
+                StyloEpais = New Pen(Color.Black, 2.0)
                 FonteTit = New Font("Times New Roman", 12, FontStyle.Bold)
 
                 Origine_X = 12
@@ -131,7 +131,7 @@ Module Dessin
 
                 ' The thumbnail uses a hairline pen and about a third of the print dimensions.
                 Stylo = New Pen(Color.Black, 0.2)
-                StyloRed = New Pen(Color.Black, 1.0)
+                StyloEpais = New Pen(Color.Black, 1.0)
                 FonteTit = New Font("Times New Roman", 12, FontStyle.Bold)
 
                 Origine_X = 10
@@ -161,54 +161,54 @@ Module Dessin
         ' Titre
         Libelle = "OPERATION : " + Aff.Chantier
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
         Libelle = "Rédacteur : " + Aff.Redacteur
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
         ' A fixed French culture keeps the date in day-month order whatever the machine settings.
         Dim providerFR As New System.Globalization.CultureInfo("fr-FR")
         Libelle = "Date : " + Now.ToString(providerFR)
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Largeur_Litho - 2 * size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Largeur_Litho - 2 * size.Height)
         ' Nom_Sondage
         Select Case Aff.ModeleCalcul
             Case 1
                 Libelle = "SONDAGE PRESSIOMETRIQUE"
-                size = g.MeasureString(Libelle, FonteFraa12)
-                g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+                size = g.MeasureString(Libelle, FonteSousTitre)
+                g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
                 Libelle = "Réalisé conformément à la norme NF P94-110"
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
 
             Case 2
                 Libelle = "SONDAGE PRESSIOMETRIQUE"
-                size = g.MeasureString(Libelle, FonteFraa12)
-                g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+                size = g.MeasureString(Libelle, FonteSousTitre)
+                g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
                 Libelle = "Réalisé conformément à la norme NF P94-110"
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
         End Select
 
         ' Normes
         Select Case Aff.ModeleCalcul
             Case 1
                 Libelle = "Procédure Modèle de terrain"
-                size = g.MeasureString(Libelle, FonteFraa12)
-                g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+                size = g.MeasureString(Libelle, FonteSousTitre)
+                g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
                 Libelle = "Suivant valeurs caractéristiques"
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
             Case 2
                 Libelle = "Procédure Modèle de terrain"
-                size = g.MeasureString(Libelle, FonteFraa12)
-                g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+                size = g.MeasureString(Libelle, FonteSousTitre)
+                g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
                 Libelle = "Sondage à moins de 5 m de l'implantation"
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + 4 * size.Height)
             Case 3
                 Libelle = "Procédure Pieu Modèle"
-                size = g.MeasureString(Libelle, FonteFraa12)
-                g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
+                size = g.MeasureString(Libelle, FonteSousTitre)
+                g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + size.Height)
             Case 4
             Case 5
         End Select
@@ -280,64 +280,64 @@ Module Dessin
         size = g.MeasureString(Libelle, FonteTit)
         ' Two-line titles: the first line ends at the cell's mid-height, and the second starts
         ' half a line below it.
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         Libelle = "(m)"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
         g.DrawLine(Stylo, Origine_X, Origine_Y + Hauteur_Titre, Origine_X + Largeur_Prof, Origine_Y + Hauteur_Titre)
 
         ' Eau
         g.DrawRectangle(Stylo, Origine_X + Largeur_Prof, Origine_Y, Largeur_Prof, Hauteur_Titre)
         Libelle = "Niveau"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         Libelle = "d'eau"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
         g.DrawLine(Stylo, Origine_X + Largeur_Prof, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof, Origine_Y + Hauteur_Titre)
 
         ' Case Lithologie
         g.DrawRectangle(Stylo, Origine_X + 2 * Largeur_Prof, Origine_Y, Largeur_Litho, Hauteur_Titre)
         Libelle = "Lithologie"
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height / 2)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height / 2)
         g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof + Largeur_Litho, Origine_Y + Hauteur_Titre)
 
         ' Em
         g.DrawRectangle(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho, Origine_Y, Largeur_Colonne_val, Hauteur_Titre)
         Libelle = "Em"
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         Libelle = "(MPa)"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
         g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val, Origine_Y + Hauteur_Titre)
 
         ' Pf
         g.DrawRectangle(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val, Origine_Y, Largeur_Colonne_val, Hauteur_Titre)
         Libelle = "Pf*"
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         Libelle = "(MPa)"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
         g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val, Origine_Y + Hauteur_Titre)
 
         ' Pl
         g.DrawRectangle(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val, Origine_Y, Largeur_Colonne_val, Hauteur_Titre)
         Libelle = "Pl*"
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         Libelle = "(MPa)"
-        size = g.MeasureString(Libelle, FonteFraa12)
-        g.DrawString(Libelle, FonteFraa12, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
+        size = g.MeasureString(Libelle, FonteSousTitre)
+        g.DrawString(Libelle, FonteSousTitre, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 + size.Height / 2)
         g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val, Origine_Y + Hauteur_Titre)
 
         ' Rapport
         g.DrawRectangle(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val, Origine_Y, Largeur_Colonne_val, Hauteur_Titre)
         Libelle = "Em/Pl*"
         size = g.MeasureString(Libelle, FonteTit)
-        g.DrawString(Libelle, FonteTit, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
+        g.DrawString(Libelle, FonteTit, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val + Largeur_Colonne_val / 2 - size.Width / 2, Origine_Y + Hauteur_Titre / 2 - size.Height)
         g.DrawLine(Stylo, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val, Origine_Y + Hauteur_Titre, Origine_X + 2 * Largeur_Prof + Largeur_Litho + 4 * Largeur_Colonne_val, Origine_Y + Hauteur_Titre)
 
         ' From here every depth z maps to y = Origine_Y + Pas × z. E.g. Pas 50 and 3.2 m give 160
@@ -351,7 +351,7 @@ Module Dessin
             i = 0
             Libelle = i.ToString("0")
             size = g.MeasureString(Libelle, Fonte)
-            g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Prof - Hauteur_Prof - size.Width, Origine_Y + size.Height / 2)
+            g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Prof - Hauteur_Prof - size.Width, Origine_Y + size.Height / 2)
 
             i = 1
             ' Ticks are drawn at whole metres strictly below the base of the last layer. E.g. a
@@ -361,7 +361,7 @@ Module Dessin
                 g.DrawLine(Stylo, Origine_X + Largeur_Prof, CSng(Origine_Y + Pas * i), Origine_X + Largeur_Prof - Hauteur_Prof, CSng(Origine_Y + Pas * i))
                 Libelle = i.ToString("#")
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Prof - Hauteur_Prof - size.Width, Origine_Y + Pas * i - size.Height / 2)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Prof - Hauteur_Prof - size.Width, Origine_Y + Pas * i - size.Height / 2)
                 i += 1
             Loop While i < .Item(.Count - 1).Zbase
 
@@ -372,7 +372,7 @@ Module Dessin
                 Cumule = .Item(i).Ztoit
                 Libelle = .Item(i).Ztoit.ToString("#0.00") + " m"
                 size = g.MeasureString(Libelle, Fonte)
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X, Origine_Y + Pas * Cumule - size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X, Origine_Y + Pas * Cumule - size.Height)
                 g.DrawLine(Stylo, Origine_X, CSng(Origine_Y + Pas * Cumule), Origine_X + Largeur_Prof, CSng(Origine_Y + Pas * Cumule))
             Next
         End With
@@ -387,7 +387,7 @@ Module Dessin
                 Libelle = .Zeau.ToString("#0.00") + " m"
                 size = g.MeasureString(Libelle, Fonte)
                 ' The label is centred in the water column, just above the level line.
-                g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Pas * .Zeau - size.Height)
+                g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + Largeur_Prof + Largeur_Prof / 2 - size.Width / 2, Origine_Y + Pas * .Zeau - size.Height)
                 g.DrawLine(Stylo, Origine_X + Largeur_Prof, CSng(Origine_Y + Pas * .Zeau), Origine_X + 2 * Largeur_Prof, CSng(Origine_Y + Pas * .Zeau))
                 g.DrawLine(Stylo, Origine_X + Largeur_Prof + Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + Hauteur_Prof), Origine_X + 2 * Largeur_Prof - Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + Hauteur_Prof))
                 g.DrawLine(Stylo, Origine_X + Largeur_Prof + 2 * Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof), Origine_X + 2 * Largeur_Prof - 2 * Hauteur_Prof, CSng(Origine_Y + Pas * .Zeau + 2 * Hauteur_Prof))
@@ -422,12 +422,12 @@ Module Dessin
 
                         ' The first half sits above the layer's mid-depth and the second half
                         ' below it.
-                        g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 - size.Height / 2)
                         Libelle = Lib02
                         size = g.MeasureString(Libelle, Fonte)
-                        g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 + size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 + size.Height / 2)
                     Else
-                        g.DrawString(Libelle, Fonte, SolFraa12, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Origine_X + 2 * Largeur_Prof + Largeur_Rupture, Origine_Y + Pas * Cumule + Pas * (.Zbase - .Ztoit) / 2 - size.Height / 2)
                     End If
 
                     Image_Square = My.Resources.aide
@@ -480,17 +480,17 @@ Module Dessin
             g.DrawLine(Stylo, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Hauteur_Prof, CSng(Origine_Y + Pas * i))
             ' The dotted grid line runs from the axis to the column's right edge (Espace_Val -
             ' Largeur_Indent + Largeur_Colonne_val).
-            g.DrawLine(Style_Trait_Orange, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
+            g.DrawLine(StyloPointille, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
             Libelle = i.ToString("#")
             size = g.MeasureString(Libelle, Fonte)
-            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
+            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
             i += 1
         Loop While i < SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase
 
         ' Zéro
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val, Origine_Y - size.Height)
         ' The value axis runs from depth 0 to the base of the last layer.
         g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
@@ -514,9 +514,9 @@ Module Dessin
                         ' it is drawn ending at the point instead. On screen the Em column edge is
                         ' Origine_X + 364.
                         If (Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val Then
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         Else
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         End If
                     Next i
                     ' Dessin du dernier point
@@ -526,9 +526,9 @@ Module Dessin
                     size = g.MeasureString(Libelle, Fonte)
 
                     If (Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val Then
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     Else
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Em * .Item(i).Em, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     End If
                 End With
 
@@ -540,17 +540,17 @@ Module Dessin
         Espace_Val = Origine_X + 2 * Largeur_Prof + Largeur_Litho + Largeur_Colonne_val + Largeur_Indent
         Do
             g.DrawLine(Stylo, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Hauteur_Prof, CSng(Origine_Y + Pas * i))
-            g.DrawLine(Style_Trait_Orange, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
+            g.DrawLine(StyloPointille, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
             Libelle = i.ToString("#")
             size = g.MeasureString(Libelle, Fonte)
-            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
+            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
             i += 1
         Loop While i < SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase
 
         ' Zéro
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val, Origine_Y - size.Height)
         g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
@@ -567,9 +567,9 @@ Module Dessin
                         size = g.MeasureString(Libelle, Fonte)
 
                         If (Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val Then
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         Else
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         End If
                     Next i
                     ' Dessin du dernier point
@@ -579,9 +579,9 @@ Module Dessin
                     size = g.MeasureString(Libelle, Fonte)
 
                     If (Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val Then
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     Else
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pf * .Item(i).Pf, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     End If
                 End With
 
@@ -593,17 +593,17 @@ Module Dessin
         Espace_Val = Origine_X + 2 * Largeur_Prof + Largeur_Litho + 2 * Largeur_Colonne_val + Largeur_Indent
         Do
             g.DrawLine(Stylo, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Hauteur_Prof, CSng(Origine_Y + Pas * i))
-            g.DrawLine(Style_Trait_Orange, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
+            g.DrawLine(StyloPointille, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
             Libelle = i.ToString("#")
             size = g.MeasureString(Libelle, Fonte)
-            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
+            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
             i += 1
         Loop While i < SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase
 
         ' Zéro
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val, Origine_Y - size.Height)
         g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
@@ -625,9 +625,9 @@ Module Dessin
                         size = g.MeasureString(Libelle, Fonte)
 
                         If (Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val Then
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Ztoit - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Ztoit - size.Height / 2)
                         Else
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Ztoit - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Ztoit - size.Height / 2)
                         End If
 
                     Next
@@ -643,9 +643,9 @@ Module Dessin
                         size = g.MeasureString(Libelle, Fonte)
 
                         If (Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val Then
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         Else
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         End If
 
                     Next i
@@ -656,9 +656,9 @@ Module Dessin
                     size = g.MeasureString(Libelle, Fonte)
 
                     If (Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val Then
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     Else
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Pl * .Item(i).Pl, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     End If
                 End With
 
@@ -670,17 +670,17 @@ Module Dessin
         Espace_Val = Origine_X + 2 * Largeur_Prof + Largeur_Litho + 3 * Largeur_Colonne_val + Largeur_Indent
         Do
             g.DrawLine(Stylo, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Hauteur_Prof, CSng(Origine_Y + Pas * i))
-            g.DrawLine(Style_Trait_Orange, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
+            g.DrawLine(StyloPointille, Espace_Val, CSng(Origine_Y + Pas * i), Espace_Val - Largeur_Indent + Largeur_Colonne_val, CSng(Origine_Y + Pas * i))
             Libelle = i.ToString("#")
             size = g.MeasureString(Libelle, Fonte)
-            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
+            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val - size.Width, Origine_Y + Pas * i - size.Height)
             i += 1
         Loop While i < SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase
 
         ' Zéro
         Libelle = "0"
         size = g.MeasureString(Libelle, Fonte)
-        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val, Origine_Y - size.Height)
+        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val, Origine_Y - size.Height)
         g.DrawLine(Stylo, Espace_Val, Origine_Y, Espace_Val, CSng(Origine_Y + Pas * SondageModele.Lithologie.Item(SondageModele.Lithologie.Count - 1).Zbase))
 
         Select Case Aff.ModeleCalcul
@@ -699,9 +699,9 @@ Module Dessin
                         size = g.MeasureString(Libelle, Fonte)
 
                         If (Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl)) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 4 * Largeur_Colonne_val Then
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         Else
-                            g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl), Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                            g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl), Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                         End If
 
                     Next i
@@ -712,9 +712,9 @@ Module Dessin
                     size = g.MeasureString(Libelle, Fonte)
 
                     If (Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl)) + size.Width > Origine_X + 2 * Largeur_Prof + Largeur_Litho + 4 * Largeur_Colonne_val Then
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl) - size.Width, Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     Else
-                        g.DrawString(Libelle, Fonte, SolFraa12, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl), Origine_Y + Pas * .Item(i).Z - size.Height / 2)
+                        g.DrawString(Libelle, Fonte, PinceauNoir, Espace_Val + Rayon / 2 + Pas_Rap * (.Item(i).Em / .Item(i).Pl), Origine_Y + Pas * .Item(i).Z - size.Height / 2)
                     End If
                 End With
 
