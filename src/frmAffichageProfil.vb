@@ -53,13 +53,13 @@ Public Class frmAffichageProfil
         Dim g As Graphics = e.Graphics
         ' With the unit set to millimetres, the sheet size below is 297 × 210 mm.
         g.PageUnit = GraphicsUnit.Millimeter
-        Dim Hauteurfeuille As Integer
         Dim Largeurfeuille As Integer
+        Dim Hauteurfeuille As Integer
 
         pdoc.DefaultPageSettings.Landscape = False
-        Largeurfeuille = 297
-        Hauteurfeuille = 210
-        Dessin_Litho_Pressio(g, 3, Hauteurfeuille, Largeurfeuille, True)
+        Hauteurfeuille = 297
+        Largeurfeuille = 210
+        Dessin_Litho_Pressio(g, 3, Largeurfeuille, Hauteurfeuille, True)
     End Sub
 
 End Class
