@@ -659,11 +659,11 @@ Public Class clsPieux
     ''' The value is turned into text and parsed as True or False.
     ''' </summary>
     Private Function IsBoolean(ByVal Expression As Object) As Boolean
-        Dim isNum As Boolean
-        Dim retNum As Boolean
+        Dim isBool As Boolean
+        Dim retBool As Boolean
 
-        isNum = Boolean.TryParse(Convert.ToString(Expression), retNum)
-        Return isNum
+        isBool = Boolean.TryParse(Convert.ToString(Expression), retBool)
+        Return isBool
     End Function
 
 End Class

@@ -138,7 +138,7 @@ Public Class frmConfig
     Private Sub BtnSauvegarde_Click(sender As Object, e As EventArgs) Handles BtnSauvegarde.Click
 
         Dim Verification As Boolean = True
-        Dim Chaine_valeurs_cfg As String = Directory.GetCurrentDirectory().ToString & "\cfg_CalculetteJalreZa.ini"
+        Dim FileCfg As String = Directory.GetCurrentDirectory().ToString & "\cfg_CalculetteJalreZa.ini"
 
         'Vérification de la lecture des données renseignées dans le formulaire
         Lecture(Verification)
@@ -149,7 +149,7 @@ Public Class frmConfig
         End If
 
         'Vérifcation de l'écriture dans le fichier INI des données renseignés dans le formulaire
-        Ecriture_fichier_Cfg_Ini(Chaine_valeurs_cfg, Verification)
+        Ecriture_fichier_Cfg_Ini(FileCfg, Verification)
 
         If Verification = False Then
 
