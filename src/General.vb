@@ -227,7 +227,7 @@ Module General
                 ep1.SetError(e, "le champ n'a pas été renseigné!!")
                 flag = False
             ElseIf e.Text <> "" Then
-                strValue = System.Convert.ToString(e.Text)
+                strValue = e.Text
                 strValue = strValue.Trim(" "c)
 
                 ' Only AllowLeadingSign and AllowDecimalPoint are set; adding these two distinct
