@@ -2,7 +2,7 @@ Partial Class frmPieu_Terrain_Penetro
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents LblLithologie As Label
-    Friend WithEvents LblPressio As Label
+    Friend WithEvents LblPenetro As Label
     Friend WithEvents DgvCoucheModTerrain As DataGridView
     Friend WithEvents BtnHlpCote As Button
     Friend WithEvents BtnSauvegarder As Button
@@ -46,9 +46,9 @@ Partial Class frmPieu_Terrain_Penetro
     Friend WithEvents ChkbPeneAvecJupePieuModele As CheckBox
     Friend WithEvents ChkbPeneAvecJupeModTerrain As CheckBox
     Friend WithEvents Col_Z As DataGridViewTextBoxColumn
-    Friend WithEvents Col_Em As DataGridViewTextBoxColumn
-    Friend WithEvents Col_Pf As DataGridViewTextBoxColumn
-    Friend WithEvents Col_Pl As DataGridViewTextBoxColumn
+    Friend WithEvents Col_Zbas As DataGridViewTextBoxColumn
+    Friend WithEvents Col_a As DataGridViewTextBoxColumn
+    Friend WithEvents Col_b As DataGridViewTextBoxColumn
     Friend WithEvents BtnHlpConeJupeModPieuModel As Button
     Friend WithEvents BtnHlpConeJupeModTerrain As Button
     Friend WithEvents DataGridViewTextBoxColumn7 As DataGridViewTextBoxColumn

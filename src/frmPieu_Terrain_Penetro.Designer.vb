@@ -144,12 +144,12 @@ Partial Class frmPieu_Terrain_Penetro
         Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DataGridViewComboBoxColumn1 = New System.Windows.Forms.DataGridViewComboBoxColumn()
         Me.LblLithologie = New System.Windows.Forms.Label()
-        Me.LblPressio = New System.Windows.Forms.Label()
+        Me.LblPenetro = New System.Windows.Forms.Label()
         Me.DgvCoucheModTerrain = New System.Windows.Forms.DataGridView()
         Me.Col_Z = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Col_Em = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Col_Pf = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Col_Pl = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Zbas = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_a = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_b = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.EP1 = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.BtnCalcul = New System.Windows.Forms.Button()
@@ -1379,7 +1379,7 @@ Partial Class frmPieu_Terrain_Penetro
         Me.SondageProcedureModeleTerrain.Controls.Add(Me.BtnProfilPenetroModTerrain)
         Me.SondageProcedureModeleTerrain.Controls.Add(Me.DgvLithologieModTerrain)
         Me.SondageProcedureModeleTerrain.Controls.Add(Me.LblLithologie)
-        Me.SondageProcedureModeleTerrain.Controls.Add(Me.LblPressio)
+        Me.SondageProcedureModeleTerrain.Controls.Add(Me.LblPenetro)
         Me.SondageProcedureModeleTerrain.Controls.Add(Me.DgvCoucheModTerrain)
         Me.SondageProcedureModeleTerrain.Location = New System.Drawing.Point(4, 22)
         Me.SondageProcedureModeleTerrain.Name = "SondageProcedureModeleTerrain"
@@ -1618,15 +1618,15 @@ Partial Class frmPieu_Terrain_Penetro
         Me.LblLithologie.TabIndex = 17
         Me.LblLithologie.Text = "Profil lithologique"
         '
-        'LblPressio
+        'LblPenetro
         '
-        Me.LblPressio.AutoSize = True
-        Me.LblPressio.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblPressio.Location = New System.Drawing.Point(24, 30)
-        Me.LblPressio.Name = "LblPressio"
-        Me.LblPressio.Size = New System.Drawing.Size(129, 15)
-        Me.LblPressio.TabIndex = 16
-        Me.LblPressio.Text = "Profil pénétrométrique"
+        Me.LblPenetro.AutoSize = True
+        Me.LblPenetro.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblPenetro.Location = New System.Drawing.Point(24, 30)
+        Me.LblPenetro.Name = "LblPenetro"
+        Me.LblPenetro.Size = New System.Drawing.Size(129, 15)
+        Me.LblPenetro.TabIndex = 16
+        Me.LblPenetro.Text = "Profil pénétrométrique"
         '
         'DgvCoucheModTerrain
         '
@@ -1639,7 +1639,7 @@ Partial Class frmPieu_Terrain_Penetro
         DataGridViewCellStyle14.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DgvCoucheModTerrain.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle14
         Me.DgvCoucheModTerrain.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DgvCoucheModTerrain.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Col_Z, Me.Col_Em, Me.Col_Pf, Me.Col_Pl})
+        Me.DgvCoucheModTerrain.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Col_Z, Me.Col_Zbas, Me.Col_a, Me.Col_b})
         DataGridViewCellStyle15.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle15.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle15.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1661,26 +1661,26 @@ Partial Class frmPieu_Terrain_Penetro
         Me.Col_Z.ToolTipText = "Côte altimétrique depuis la surface"
         Me.Col_Z.Width = 50
         '
-        'Col_Em
+        'Col_Zbas
         '
-        Me.Col_Em.HeaderText = "Z  bas (m)"
-        Me.Col_Em.Name = "Col_Em"
-        Me.Col_Em.ToolTipText = "Côte altimétrique depuis la surface"
-        Me.Col_Em.Width = 60
+        Me.Col_Zbas.HeaderText = "Z  bas (m)"
+        Me.Col_Zbas.Name = "Col_Zbas"
+        Me.Col_Zbas.ToolTipText = "Côte altimétrique depuis la surface"
+        Me.Col_Zbas.Width = 60
         '
-        'Col_Pf
+        'Col_a
         '
-        Me.Col_Pf.HeaderText = "a  (MPa/m)"
-        Me.Col_Pf.Name = "Col_Pf"
-        Me.Col_Pf.ToolTipText = "Coefficient directeur de la droite"
-        Me.Col_Pf.Width = 60
+        Me.Col_a.HeaderText = "a  (MPa/m)"
+        Me.Col_a.Name = "Col_a"
+        Me.Col_a.ToolTipText = "Coefficient directeur de la droite"
+        Me.Col_a.Width = 60
         '
-        'Col_Pl
+        'Col_b
         '
-        Me.Col_Pl.HeaderText = "b  (MPa)"
-        Me.Col_Pl.Name = "Col_Pl"
-        Me.Col_Pl.ToolTipText = "Coefficient correctif de la droite"
-        Me.Col_Pl.Width = 60
+        Me.Col_b.HeaderText = "b  (MPa)"
+        Me.Col_b.Name = "Col_b"
+        Me.Col_b.ToolTipText = "Coefficient correctif de la droite"
+        Me.Col_b.Width = 60
         '
         'EP1
         '
