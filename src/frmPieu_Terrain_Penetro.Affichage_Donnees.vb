@@ -678,13 +678,13 @@ Partial Public Class frmPieu_Terrain_Penetro
                     End With
                     Pieux.Tassement = ChkbTassementModTerrain.Checked
                 Case ModeleCalcul_PieuTerrain_Penetro.PieuModele_Penetrometre 'sondage choisi du pieu modèle
-                    Dim i2 As Integer = CbSondages.SelectedIndex + 1
+                    Dim numSond As Integer = CbSondages.SelectedIndex + 1
                     ' Sans sondage choisi, rien n'est lu ; Coherence_donnees signale l'absence de sondage
-                    If i2 > 0 Then
-                        Lecture_ValeurPenetrometrique(i2, DgvCouches, Verif)
-                        If Verif Then Lecture_Lithologie(i2, DgvLithologie, Verif)
+                    If numSond > 0 Then
+                        Lecture_ValeurPenetrometrique(numSond, DgvCouches, Verif)
+                        If Verif Then Lecture_Lithologie(numSond, DgvLithologie, Verif)
                         If Verif Then
-                            With SondagePenetro(i2 - 1)
+                            With SondagePenetro(numSond - 1)
                                 .NappeEau = RbtnNappeEauReconnuePM.Checked
                                 .Zeau = If(.NappeEau, Lecture_Zone(txtZeauModPieuModele, Verif), 1001)
                                 .Jupe = ChkbPeneAvecJupePieuModele.Checked

@@ -393,7 +393,7 @@ Partial Public Class frmPieu_Terrain_Penetro
 #End Region
 
 #Region "Lecture_des_valeurs_terrain"
-    Private Sub Lecture_ValeurPenetrometrique(i2 As Integer, ByVal DgvPenetro As DataGridView, ByRef Verif As Boolean)
+    Private Sub Lecture_ValeurPenetrometrique(numSond As Integer, ByVal DgvPenetro As DataGridView, ByRef Verif As Boolean)
         ' Procédure qui lit le contenu des cellules du datagridview et assigne
         ' les valeurs dans la classe à retourner à la procédure de validation
         Dim i As Integer, j As Integer
@@ -432,15 +432,15 @@ Partial Public Class frmPieu_Terrain_Penetro
                 SondageP.MesurePenetro.Add(MesurationP)
             Next
 
-            ' i2 is the 1-based sounding number. A number past the stored list appends a new
+            ' numSond is the 1-based sounding number. A number past the stored list appends a new
             ' sounding at the end, whatever its distance from Count. Otherwise the existing
             ' measurement list is emptied and refilled in place, so the same sounding object and
             ' its lithology are kept.
-            If i2 > SondagePenetro.Count Then
+            If numSond > SondagePenetro.Count Then
                 SondagePenetro.Add(SondageP)
             Else
-                SondagePenetro(i2 - 1).MesurePenetro.Clear()
-                With SondagePenetro(i2 - 1).MesurePenetro
+                SondagePenetro(numSond - 1).MesurePenetro.Clear()
+                With SondagePenetro(numSond - 1).MesurePenetro
                     For i = 0 To DgvPenetro.Rows.Count - 2
                         .Add(SondageP.MesurePenetro(i))
                     Next
@@ -455,7 +455,7 @@ Partial Public Class frmPieu_Terrain_Penetro
         End Try
     End Sub
 
-    Private Sub Lecture_Lithologie(i2 As Integer, ByVal DgvLitho As DataGridView, ByRef Verif As Boolean)
+    Private Sub Lecture_Lithologie(numSond As Integer, ByVal DgvLitho As DataGridView, ByRef Verif As Boolean)
         ' Procédure qui lit le contenu des cellules du datagridview lithologique et assigne
         ' Les valeurs dans la classe à retourner à la procédure de validation
         Dim i As Integer, j As Integer
@@ -519,13 +519,13 @@ Partial Public Class frmPieu_Terrain_Penetro
 
                 SondageP.Lithologie.Add(LithoP)
             Next
-            ' Same rule as for the measurements. i2 past the stored count appends, otherwise the
+            ' Same rule as for the measurements. numSond past the stored count appends, otherwise the
             ' lithology list of that sounding is emptied and refilled in place.
-            If i2 > SondagePenetro.Count Then
+            If numSond > SondagePenetro.Count Then
                 SondagePenetro.Add(SondageP)
             Else
-                SondagePenetro(i2 - 1).Lithologie.Clear()
-                With SondagePenetro(i2 - 1).Lithologie
+                SondagePenetro(numSond - 1).Lithologie.Clear()
+                With SondagePenetro(numSond - 1).Lithologie
                     For i = 0 To DgvLitho.Rows.Count - 2
                         .Add(SondageP.Lithologie(i))
                     Next
@@ -547,7 +547,7 @@ Partial Public Class frmPieu_Terrain_Penetro
     Private Sub Lecture_Cellule(ByVal Dg1 As DataGridView, ByVal k As Integer, ByVal j As Integer, ByVal Positif As Boolean, ByRef X As Double, ByRef Verif As Boolean)
         ' Procédure qui lit les données des cellules des datagridview pénétrométriques et lithologiques
         With Dg1
-            Dim X1 As String
+            Dim valdbl As String
             ' An empty cell is written back into the grid as 0, so a blank reads as zero and is
             ' shown as 0 afterwards.
             If .Item(k, j).Value Is Nothing Then
@@ -558,12 +558,12 @@ Partial Public Class frmPieu_Terrain_Penetro
             If Not Double.TryParse(.Item(k, j).Value.ToString, X) _
             Then
                 Try
-                    X1 = .Item(k, j).Value.ToString
-                    Call Gestion_CelluleDbl(X1, Verif)
+                    valdbl = .Item(k, j).Value.ToString
+                    Call Gestion_CelluleDbl(valdbl, Verif)
                     If Not Verif Then
                         .Rows(j).ErrorText = "La valeur n'est pas numérique"
                     Else
-                        X = CDbl(X1)
+                        X = CDbl(valdbl)
                         If Positif And X < 0 Then
                             .Rows(j).ErrorText = "La valeur doit être positive"
                             Verif = False
