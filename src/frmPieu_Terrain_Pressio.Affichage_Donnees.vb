@@ -39,8 +39,8 @@ Partial Public Class frmPieu_Terrain_Pressio
                 Aff.FileName = userInput
                 ' A configured folder that does not exist falls back to the current directory
                 ' before the path is built.
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = Directory.GetCurrentDirectory.ToString()
-                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = Directory.GetCurrentDirectory.ToString()
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then Aff.msgData = Directory.GetCurrentDirectory
+                If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then Aff.msgResult = Directory.GetCurrentDirectory
                 ' For example, msgData "D:\Projets" and the name "Exemple 1" give
                 ' "D:\Projets\Exemple 1.txt". From then on, saves skip the prompt and overwrite
                 ' this file.
@@ -126,26 +126,26 @@ Partial Public Class frmPieu_Terrain_Pressio
                                 ' user is told. Otherwise the stored path is kept if it exists. If
                                 ' it does not exist, i_data is set to 1 and the same Data folder
                                 ' is used.
-                                If (Aff.i_data = 1) AndAlso Aff.msgData <> Directory.GetCurrentDirectory.ToString() & "\Data" Then
-                                    Aff.msgData = Directory.GetCurrentDirectory.ToString() & "\Data"
+                                If (Aff.i_data = 1) AndAlso Aff.msgData <> Directory.GetCurrentDirectory & "\Data" Then
+                                    Aff.msgData = Directory.GetCurrentDirectory & "\Data"
                                     MessageBox.Show("L'adresse du répertoire par défaut du fichier de données a été modifiée." & Environment.NewLine & "Voir dans le formulaire Configuration, la nouvelle adresse.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgData) Then
                                         Aff.i_data = 1
-                                        Aff.msgData = Directory.GetCurrentDirectory.ToString() & "\Data"
-                                        MessageBox.Show("L'adresse du répertoire du fichier de données n'est pas accessible ou n'existe pas." & Environment.NewLine & "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData.ToString(), Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                        Aff.msgData = Directory.GetCurrentDirectory & "\Data"
+                                        MessageBox.Show("L'adresse du répertoire du fichier de données n'est pas accessible ou n'existe pas." & Environment.NewLine & "Provisoirement, le fichier de données sera sauvegardé dans le répertoire suivant :" & Environment.NewLine & Aff.msgData, Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' This follows the same rule as msgData, with i_result and the
                                 ' Note_de_calcul subfolder.
-                                If (Aff.i_result = 1) AndAlso Aff.msgResult <> Directory.GetCurrentDirectory.ToString() & "\Note_de_calcul" Then
-                                    Aff.msgResult = Directory.GetCurrentDirectory.ToString() & "\Note_de_calcul"
+                                If (Aff.i_result = 1) AndAlso Aff.msgResult <> Directory.GetCurrentDirectory & "\Note_de_calcul" Then
+                                    Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
                                     MessageBox.Show("L'adresse du répertoire par défaut des notes de calcul a été modifiée." & Environment.NewLine & "Voir ci-dessous la nouvelle adresse.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     If Not My.Computer.FileSystem.DirectoryExists(Aff.msgResult) Then
                                         Aff.i_result = 1
-                                        Aff.msgResult = Directory.GetCurrentDirectory.ToString() & "\Note_de_calcul"
-                                        MessageBox.Show("L'adresse du répertoire de la note de calcul n'est pas accessible ou n'existe pas." & Environment.NewLine & "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult.ToString(), Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                        Aff.msgResult = Directory.GetCurrentDirectory & "\Note_de_calcul"
+                                        MessageBox.Show("L'adresse du répertoire de la note de calcul n'est pas accessible ou n'existe pas." & Environment.NewLine & "Provisoirement, la note de calcul sera sauvegardée dans le répertoire suivant :" & Environment.NewLine & Aff.msgResult, Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 End If
                                 ' This title only lasts when ModeleCalcul is not 1, 2 or 3,

@@ -400,7 +400,6 @@ Suite:
                                     Lecture_DataPressioLitho(.FileName, Verif)
                                 Case 3
                                     'Datas IchPieux
-                                    Dim k = SondagesPressio.Count
                                     Lecture_DataPressioLitho(.FileName, Verif)
                             End Select
 
@@ -408,7 +407,7 @@ Suite:
                             ' was read.
                             If Verif Then
                                 Affichage_onglet2()
-                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & NomEtendu.ToString & " ]"
+                                Me.Text = "Calcul de pieux suivant essais pressiométriques : [ " & NomEtendu & " ]"
                             End If
                         Else
                             Me.Text = "Calcul de pieux suivant essais pressiométriques : [ aucun fichier de données ]"

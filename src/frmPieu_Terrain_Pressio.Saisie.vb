@@ -380,8 +380,6 @@ Partial Public Class frmPieu_Terrain_Pressio
     End Sub
     '**************************************************************************************************************
     Private Sub DgvCoucheModTerrain_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvCoucheModTerrain.CellValidating
-        Dim Ligne As Integer = e.RowIndex
-        Dim Col As Integer = e.ColumnIndex
         ' The insertion row is skipped so that leaving an empty new row never raises an error.
         If DgvCoucheModTerrain.Rows(e.RowIndex).IsNewRow Then Exit Sub          'ligne insertion
         ' Clearing first lets an old error disappear once an edit passes. ErrorText belongs to the
@@ -416,7 +414,6 @@ Partial Public Class frmPieu_Terrain_Pressio
     End Sub
 
     Private Sub DgvLithologieModTerrain_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvLithologieModTerrain.CellValidating
-        Dim Ligne As Integer = e.RowIndex
         Dim Col As Integer = e.ColumnIndex
         If DgvLithologieModTerrain.Rows(e.RowIndex).IsNewRow Then Exit Sub          'ligne insertion
         ' The columns skipped here are the text columns. 3 and 4 match the layout with Pl at
@@ -454,8 +451,6 @@ Partial Public Class frmPieu_Terrain_Pressio
     End Sub
 
     Private Sub DgvCouches_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvCouches.CellValidating
-        Dim Ligne As Integer = e.RowIndex
-        Dim Col As Integer = e.ColumnIndex
         ' These are the same checks as DgvCoucheModTerrain; every column of this grid is validated
         ' as a number.
         If DgvCouches.Rows(e.RowIndex).IsNewRow Then Exit Sub          'ligne insertion
@@ -484,7 +479,6 @@ Partial Public Class frmPieu_Terrain_Pressio
     End Sub
 
     Private Sub DgvLithologie_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DgvLithologie.CellValidating
-        Dim Ligne As Integer = e.RowIndex
         Dim Col As Integer = e.ColumnIndex
         If DgvLithologie.Rows(e.RowIndex).IsNewRow Then Exit Sub          'ligne insertion
         ' Columns 2 and 3 hold the lithology name and category label written by the display

@@ -146,7 +146,6 @@ Partial Public Class frmPieu_Terrain_Pressio
                     FrmEditeurNotedeCalcul.Affichage_frmEdit(Fichier_NotedeCalcul)
 
                 Case TEXTEDITOR.Wordpad
-                    Dim p As String = My.Application.Info.DirectoryPath
                     Dim startInfo As System.Diagnostics.ProcessStartInfo
 
                     startInfo = New System.Diagnostics.ProcessStartInfo("wordpad.exe")
@@ -154,7 +153,6 @@ Partial Public Class frmPieu_Terrain_Pressio
                     startInfo.Arguments = Fichier_NotedeCalcul
                     System.Diagnostics.Process.Start(startInfo.Arguments)
                 Case TEXTEDITOR.Word
-                    Dim p As String = My.Application.Info.DirectoryPath
                     Dim startInfo As System.Diagnostics.ProcessStartInfo
 
                     startInfo = New System.Diagnostics.ProcessStartInfo("word.exe")
@@ -183,7 +181,6 @@ Partial Public Class frmPieu_Terrain_Pressio
                     FrmEditeurNotedeCalcul.Affichage_frmEdit(Fichier_NotedeCalcul)
 
                 Case TEXTEDITOR.Wordpad
-                    Dim p As String = My.Application.Info.DirectoryPath
                     Dim startInfo As System.Diagnostics.ProcessStartInfo
 
                     startInfo = New System.Diagnostics.ProcessStartInfo("wordpad.exe")
@@ -191,7 +188,6 @@ Partial Public Class frmPieu_Terrain_Pressio
                     startInfo.Arguments = Fichier_NotedeCalcul
                     System.Diagnostics.Process.Start(startInfo.Arguments)
                 Case TEXTEDITOR.Word
-                    Dim p As String = My.Application.Info.DirectoryPath
                     Dim startInfo As System.Diagnostics.ProcessStartInfo
 
                     startInfo = New System.Diagnostics.ProcessStartInfo("word.exe")
