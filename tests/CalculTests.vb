@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports Jalreza
 
 ''' <summary>
-''' Pieu foré simple (FS, catégorie 1, classe 1) et sol de référence de l'issue 6, posés dans General
+''' Pieu foré simple (FS, catégorie 1, classe 1) et sol de référence, posés dans General
 ''' comme les formulaires les posent (Sondage peut changer le sondage pénétrométrique et le pieu), puis
 ''' note de calcul du modèle demandé en texte simple.
 ''' </summary>
